@@ -1,0 +1,79 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+#Region "Windows Form Designer generated code "
+
+    Friend WithEvents Def_Daily_Telescope_Slew_To_Object As System.Windows.Forms.CheckBox
+    Friend WithEvents Planet_DEC_Label As System.Windows.Forms.Label
+    Friend WithEvents Planet_Set_Label As System.Windows.Forms.Label
+    Friend WithEvents Planet_RA_Label As System.Windows.Forms.Label
+    Friend WithEvents Planet_Rise_Label As System.Windows.Forms.Label
+    Friend WithEvents Label216 As System.Windows.Forms.Label
+    Friend WithEvents Label208 As System.Windows.Forms.Label
+    Friend WithEvents Label207 As System.Windows.Forms.Label
+    Friend WithEvents Label206 As System.Windows.Forms.Label
+    Friend WithEvents Label215 As System.Windows.Forms.Label
+    Friend WithEvents Label212 As System.Windows.Forms.Label
+    Friend WithEvents Planet_AZ_Label As System.Windows.Forms.Label
+    Friend WithEvents Planet_ALT_Label As System.Windows.Forms.Label
+    Friend WithEvents Label218 As System.Windows.Forms.Label
+    Friend WithEvents Label217 As System.Windows.Forms.Label
+    Friend WithEvents Def_Dome_Inertia_Calibration_Steps As System.Windows.Forms.MaskedTextBox
+    Friend WithEvents Label219 As System.Windows.Forms.Label
+    Friend WithEvents Def_Dome_Inertia_Disable_Derotate As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_Heat_Disable As System.Windows.Forms.Button
+    Friend WithEvents GroupBox18 As System.Windows.Forms.GroupBox
+    Friend WithEvents Def_FormSizeState As System.Windows.Forms.TextBox
+    Friend WithEvents Def_FormTopMostState As CheckBox
+    Friend WithEvents Label222 As Label
+    Friend WithEvents Label223 As Label
+    Friend WithEvents Def_Shutter_Link_Minimal_Value_Card_Restart_In_Seconds As TextBox
+    Friend WithEvents Label224 As Label
+    Friend WithEvents Label225 As Label
+    Friend WithEvents Label226 As Label
+    Friend WithEvents Def_CloseShutter_Automatically_Time_In_Hours_Enable As CheckBox
+    Friend WithEvents Label213 As Label
+    Friend WithEvents Label233 As Label
+    Friend WithEvents Label231 As Label
+    Friend WithEvents Label229 As Label
+    Friend WithEvents Label232 As Label
+    Friend WithEvents Label230 As Label
+    Friend WithEvents Label228 As Label
+    Friend WithEvents Label170 As Label
+    Friend WithEvents Def_CloseShutter_Automatically_Card_Cloudy_Sensor_CMax As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Card_Cloudy_Sensor_Period As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Card_Rain_Sensor_CMax As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Card_Rain_Sensor_Period As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Card_Cloud_Sensor_CMax As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Card_Cloud_Sensor_Period As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Bad_Weather_Period As TextBox
+    Friend WithEvents Label243 As Label
+    Friend WithEvents Label242 As Label
+    Friend WithEvents Label237 As Label
+    Friend WithEvents Label235 As Label
+    Friend WithEvents Label236 As Label
+    Friend WithEvents Label234 As Label
+    Friend WithEvents Def_CloseShutter_Automatically_On_Lost_Internet_Connection_CMax As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Bad_Weather_CMax As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Low_Battery_Treshold_CMax As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Low_Battery_Treshold_Period As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Card_NoPower_Sensor_CMax As TextBox
+    Friend WithEvents Def_CloseShutter_Automatically_Card_NoPower_Sensor_Period As TextBox
+    Friend WithEvents Label144 As Label
+    Friend WithEvents Shutter_10 As TabPage
+    Friend WithEvents Def_CloseShutter_Automatically_Time_In_Hours_HH As TextBox
+    Friend WithEvents Label151 As Label
+    Friend WithEvents Label155 As Label
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents Def_Shutter_Open_Only_If_No_Cloud_Sensor As CheckBox
+    Friend WithEvents Def_Shutter_Open_Only_If_No_Rain_Sensor As CheckBox
+    Friend WithEvents Def_Shutter_Open_Only_If_No_Bad_Weather As CheckBox
+    Friend WithEvents Def_Weather_Use_Unsafe_From_Logs As CheckBox
+    Friend WithEvents GroupBox19 As GroupBox
+    Friend WithEvents Def_Arduino_Communication_Mode As ComboBox
+    Friend WithEvents Def_Arduino_COM_Port_Number As ComboBox
+    Friend WithEvents Label94 As Label
+    Friend WithEvents Label244 As Label
+    Friend WithEvents Label60 As Label
+#End Region
+End Class

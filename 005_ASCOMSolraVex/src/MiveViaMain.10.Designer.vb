@@ -1,0 +1,65 @@
+Partial Class MiveViaMain
+    Inherits System.Windows.Forms.Form
+
+    Private WithEvents Input_Analog_Sensor_Slave_T_Ow2 As System.Windows.Forms.Label
+    Private WithEvents Input_Analog_Sensor_Slave_T_Ow1 As System.Windows.Forms.Label
+    Private WithEvents Input_Analog_Sensor_Slave_T_B_Th As System.Windows.Forms.Label
+    Private WithEvents Input_Analog_Sensor_Slave_T_Pcb As System.Windows.Forms.Label
+    Private WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Rain As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Encoder As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Cloudy As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Cloud As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Scope_At_Home As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Dome_At_Home As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_230V As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Open As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Fresh As System.Windows.Forms.CheckBox
+    Friend WithEvents Input_Digital_Sensor_Slave_Close As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_Driver_Buttons As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBoxShutter_Card_Buttons As System.Windows.Forms.GroupBox
+    Friend WithEvents Relay_Power_Reset_Shutter As System.Windows.Forms.CheckBox
+    Friend WithEvents Relay_Power_Reset_Dome As System.Windows.Forms.CheckBox
+    Friend WithEvents Relay_Heating_Shutter_PWM2 As System.Windows.Forms.CheckBox
+    Friend WithEvents Relay_Heating_Main_PWM2 As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_Command_Monitor As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox_Driver As System.Windows.Forms.GroupBox
+    Friend WithEvents ListBox_Command_Monitor As System.Windows.Forms.ListBox
+    Friend WithEvents TabPage_Shutters As System.Windows.Forms.TabPage
+    Friend WithEvents Button_Shutter_1_Close As System.Windows.Forms.Button
+    Friend WithEvents Button_Shutter_1_Open As System.Windows.Forms.Button
+    Friend WithEvents Button_Shutter_1_Stop As System.Windows.Forms.Button
+    Friend WithEvents Label_Shutter_1_Status As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox_Shutter_1_Close_Sensor As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Shutter_1_Open_Sensor As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox_Shutter_3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label_Shutter_3_Status As System.Windows.Forms.Label
+    Friend WithEvents Label70 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox_Shutter_3_Close_Sensor As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Shutter_3_Open_Sensor As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_Shutter_3_Stop As System.Windows.Forms.Button
+    Friend WithEvents Button_Shutter_3_Close As System.Windows.Forms.Button
+    Friend WithEvents Button_Shutter_3_Open As System.Windows.Forms.Button
+    Friend WithEvents Label_Shutter_3_Counter_MaxValue As System.Windows.Forms.Label
+    Friend WithEvents Label72 As System.Windows.Forms.Label
+    Friend WithEvents Label73 As System.Windows.Forms.Label
+    Friend WithEvents Button_Shutter_3_Angle_GoTo As System.Windows.Forms.Button
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents Shutter_3_Angle_GoTo As System.Windows.Forms.TextBox
+    Friend WithEvents Label76 As System.Windows.Forms.Label
+    Friend WithEvents Label_Shutter_3_Counter_Value As System.Windows.Forms.Label
+    Friend WithEvents Label_Shutter_3_Counter_Value_In_Degree As System.Windows.Forms.Label
+    Friend WithEvents Button_Shutter_3_Counter_Reset As System.Windows.Forms.Button
+    Friend WithEvents GroupBox_Shutter_2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label_Shutter_2_Status As System.Windows.Forms.Label
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents CheckBox_Shutter_2_Close_Sensor As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox_Shutter_2_Open_Sensor As System.Windows.Forms.CheckBox
+    Friend WithEvents Button_Shutter_2_Stop As System.Windows.Forms.Button
+    Friend WithEvents Button_Shutter_2_Close As System.Windows.Forms.Button
+    Friend WithEvents Button_Shutter_2_Open As System.Windows.Forms.Button
+    Friend WithEvents Label_Shutter_2_Counter_MaxValue As System.Windows.Forms.Label
+
+End Class

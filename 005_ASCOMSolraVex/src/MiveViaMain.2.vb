@@ -1,0 +1,5 @@
+Partial Public Class MiveViaMain
+
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,18 @@
+Namespace My
+
+    <HideModuleName(), DebuggerNonUserCode()>
+    Friend Module MySettingsProperty
+
+        ''' <summary>
+        ''' Lets code reach MySettings.Default through the shorter My.Settings name.
+        ''' </summary>
+        <System.ComponentModel.Design.HelpKeyword("My.Settings")>
+        Friend ReadOnly Property Settings() As MySettings
+            Get
+                Return MySettings.Default
+            End Get
+        End Property
+
+    End Module
+
+End Namespace
