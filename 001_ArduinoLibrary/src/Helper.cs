@@ -381,7 +381,20 @@ namespace ArduinoLibrary
             return s1;
         }
 
+        /// <summary>
+        /// The host addresses of the subnet that this address and the mask give (network and broadcast addresses left out).
+        /// </summary>
+        public static System.Collections.Generic.IEnumerable<System.Net.IPAddress> GetAllAddresses(this System.Net.IPAddress address, System.Net.IPAddress mask)
+        {
+            uint ip = ToUInt(address.GetAddressBytes()), m = ToUInt(mask.GetAddressBytes());
+            uint network = ip & m, broadcast = network | ~m;
+            for (uint host = network + 1; host < broadcast; host++)
+                yield return new System.Net.IPAddress(new byte[] { (byte)(host >> 24), (byte)(host >> 16), (byte)(host >> 8), (byte)host });
+        }
 
-
+        private static uint ToUInt(byte[] b)
+        {
+            return ((uint)b[0] << 24) | ((uint)b[1] << 16) | ((uint)b[2] << 8) | b[3];
+        }
     }
 }

@@ -17,7 +17,7 @@ namespace ArduinoLibrary
             string now = DateTime.Now.ToString();
             s = now + " | " + s;
 
-            if (error != Arduino.command_error_status.None)
+            if (error != Arduino.command_error_status.no_Error)
             {
                 s = s + " | " + error.ToString();
                 Helper.WriteToLog(Helper.Log_FileName_Error, s);

@@ -1,0 +1,27 @@
+#!/usr/bin/env bash
+# Installs what is missing (Mono, Xvfb, gcc), builds every part, stand-in and test project of the
+# solution, and runs all tests under Mono on a virtual display. Run from anywhere: bash build.sh
+set -euo pipefail
+cd "$(dirname "$0")"
+need=""
+command -v mono >/dev/null || need="$need mono-complete"
+command -v Xvfb >/dev/null || need="$need xvfb"
+command -v gcc >/dev/null || need="$need gcc"
+if [ -n "$need" ]; then
+  apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y $need
+fi
+if [ -z "${DISPLAY:-}" ]; then
+  export DISPLAY=:99
+  pgrep -x Xvfb >/dev/null || (Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &)
+  sleep 1
+fi
+export MONO_IOMAP=all
+dotnet build ObservatorySuite.sln
+set +e
+dotnet test ObservatorySuite.sln --no-build 2>&1 | tee /tmp/observatory-tests.log
+rc=${PIPESTATUS[0]}
+set -e
+grep -E "^(Passed|Failed)!" /tmp/observatory-tests.log \
+  | sed -E 's/.*Failed: *([0-9]+), Passed: *([0-9]+).*/\1 \2/' \
+  | awk '{f+=$1; p+=$2} END {printf "Tests: %d passed, %d failed\n", p, f}'
+exit $rc
