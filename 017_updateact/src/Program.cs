@@ -11,9 +11,9 @@ namespace update_act
 		/// </summary>
 		public static int Main(string[] args)
 		{
-			DCMlib_v3_0.DCMClass_v3_0 dcm_class;
+			DCMlib_3_51.DCMClass_3_51 dcm_class;
 			uint	retval;
-			dcm_class = new DCMlib_v3_0.DCMClass_v3_0();
+			dcm_class = new DCMlib_3_51.DCMClass_3_51();
 			retval = 0;
 			
 			if (dcm_class.OpenDevice(ref retval))
