@@ -7,6 +7,7 @@ need=""
 command -v mono >/dev/null || need="$need mono-complete"
 command -v Xvfb >/dev/null || need="$need xvfb"
 command -v gcc >/dev/null || need="$need gcc"
+/usr/bin/python3 -c "import pyftpdlib" 2>/dev/null || need="$need python3 python3-pyftpdlib"
 if [ -n "$need" ]; then
   apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y $need
 fi

@@ -25,7 +25,7 @@ Public Class DrataLix
 
 
     Dim st_DownloadSuccessful As String = "Successfully downloaded"
-    Dim http_version_Info As String = "http://www.vendor.example/Install/AutoUpdate/Version.txt"
+    Dim http_version_Info As String = My.Settings.UpdateHttp & "Version.txt"
 
     Private Sub mainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Label4.Text = ""
@@ -48,6 +48,8 @@ Public Class DrataLix
     Private Sub StartDownload()
 
         Btn_Install.Enabled = False
+        FileNumber = 0
+        allDowloadedFilesIsOK = True
         whereToSave = My.Application.Info.DirectoryPath & "\Download"
         If My.Computer.FileSystem.DirectoryExists(whereToSave) = False Then
             My.Computer.FileSystem.CreateDirectory(whereToSave)
@@ -77,6 +79,7 @@ Public Class DrataLix
                 End While
 
                 BackgroundWorker1.CancelAsync()
+                If downloadState = DownloadStates.downloading_error Then Exit For
             Next
         Catch ex As Exception
             BackgroundWorker1.CancelAsync()
@@ -91,7 +94,7 @@ Public Class DrataLix
     Function GetUpdateFileList() As List(Of String)
 
         Dim listURL As New List(Of String)
-        Dim theURI As New UriBuilder("ftp://ftp.vendor.example")
+        Dim theURI As New UriBuilder(My.Settings.UpdateFtp)
 
         Dim theNetLogin As String = "AutoUpdate"
         Dim theNetPasswd As String = "FTP_PASSWORD"
@@ -145,6 +148,7 @@ Public Class DrataLix
         downloadState = DownloadStates.do_nothing
         If cancelled Then
             downloadState = DownloadStates.downloading_error
+            allDowloadedFilesIsOK = False
             Label4.Text = "Cancelled"
         Else
             Label4.Text = st_DownloadSuccessful
@@ -156,7 +160,6 @@ Public Class DrataLix
         Label5.Text = "Downloading: "
         Label3.Text = "File size: "
         Label2.Text = "Download speed: "
-        Label4.Text = ""
 
     End Sub
 
@@ -185,7 +188,7 @@ Public Class DrataLix
         Dim Request As HttpWebRequest
 
         Try
-            Dim theURI As New UriBuilder("http://www.vendor.example/Install/AutoUpdate/" & DownloadFileName)
+            Dim theURI As New UriBuilder(My.Settings.UpdateHttp & DownloadFileName)
             Request = DirectCast(WebRequest.Create(theURI.Uri.ToString), HttpWebRequest)
 
             Response = DirectCast(Request.GetResponse(), HttpWebResponse)

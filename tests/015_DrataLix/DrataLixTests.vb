@@ -1,0 +1,123 @@
+Imports System.Configuration
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Xunit
+
+' Serves an update folder over HTTP (python3 http.server) and FTP (python3-pyftpdlib) on localhost.
+Public Class UpdateServer
+    Implements IDisposable
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "upd" & Guid.NewGuid().ToString("N"))
+    Public HttpUrl, FtpUrl As String
+    Private ReadOnly servers As New List(Of Process)
+
+    Public Sub New()
+        Dim files As String = Path.Combine(Folder, "Install", "AutoUpdate")
+        Directory.CreateDirectory(files)
+        File.WriteAllText(Path.Combine(files, "Version.txt"), "5.0.0.08" & vbCrLf & "New: faster dome rotation")
+        File.WriteAllText(Path.Combine(files, "MiveViaDriver.exe"), "driver")
+        File.WriteAllBytes(Path.Combine(files, "Update.bin"), New Byte(60000000) {})
+        Dim h As Integer = Start("-m http.server {0} --bind 127.0.0.1 --directory " & Folder)
+        Dim f As Integer = Start("-m pyftpdlib -i 127.0.0.1 -p {0} -u AutoUpdate -P FTP_PASSWORD -d " & files)
+        HttpUrl = "http://127.0.0.1:" & h & "/Install/AutoUpdate/"
+        FtpUrl = "ftp://127.0.0.1:" & f
+    End Sub
+
+    Private Function Start(args As String) As Integer
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        servers.Add(Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format(args, port)) With {.UseShellExecute = False, .RedirectStandardError = True}))
+        servers(servers.Count - 1).BeginErrorReadLine()
+        For i As Integer = 1 To 100
+            Try
+                Using c As New TcpClient("127.0.0.1", port)
+                End Using
+                Exit For
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+        Return port
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p As Process In servers
+            p.Kill()
+        Next
+    End Sub
+End Class
+
+Public Class DrataLixTests
+    Implements IClassFixture(Of UpdateServer)
+    Private ReadOnly form As Global.DrataLix.DrataLix
+    Private ReadOnly appDir As String = Path.GetDirectoryName(GetType(Global.DrataLix.DrataLix).Assembly.Location)
+
+    ' Points the updater's settings at the local server and opens the form (its Load reads the server).
+    Public Sub New(server As UpdateServer)
+        Dim settings = CType(GetType(Global.DrataLix.DrataLix).Assembly.GetType("DrataLix.My.MySettings").GetProperty("Default").GetValue(Nothing), SettingsBase)
+        settings("UpdateHttp") = server.HttpUrl
+        settings("UpdateFtp") = server.FtpUrl
+        form = New Global.DrataLix.DrataLix()
+        form.Show()
+    End Sub
+
+    Private Function Ctl(name As String) As Control
+        Return form.Controls.Find(name, True)(0)
+    End Function
+
+    ' Runs action on a form timer after ms, while a click is busy.
+    Private Shared Sub Later(ms As Integer, action As Action)
+        Dim t As New Timer With {.Interval = ms}
+        AddHandler t.Tick, Sub()
+                               t.Stop()
+                               action()
+                           End Sub
+        t.Start()
+    End Sub
+
+    <Fact>
+    Public Sub LoadShowsWhatsNewAndListsTheUpdateFiles()
+        Assert.Equal("New: faster dome rotation", Ctl("TextBox_WhatsNew").Text)
+        Assert.Equal("Files to download: 3", Ctl("Label7").Text)
+        Assert.False(Ctl("Btn_Install").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub DownloadThenInstallCopiesTheFilesIntoTheAppFolder()
+        CType(Ctl("btnDownload"), Button).PerformClick()
+        Assert.Equal("Successfully downloaded", Ctl("Label4").Text)
+        Assert.Equal(60000001, New FileInfo(Path.Combine(appDir, "Download", "Update.bin")).Length)
+        Assert.True(Ctl("Btn_Install").Enabled)
+        ' Answers OK to the "Instal new files?" question.
+        Later(300, Sub()
+                       For Each o As Form In Application.OpenForms
+                           If o.GetType().Name = "MessageBoxForm" Then
+                               o.DialogResult = DialogResult.OK
+                               Exit For
+                           End If
+                       Next
+                   End Sub)
+        CType(Ctl("Btn_Install"), Button).PerformClick()
+        Assert.Equal("driver", File.ReadAllText(Path.Combine(appDir, "MiveViaDriver.exe")))
+        Assert.Empty(Directory.GetFiles(Path.Combine(appDir, "Download")))
+    End Sub
+
+    <Fact>
+    Public Sub CancelStopsTheDownloadAndKeepsInstallOff()
+        Later(300, Sub() CType(Ctl("btnCancel"), Button).PerformClick())
+        CType(Ctl("btnDownload"), Button).PerformClick()
+        Assert.Equal("Cancelled", Ctl("Label4").Text)
+        Assert.False(Ctl("Btn_Install").Enabled)
+        Assert.False(File.Exists(Path.Combine(appDir, "Download", "Update.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub ExitClosesTheUpdater()
+        CType(Ctl("Btn_Exit"), Button).PerformClick()
+        Assert.True(form.IsDisposed)
+    End Sub
+End Class
