@@ -20,6 +20,7 @@ export MONO_IOMAP=all
 # native stand-ins (see README: Stand-ins)
 gcc -shared -fPIC -o stubs/ftd2xx/libftd2xx.so stubs/ftd2xx/ftd2xx.c
 gcc -shared -fPIC -o stubs/kernel32/libkernel32.so stubs/kernel32/kernel32.c
+gcc -shared -fPIC -o stubs/thermostat/libptyfix.so stubs/thermostat/ptyfix.c -ldl
 dotnet build ObservatorySuite.sln
 set +e
 dotnet test ObservatorySuite.sln --no-build 2>&1 | tee /tmp/observatory-tests.log

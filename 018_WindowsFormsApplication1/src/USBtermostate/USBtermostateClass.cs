@@ -12,7 +12,7 @@ namespace USBtermostate
     /// Finds thermostats on every serial port and keeps the ones that answer. The list is rebuilt
     /// on each search, so references taken from an earlier search point at closed ports afterwards.
     /// </summary>
-    class USBtermostateClass
+    public class USBtermostateClass
         {
         /// <summary>
         /// Поиск термостатов на всех COM портах
