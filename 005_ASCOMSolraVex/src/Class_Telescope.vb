@@ -694,7 +694,7 @@ Public Class Class_Telescope
         Get_Site_Elevation_From_Settings = My.Settings.Def_Site_Elevation
     End Function
 
-    Public ReadOnly Property Site_Lat_Long_Elevation(ByVal ScType As String)
+    Public Property Site_Lat_Long_Elevation(ByVal ScType As String)
         'Return value Not important 
         Get
             ' The return value is always 0. The call exists to copy the site from the driver into
@@ -709,6 +709,12 @@ Public Class Class_Telescope
             Return ScopeReturn
 
         End Get
+        Set(value)
+            ' The value is not used: the site of the settings becomes the site of this telescope.
+            Local_Site_Lat = Get_Site_Latitude_From_Settings()
+            Local_Site_Long = Get_Site_Longitude_From_Settings()
+            Local_Site_Elevation = Get_Site_Elevation_From_Settings()
+        End Set
     End Property
 
     Public ReadOnly Property Az_Txt()

@@ -97,7 +97,7 @@ Partial Public Class Config
         ' Runs before the profile is read and before any change handler is attached. Closing from
         ' Load raises FormClosing, and the flag set here makes it skip the card write-back, the
         ' save prompt and the location save.
-        If (Mode <> TMode.None) Then
+        If (Mode <> Action_Mode.Dome_Do_Nothing) Then
             My_Msg_Box("Stop all dome operations before open Config window", MsgBoxStyle.Information, "")
             st_emergency_exit = True
             Me.Close()

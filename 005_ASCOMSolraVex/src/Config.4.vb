@@ -32,7 +32,7 @@ Partial Public Class Config
         Dim Debounce_time_counter As Integer
         Dim Debounce_DomeAzCounter As Integer
         Dim debounce_timeout As Integer
-        Dim DomeWay As ArduinoLibrary.Arduino.Rotate_Shortest_Way
+        Dim DomeWay As CardIo.TDomeState
         Dim Cloud_Sensor_Index As Integer
         Dim DomeStopPause As Integer
 
@@ -67,49 +67,49 @@ Partial Public Class Config
             '******************************************
 
             'Command: "D"ebounce time for Dome Azimuth Counter - ex: Param1,... (max: DISCDEBOUNCETIME ms)
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1,
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master,
                          ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_Set_Azimuth_Counter_Debounce_Time, My.Settings.Def_DebounceTime_Counter))
+                           ArduinoLibrary.Arduino.Commands.setEncoderADebounce, My.Settings.Def_DebounceTime_Counter))
 
 
             'Command: "J" cmd_Set_RotateDomeOnMaxEndCounter_Constrain: disable counter & cmd_Rotate_Inc & G_TimeCheck & F_Rotate (otherwise it will start Dome Hits the Counters End)
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1,
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master,
                          ArduinoLibrary.Arduino.Command_ToString(
-                          ArduinoLibrary.Arduino.Commands.cmd_Set_RotateDomeOnMaxEndCounter_Constrain,
+                          ArduinoLibrary.Arduino.Commands.setEncoderARange,
                           My.Settings.Def_DomeAzCounter_Max * 2 - 200))
 
             'Command: "G";(Rotate_TimeCheck * 1000) timer (in ms) to check the Dome Azimuth Counter is changing by int. When it is no Rotating, stop the Rotation The Rotate_TimeCheck in seconds (bc the ConfigFile is in seconds)
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1,
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master,
                          ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_Set_TimeCheck_Rotating_Status_Constrain,
+                           ArduinoLibrary.Arduino.Commands.setEncoderATimeout,
                            My.Settings.Def_Rotate_TimeCheck * 1000))
 
 
             'Command: 	"Y" cmd_DomeStopPause: pause before Rotate
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1,
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master,
                          ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_Set_Puase_before_Rotate,
+                           ArduinoLibrary.Arduino.Commands.setDomeDelay,
                            My.Settings.Def_DomeStopPause))
 
             ' Boolean.ToString gives "True" or "False". Lowercasing makes the card receive "true"
             ' or "false".
             Dim val As String = My.Settings.Def_Shutter_Open_Only_If_Telescope_is_Parked_Card.ToString.ToLower()
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1,
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master,
                          ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_ap_mode_Shutter_Enable, val))
+                           ArduinoLibrary.Arduino.Commands.setOpenOnlyOnTelescopeAtHome, val))
 
             'Command: "a": Power Enable to the shutter(low):  H-Bridge ; 1= N.C.or C.O. Relais 12VDC ... 
             val = CStr(Not My.Settings.Def_Shutter_Powered_By_Cable).ToLower()
             ' The cable flag is inverted before sending, so a cable-powered shutter sends "false".
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1,
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master,
                          ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_Cloud_Safe_Act_Mode_Enable, val))
+                           ArduinoLibrary.Arduino.Commands.setOpenOnlyOnHome, val))
 
 
             'Command: "v" cmd_Cloud_Sensor_Index
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1,
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master,
                          ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_set_cloud_sensor_index,
+                           ArduinoLibrary.Arduino.Commands.setCloudSensorIndex,
                            My.Settings.Def_Cloud_Sensor_Index))
             ''''''''''''''''''''''''''''''''''''''''''''
             'Command: 	"Q" Watchdog timer Control
@@ -127,32 +127,32 @@ Partial Public Class Config
             If My.Settings.Def_Watchdog_Enable Then
                 If cmd_Set_Watchdog_Timer_Control_site <> "" Then
                     cmd_Set_Watchdog_Timer_Control_ip = ArduinoLibrary.Arduino.Command_ToString(
-                        ArduinoLibrary.Arduino.Commands.cmd_Set_Watchdog_Timer_Control,
+                        ArduinoLibrary.Arduino.Commands.setEthWatchdog,
                         My.Settings.Def_Watchdog_Enable.ToString.ToLower,
                         cmd_Set_Watchdog_Timer_Control_site,
                         cmd_Set_Watchdog_Timer_Control_prt,
                         8) ' 8 x 15 sec callback by the card
 
-                    .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Set_Watchdog_Timer_Control_ip)
+                    .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Set_Watchdog_Timer_Control_ip)
                 Else
                     cmd_Set_Watchdog_Timer_Control_ip = ArduinoLibrary.Arduino.Command_ToString(
-                        ArduinoLibrary.Arduino.Commands.cmd_Set_Watchdog_Timer_Control,
+                        ArduinoLibrary.Arduino.Commands.setEthWatchdog,
                         My.Settings.Def_Watchdog_Enable.ToString.ToLower)
-                    .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Set_Watchdog_Timer_Control_ip)
+                    .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Set_Watchdog_Timer_Control_ip)
                 End If
 
             Else
                 cmd_Set_Watchdog_Timer_Control_ip = ArduinoLibrary.Arduino.Command_ToString(
-                    ArduinoLibrary.Arduino.Commands.cmd_Set_Watchdog_Timer_Control,
+                    ArduinoLibrary.Arduino.Commands.setEthWatchdog,
                     My.Settings.Def_Watchdog_Enable.ToString.ToLower)
-                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Set_Watchdog_Timer_Control_ip)
+                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Set_Watchdog_Timer_Control_ip)
 
             End If
             ''''''''''''''''''''''''''''''''''''''''''''
 
 
             ' Command: "U"
-            Dim cmd_Set_SafeMode_Action As ArduinoLibrary.Arduino.Commands = ArduinoLibrary.Arduino.Commands.cmd_Set_SafeMode_Action
+            Dim cmd_Set_SafeMode_Action As ArduinoLibrary.Arduino.Commands = ArduinoLibrary.Arduino.Commands.addEmergency
             Dim cmd_Text_local As String = ""
             Dim Pin_Type As Integer = 0
             Dim input_pin_type As String = "NONE"
@@ -169,18 +169,18 @@ Partial Public Class Config
             '1 = Digital/Analog     0 = A0-A5 /2-12      ms_period      0=equal or lower than threshold_low_or_high, 1=high      Departure: 
 
             cmd_Text_local = ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_Reset_SafeMode_Action)
+                           ArduinoLibrary.Arduino.Commands.clearEmergencys)
             ' The reset goes out before any U command, so it does not clear the actions added
             ' below. Moving it after them would clear them.
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Text_local)
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Text_local)
 
 
             ' Sent every time, whatever the check boxes say, and without the x1000 conversion used
             ' for the sensor periods.
             cmd_Text_local = ArduinoLibrary.Arduino.Command_ToString(
-                           ArduinoLibrary.Arduino.Commands.cmd_Set_CloseShutter_Automatically_ON_If_NoMoreConnectionWith_Dome_app,
+                           ArduinoLibrary.Arduino.Commands.setEmergencyShutterTimeout,
                            My.Settings.Def_Shutter_1_MaxOpeningTime)
-            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Text_local)
+            .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Text_local)
 
 
             '/////
@@ -191,7 +191,7 @@ Partial Public Class Config
                 ' stored values.
                 Pin_Type = 1
                 input_pin_type = "DIGITAL"
-                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.Pin7_d
+                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.Cloud
                 trigger_action_debounce_time = My.Settings.Def_CloseShutter_Automatically_Card_Cloud_Sensor_Period * 1000
                 trigger_action_threshold_low_or_high = My.Settings.Def_CloseShutter_Automatically_Card_Cloud_Sensor_CMax
                 ' trigger_action_departure is a String, so the 0 goes out as the text "0".
@@ -199,7 +199,7 @@ Partial Public Class Config
                 cmd_Text_local = ArduinoLibrary.Arduino.Command_ToString(cmd_Set_SafeMode_Action,
                                                                  input_pin_type, pin_input_digital, trigger_action_debounce_time,
                                                                  trigger_action_threshold_low_or_high, trigger_action_departure)
-                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Text_local)
+                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Text_local)
 
             End If
 
@@ -207,14 +207,14 @@ Partial Public Class Config
 
                 Pin_Type = 1
                 input_pin_type = "DIGITAL"
-                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.Pin6_d
+                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.Rain
                 trigger_action_debounce_time = My.Settings.Def_CloseShutter_Automatically_Card_Rain_Sensor_Period * 1000
                 trigger_action_threshold_low_or_high = My.Settings.Def_CloseShutter_Automatically_Card_Rain_Sensor_CMax
                 trigger_action_departure = 0 '(Rain, high = Closed = ON)
                 cmd_Text_local = ArduinoLibrary.Arduino.Command_ToString(cmd_Set_SafeMode_Action,
                                                                  input_pin_type, pin_input_digital, trigger_action_debounce_time,
                                                                  trigger_action_threshold_low_or_high, trigger_action_departure)
-                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Text_local)
+                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Text_local)
 
             End If
 
@@ -222,28 +222,28 @@ Partial Public Class Config
 
                 Pin_Type = 1
                 input_pin_type = "CLOUD"
-                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.Pin0_d
+                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.none
                 trigger_action_debounce_time = My.Settings.Def_CloseShutter_Automatically_Card_Cloudy_Sensor_Period * 1000
                 trigger_action_threshold_low_or_high = My.Settings.Def_CloseShutter_Automatically_Card_Cloudy_Sensor_CMax
                 trigger_action_departure = 0 '(Too much cloud, high = Closed = ON)
                 cmd_Text_local = ArduinoLibrary.Arduino.Command_ToString(cmd_Set_SafeMode_Action,
                                                                  input_pin_type, pin_input_digital, trigger_action_debounce_time,
                                                                  trigger_action_threshold_low_or_high, trigger_action_departure)
-                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Text_local)
+                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Text_local)
 
             End If
 
             If Def_CloseShutter_Automatically_Card_NoPower_Sensor_Enable.Checked Then
                 Pin_Type = 1
                 input_pin_type = "DIGITAL"
-                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.Pin1_d
+                pin_input_digital = ArduinoLibrary.Arduino.pins_Input_Digital.Detect230
                 trigger_action_debounce_time = My.Settings.Def_CloseShutter_Automatically_Card_NoPower_Sensor_Period * 1000
                 trigger_action_threshold_low_or_high = My.Settings.Def_CloseShutter_Automatically_Card_NoPower_Sensor_CMax
                 trigger_action_departure = 0 '(No Power at The Home Site  = high = OFF)
                 cmd_Text_local = ArduinoLibrary.Arduino.Command_ToString(cmd_Set_SafeMode_Action,
                                                                  input_pin_type, pin_input_digital, trigger_action_debounce_time,
                                                                  trigger_action_threshold_low_or_high, trigger_action_departure)
-                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Text_local)
+                .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Text_local)
 
             End If
 
@@ -251,7 +251,7 @@ Partial Public Class Config
 
                 Pin_Type = 1
                 input_pin_type = "ANALOG"
-                pin_input_analog = ArduinoLibrary.Arduino.pins_Input_Analog.Pin1_a
+                pin_input_analog = ArduinoLibrary.Arduino.pins_Input_Analog.inpA_Voltage_0_64
                 trigger_action_debounce_time = My.Settings.Def_CloseShutter_Automatically_Low_Battery_Treshold_Period * 1000
                 trigger_action_threshold_low_or_high = My.Settings.Def_CloseShutter_Automatically_Low_Battery_Treshold_CMax
                 Dim conv_factor As Double = 237.7952756 '=255/1.072 ; max out of the 10 bit analog input (Arduino Board) / max input voltage ; (Vcc-Chassis = 12V-2V-2V)*18K/(82K+18K) = 1,072 Volts
@@ -266,7 +266,7 @@ Partial Public Class Config
                                                                      input_pin_type, pin_input_analog, trigger_action_debounce_time,
                                                                      trigger_action_threshold_low_or_high, trigger_action_departure)
 
-                    .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.board1, cmd_Text_local)
+                    .execute(.arduinodevice, ArduinoLibrary.Arduino.Boards.master, cmd_Text_local)
 
                 End If
 

@@ -349,7 +349,7 @@ Partial Module Dome_TopLevel_Command
 
         ScriptName = ScriptName & "_" & Pre_Post_Selector
         Dim dummy As Boolean
-        dummy = ExecuteScript_PreSet(ScriptName)
+        ExecuteScript_PreSet(ScriptName)
 
 
     End Sub
@@ -387,7 +387,7 @@ Partial Module Dome_TopLevel_Command
         If card.Card_Was_Reseted = 1 Then
             DriverError.ErrorNum = 0
             card.Card_Was_Reseted = 0
-            log.AddToLog(Action_Command.Dome_Action_Immediate, DomeAzCounter, DriverError.ErrorNum & " Card was reseted")
+            log.AddToLog(Action_Command.Dome_Card_Was_Reseted, DomeAzCounter, DriverError.ErrorNum & " Card was reseted")
             ' The message appears unless the card reports the dome at home and DomeAzCounter is 0.
             If card.GetDomeAtHome = True And DomeAzCounter = 0 Then
             Else

@@ -152,14 +152,14 @@ Partial Module Dome_TopLevel_Command
             WeatherResp = m_Weather.GetWeatherCondition = Weather.TWeatherCondition.stGood
 
             Select Case card.arduino.DetectedBoardMode
-                Case Arduino.Boards.Clamshell_Shutter_1_and_2_in_same_board
-                    ' The single-board clamshell mode needs both master and slave links. And
+                Case Arduino.Boards.master
+                    ' The master (dome) mode needs both master and slave links. And
                     ' reads both statuses even if the first is not connected.
                     AscomResp = card.arduino.Status_Master.isConnected = CheckState.Checked And card.arduino.Status_Slave.isConnected = CheckState.Checked
 
-                Case Arduino.Boards.RollOff_Single_Board_V011
+                Case Arduino.Boards.slave
                     AscomResp = card.arduino.Status_Slave.isConnected = CheckState.Checked
-                Case Arduino.Boards.Pleides_With_PC
+                Case Arduino.Boards.clamshell
                     AscomResp = card.arduino.Status_Clamshell.isConnected = CheckState.Checked
                 ' A board mode not listed here is never reported as safe, however good the
                 ' weather is.
@@ -483,6 +483,15 @@ Partial Module Dome_TopLevel_Command
         Card_COMMAND_SYNC_ERROR = 111UI
         Card_On_StandBy = 112UI
         Dome_Rotate_Too_Slow = 1000UI
+        Dome_Motor_Rotation_Interrupted = 1001UI
+        Dome_Motor_Rotation_Interrupted_CW = 1002UI
+        Dome_Motor_Rotation_Interrupted_CCW = 1003UI
+        Dome_Motor_Rotation_Reactivation = 1004UI
+        Dome_Motor_Rotation_Reactivation_CW = 1005UI
+        Dome_Motor_Rotation_Reactivation_CCW = 1006UI
+        Rotation_Reactivation = 1007UI
+        Rotation_Reactivation_CW = 1008UI
+        Rotation_Reactivation_CCW = 1009UI
         Shutter_1_Not_Start = 1101UI
         Shutter_1_Open_To_Long = 1102UI
         Shutter_1_Close_To_Long = 1103UI
@@ -520,6 +529,7 @@ Partial Module Dome_TopLevel_Command
         Shutter_2_is_not_active = 5708UI
         Shutter_3_is_not_active = 5709UI
         Shutter_selector_index_too_big = 5710UI
+        Shutter_1_Open_Blocked_No_Dome_At_Home = 5711UI
         ''' <summary>
         ''' Range_* codes 1107–1109 fall between the Shutter_1 (1101–1103) and Shutter_2
         ''' (1110–1112) codes, so a numeric range test alone cannot tell these groups apart.

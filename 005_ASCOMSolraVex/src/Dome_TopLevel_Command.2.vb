@@ -9,7 +9,7 @@ Partial Module Dome_TopLevel_Command
 
     ' Command for Scope - Dome 
 
-    Private Sub BackGround_Ftp_ProgresChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs)
+    Private Sub BackGround_Ftp_ProgresChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles BackGround_Ftp.ProgressChanged
         If MiveViaMainForm Is Nothing Then Exit Sub
 
         MiveViaMainForm.S_Label_FTP_Status.Text = S_Label_FTP_Text

@@ -383,13 +383,13 @@ Partial Module Dome_TopLevel_Command
             Case Action_Command.Relay_Main_PWM1_Set
                 ' PWM1 uses 5 and PWM2 uses 6 on both boards. param1 is forwarded as text
                 ' without parsing or range checks.
-                card.Arduino_Command(CardIo.TBoardRole.Main, Arduino.Commands.Arduino_Spare_5, CStr(5), param1, "", "", "", "", "")
+                card.Arduino_Command(CardIo.TBoardRole.Main, Arduino.Commands.switchOnRelay, CStr(5), param1, "", "", "", "", "")
             Case Action_Command.Relay_Main_PWM2_Set
-                card.Arduino_Command(CardIo.TBoardRole.Main, Arduino.Commands.Arduino_Spare_5, CStr(6), param1, "", "", "", "", "")
+                card.Arduino_Command(CardIo.TBoardRole.Main, Arduino.Commands.switchOnRelay, CStr(6), param1, "", "", "", "", "")
             Case Action_Command.Relay_Shutter_PWM1_Set
-                card.Arduino_Command(CardIo.TBoardRole.Rotary, Arduino.Commands.Arduino_Spare_5, CStr(5), param1, "", "", "", "", "")
+                card.Arduino_Command(CardIo.TBoardRole.Rotary, Arduino.Commands.switchOnRelay, CStr(5), param1, "", "", "", "", "")
             Case Action_Command.Relay_Shutter_PWM2_Set
-                card.Arduino_Command(CardIo.TBoardRole.Rotary, Arduino.Commands.Arduino_Spare_5, CStr(6), param1, "", "", "", "", "")
+                card.Arduino_Command(CardIo.TBoardRole.Rotary, Arduino.Commands.switchOnRelay, CStr(6), param1, "", "", "", "", "")
 
             Case Else
                 _Top_DomeCommand_With_Parameters = "Unknown Command"

@@ -5,9 +5,9 @@ Partial Module Dome_TopLevel_Command
     Friend Sub CheckDome_Movments(ScriptName As String)
         '*** Check Shutters Motions
         Dim sw1, sw2, sw3 As Long
-        sw1 = card.get_Shutter_Counter(1)
-        sw2 = card.get_Shutter_Counter(2)
-        sw3 = card.get_Shutter_Counter(3)
+        sw1 = card.Shutter_Counter(1)
+        sw2 = card.Shutter_Counter(2)
+        sw3 = card.Shutter_Counter(3)
 
         ' While the shutters are opening, the session start is restamped on every pass, so it ends
         ' up holding the last opening moment.
@@ -22,13 +22,13 @@ Partial Module Dome_TopLevel_Command
 
         ' Any rotation interrupted or reactivation error drops the current action and clears the
         ' error, so it is handled only once.
-        If DriverError.ErrorNum = ErrorCodes.DomeMotorRotationInterrupted Or DriverError.ErrorNum = ErrorCodes.DomeMotorRotationInterruptedCW Or DriverError.ErrorNum = ErrorCodes.DomeMotorRotationInterruptedCCW Or DriverError.ErrorNum = ErrorCodes.DomeMotorRotationReactivation Or DriverError.ErrorNum = ErrorCodes.DomeMotorRotationReactivation_CW Or DriverError.ErrorNum = ErrorCodes.DomeMotorRotationReactivation_CCW Or DriverError.ErrorNum = ErrorCodes.RotationReactivation Or DriverError.ErrorNum = ErrorCodes.RotationReactivationCW Or DriverError.ErrorNum = ErrorCodes.RotationReactivationCCW Then
+        If DriverError.ErrorNum = st_Errors.Dome_Motor_Rotation_Interrupted Or DriverError.ErrorNum = st_Errors.Dome_Motor_Rotation_Interrupted_CW Or DriverError.ErrorNum = st_Errors.Dome_Motor_Rotation_Interrupted_CCW Or DriverError.ErrorNum = st_Errors.Dome_Motor_Rotation_Reactivation Or DriverError.ErrorNum = st_Errors.Dome_Motor_Rotation_Reactivation_CW Or DriverError.ErrorNum = st_Errors.Dome_Motor_Rotation_Reactivation_CCW Or DriverError.ErrorNum = st_Errors.Rotation_Reactivation Or DriverError.ErrorNum = st_Errors.Rotation_Reactivation_CW Or DriverError.ErrorNum = st_Errors.Rotation_Reactivation_CCW Then
             DomeAction = Action_Command.Dome_Do_Nothing
             DriverError.ErrorNum = 0
         End If
         ' This handles a stall flagged on a previous pass. The error is cleared so the stop is
         ' issued once.
-        If DriverError.ErrorNum = ErrorCodes.DomeRotateTooSlow Then
+        If DriverError.ErrorNum = st_Errors.Dome_Rotate_Too_Slow Then
             Ascom_Dome_Stop_Top(ScriptName)
             DriverError.ErrorNum = 0
         End If
@@ -39,8 +39,8 @@ Partial Module Dome_TopLevel_Command
             If card.DomeRotateCCW = CheckState.Checked Or card.DomeRotateCW = CheckState.Checked Then
                 Dim TempCounter As Long = DomeAzCounter
                 If Math.Abs(TempCounter - CounterMoveStart) < My.Settings.Def_RotateMinDelta Then
-                    DriverError.ErrorNum = ErrorCodes.DomeRotateTooSlow
-                    log.AddToLog(ErrorCodes.DomeMotorStalled, DomeAzCounter, DriverError.ErrorNum & " Dome Rotate To Slow")
+                    DriverError.ErrorNum = st_Errors.Dome_Rotate_Too_Slow
+                    log.AddToLog(Action_Command.Info_Dome_Rotate_To_Slow, DomeAzCounter, DriverError.ErrorNum & " Dome Rotate To Slow")
                 Else
                     ' The baseline only advances after enough movement. While stalled it stays
                     ' put, so each later window measures from the same point.
@@ -67,7 +67,7 @@ Partial Module Dome_TopLevel_Command
                 If m_Weather.GetWeatherCondition = Weather.TWeatherCondition.stBad Then
                     ' Bad weather raises an error unless the shutters are currently opening.
                     If GetAllShuttersStatus() <> CardIo.TShutterState.ShutterIsOpening Then
-                        DriverError.ErrorNum = ErrorCodes.WeatherStateBad
+                        DriverError.ErrorNum = st_Errors.Shutters_Close_On_Bad_Weather
                     End If
                 End If
             End If
@@ -78,8 +78,8 @@ Partial Module Dome_TopLevel_Command
             If DateTime.Now.Subtract(Timer_Shutter_Link).TotalSeconds > My.Settings.Def_Shutter_Link_Minimal_Value_Card_Restart_In_Seconds Then
                 Timer_Shutter_Link = Now
                 If th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Link_Value) < My.Settings.Def_Shutter_Link_Minimal_Value Then
-                    log.AddToLog(ErrorCodes.CardMainPowerSupplyError, DomeAzCounter, "Card Cold Restart")
-                    DriverError.ErrorNum = ErrorCodes.CardColdRestart
+                    log.AddToLog(Action_Command.Dome_Card_Was_Reseted, DomeAzCounter, "Card Cold Restart")
+                    DriverError.ErrorNum = st_Errors.Card_Was_Reseted
                 End If
             End If
         End If
@@ -102,7 +102,7 @@ Partial Module Dome_TopLevel_Command
 
         CardErrorCode = 0
         '*** Get Card Commands ***
-        DomeRotateCounter = card.get_CardRotateCounter_Get(CardError.ErrorNum, direction)
+        DomeRotateCounter = card.CardRotateCounter_Get(CardError.ErrorNum, direction)
         DomeAzCounter = DomeRotateCounter
         DomeAz = Dome_TopLevel_Command.GetDomeAzPosition(DomeAzCounter)
         DomeAtPark = card.GetDomeAtpark()
@@ -384,8 +384,8 @@ Partial Module Dome_TopLevel_Command
         iType = My_CDbl(d, temp_DecimalSeparator, temp_GroupSeparator)
         ' A trailing sign makes the target relative to the card's current rotate counter, e.g.
         ' "200+" at counter 1000 gives 1200.
-        If StrSign = "+" Then iType = card.get_CardRotateCounter_Get(CardError.ErrorNum, Direction) + My_CDbl(d.Substring(0, d.Length - 1), temp_DecimalSeparator, temp_GroupSeparator)
-        If StrSign = "-" Then iType = card.get_CardRotateCounter_Get(CardError.ErrorNum, Direction) - My_CDbl(d.Substring(0, d.Length - 1), temp_DecimalSeparator, temp_GroupSeparator)
+        If StrSign = "+" Then iType = card.CardRotateCounter_Get(CardError.ErrorNum, Direction) + My_CDbl(d.Substring(0, d.Length - 1), temp_DecimalSeparator, temp_GroupSeparator)
+        If StrSign = "-" Then iType = card.CardRotateCounter_Get(CardError.ErrorNum, Direction) - My_CDbl(d.Substring(0, d.Length - 1), temp_DecimalSeparator, temp_GroupSeparator)
 
         DomeGoToAz_Encoder = iType
         ' The target is persisted before it is queued. From here on, DomeGoToAz holds an encoder

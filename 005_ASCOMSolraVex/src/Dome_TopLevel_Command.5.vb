@@ -223,7 +223,7 @@ Partial Module Dome_TopLevel_Command
         Mode = Action_Mode.Calibrate_Encoder
 
         Select Case card.CardType
-            Case Class_Card_Types.TCardTypes.Card_Dome_SD_and_HCP_Lib, Class_Card_Types.TCardTypes.Card_ARDUINO_DLL_Lib
+            Case Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13, Class_Card_Types.TCardTypes.MiveVia_Arduino_Clamshell_v10_f13, Class_Card_Types.TCardTypes.MiveVia_Arduino_RollOffRoof_v10_f13
                 card.FullSystemCal(ScriptName)
                 If My_Msg_Box("Do you want to save new DomeAz counter for 360 degree value: " & CStr(card.DomeAzCounterFor360), vbOKCancel, "") = vbOK Then
                     'Save New DomeAzCounterFor360
@@ -538,7 +538,7 @@ Partial Module Dome_TopLevel_Command
             End Try
 
             If CommandString <> "" Then
-                Dim objLS As Object = GetObject("", "ASCOM.MiveViaUSBDoMiveViaMainForm.DomeLS")
+                Dim objLS As Object = GetObject("", csDriverID)
                 objLS.CommandString(CommandString)
 
                 log.FreeLogAdd(App_Root_Directory & "/FtpCommands.txt", Now() & ";" & CommandString & vbNewLine)

@@ -504,7 +504,7 @@ Partial Module Dome_TopLevel_Command
                 Case Else
             End Select
             If (ParkTelescope = False) Then
-                DriverError.ErrorNum = st_Errors.Shutters_1_2_Telescope_is_Not_Parked
+                DriverError.ErrorNum = st_Errors.Shutters_Open_Close_Only_if_Telescope_AtPark_Card_Input
                 DomeAction = Action_Command.Dome_Do_Nothing
                 Mode = Action_Mode.Dome_Do_Nothing
                 Exit Sub
@@ -516,7 +516,7 @@ Partial Module Dome_TopLevel_Command
             ' A missing telescope object counts as not parked.
             If (Global_Telescope IsNot Nothing) Then TelescopeIsAtPark = (Global_Telescope.AtPark)
             If (TelescopeIsAtPark = False) Then
-                DriverError.ErrorNum = st_Errors.Shutters_1_2_Telescope_is_Not_Parked_ASCOM
+                DriverError.ErrorNum = st_Errors.Shutters_Open_Close_Only_if_Telescope_AtPark_ASCOM
                 DomeAction = Action_Command.Dome_Do_Nothing
                 Mode = Action_Mode.Dome_Do_Nothing
                 Exit Sub

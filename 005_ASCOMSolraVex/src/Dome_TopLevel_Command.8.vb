@@ -200,13 +200,13 @@ Public Sub myDomeShutter_GoTo_Angle_Top(ByVal Shutter_Selector As Byte, ByVal Go
 
     Select Case Shutter_Selector
         Case 1
-            log.AddToLog(LogMessages.Shutter1_GoToAlt, DomeAzCounter, "Shutter 1 GoTo Alt.: " & GoTo_ShutterAngle)
+            log.AddToLog(Action_Command.Shutter_1_GoToAlt, DomeAzCounter, "Shutter 1 GoTo Alt.: " & GoTo_ShutterAngle)
             DomeAction = Action_Command.Shutter_1_GoToAlt
         Case 2
-            log.AddToLog(LogMessages.Shutter2_GoToAlt, DomeAzCounter, "Shutter 2 GoTo Alt.: " & GoTo_ShutterAngle)
+            log.AddToLog(Action_Command.Shutter_2_GoToAlt, DomeAzCounter, "Shutter 2 GoTo Alt.: " & GoTo_ShutterAngle)
             DomeAction = Action_Command.Shutter_2_GoToAlt
         Case 3
-            log.AddToLog(LogMessages.Shutter3_GoToAlt, DomeAzCounter, "Shutter 3 GoTo Alt.: " & GoTo_ShutterAngle)
+            log.AddToLog(Action_Command.Shutter_3_GoToAlt, DomeAzCounter, "Shutter 3 GoTo Alt.: " & GoTo_ShutterAngle)
             DomeAction = Action_Command.Shutter_3_GoToAlt
     End Select
 
@@ -644,12 +644,12 @@ Public Sub ExecuteScript(ByVal ScriptName As String)
     myScript.ScriptLoad(ScriptName, myScript)
     If myScript(ScriptName) Then
 
-        log.AddToLog(LogMessages.ExecuteScript, DomeAzCounter, ScriptName & " - Start")
+        log.AddToLog(Action_Command.Execute_Script, DomeAzCounter, ScriptName & " - Start")
         DomeAction_List_Log_Add("Script Start: " & ScriptName, "", "")
         If MiveViaUSB_cardExists_Top(card) = False Then Exit Sub
 
         myScript.RunScript(myScript)
-        log.AddToLog(LogMessages.ExecuteScript, DomeAzCounter, ScriptName & " - End")
+        log.AddToLog(Action_Command.Execute_Script, DomeAzCounter, ScriptName & " - End")
 
         DomeAction_List_Log_Add("Script Finish: " & ScriptName, "", "")
 
@@ -687,7 +687,7 @@ Public Sub ExecuteBatch(ByVal Batch_File_Name As String, Optional ByVal param2 A
 
     Batch_File_Name = Get_Batch_FileName(Batch_File_Name)
 
-    log.AddToLog(LogMessages.ExecuteBATCH, DomeAzCounter, Batch_File_Name & " - Start")
+    log.AddToLog(Action_Command.Execute_Batch, DomeAzCounter, Batch_File_Name & " - Start")
 
     Dim myapp As Process = Nothing
     Dim myDirName As String
@@ -717,7 +717,7 @@ Public Sub ExecuteBatch(ByVal Batch_File_Name As String, Optional ByVal param2 A
         My_Message_Window("There is a problem with Bat file ! | " & Batch_File_Name & " |", CStr(2), "Script processor")
     End Try
 
-    log.AddToLog(LogMessages.ExecuteBATCH, DomeAzCounter, Batch_File_Name & " - End")
+    log.AddToLog(Action_Command.Execute_Batch, DomeAzCounter, Batch_File_Name & " - End")
 
 End Sub
 

@@ -193,15 +193,15 @@ Partial Module Dome_TopLevel_Command
         ' Indeterminate and is handled as a lost connection.
         local_is_connected = CheckState.Indeterminate
         Dim detected_board_mode As ArduinoLibrary.Arduino.Boards
-        detected_board_mode = ArduinoLibrary.Arduino.Boards.NONE
+        detected_board_mode = ArduinoLibrary.Arduino.Boards.unknown
 
         If Not (card Is Nothing) Then
             detected_board_mode = card.arduino.DetectedBoardMode
         End If
 
-        If detected_board_mode = ArduinoLibrary.Arduino.Boards.Dome_Master Then local_is_connected = card.arduino.Status_Master.isConnected
-        If detected_board_mode = ArduinoLibrary.Arduino.Boards.Dome_Slave Then local_is_connected = card.arduino.Status_Slave.isConnected
-        If detected_board_mode = ArduinoLibrary.Arduino.Boards.Clamshell_SingleBoard Then local_is_connected = card.arduino.Status_Clamshell.isConnected
+        If detected_board_mode = ArduinoLibrary.Arduino.Boards.master Then local_is_connected = card.arduino.Status_Master.isConnected
+        If detected_board_mode = ArduinoLibrary.Arduino.Boards.slave Then local_is_connected = card.arduino.Status_Slave.isConnected
+        If detected_board_mode = ArduinoLibrary.Arduino.Boards.clamshell Then local_is_connected = card.arduino.Status_Clamshell.isConnected
 
         ' Only the change into a lost state is logged here. The old value is updated first, so the
         ' state-change check below sees no difference and a loss produces one log line, not two.
@@ -537,9 +537,9 @@ Partial Module Dome_TopLevel_Command
 
         If (res > 0) Then
             If (My.Settings.Def_Arduino_Communication_Mode = "Ethernet") Then
-                card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Dome_Pulse_Duration_Get, 0, "", "", "", "", "", "")
+                card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getCalibratedRotation, 0, "", "", "", "", "", "")
             Else
-                card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Dome_Pulse_Duration_Get, 0, "", "", "", "", "", "")
+                card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getCalibratedRotation, 0, "", "", "", "", "", "")
             End If
             CardError.ErrorNum = 0
             DriverError.ErrorNum = 0

@@ -269,7 +269,7 @@ Public Class Class_DomeMapPoints
             Do While pertika_alt <= 85
                 CumulusAz = 360 * Rnd()
                 CumulusAlt = 90 * Rnd()
-                add(False, CumulusAz, CumulusAlt, CumulusAz, CumulusAlt, DomeMapPoint_Org.TPointStatus.Added)
+                add(False, CumulusAz, CumulusAlt, CumulusAz, CumulusAlt, DomeMapPoint_Org.TPointStatus.st_Genrated)
 
                 cnt += 1
                 pertika_alt = pertika_alt + 5
@@ -298,7 +298,7 @@ Public Class Class_DomeMapPoints
                 CumulusAz = pertika
                 CumulusAlt = pertika_alt
 
-                add(CumulusAz > 180, CumulusAz, CumulusAlt, CumulusAz, CumulusAlt, DomeMapPoint_Org.TPointStatus.Added)
+                add(CumulusAz > 180, CumulusAz, CumulusAlt, CumulusAz, CumulusAlt, DomeMapPoint_Org.TPointStatus.st_Genrated)
 
                 cnt += 1
             Next
@@ -346,7 +346,7 @@ Public Class Class_DomeMapPoints
                     ' Brings a negative dome azimuth into 0..360, e.g. -30 becomes 330.
                     If D_az < 0 Then D_az = 360 + D_az
 
-                    add(CumulusAz > 180, CumulusAz, CumulusAlt, D_az, CumulusAlt, DomeMapPoint_Org.TPointStatus.Calculated)
+                    add(CumulusAz > 180, CumulusAz, CumulusAlt, D_az, CumulusAlt, DomeMapPoint_Org.TPointStatus.st_StandardProcMaping)
 
                     cnt += 1
 
@@ -376,9 +376,9 @@ Public Class Class_DomeMapPoints
         D_az = result.D_az
 
         'vykreslit trojuholnik
-        T1 = DomeMapPointsDLL.T1
-        T2 = DomeMapPointsDLL.T2
-        T3 = DomeMapPointsDLL.T3
+        T1 = DomeMapPointsDLL.get_T1()
+        T2 = DomeMapPointsDLL.get_T2()
+        T3 = DomeMapPointsDLL.get_T3()
         Return result
 
 ' On any error D_az is set to -1 as the failure signal. D_Alt and the returned point are not set

@@ -49,7 +49,7 @@ Public Class Driver_Register
         DirPath = My.Computer.FileSystem.GetParentPath(My.Settings.Def_Script_Directory)
         ' Fall back to the default file's own directory, then to a fixed folder, when the setting
         ' has no parent path.
-        If DirPath = "" Then DirPath = My.Computer.FileSystem.GetParentPath(myDome.def_RegFileName)
+        If DirPath = "" Then DirPath = My.Computer.FileSystem.GetParentPath(Dome_TopLevel_Command.def_RegFileName)
         If DirPath = "" Then DirPath = "c:\mivevia"
 
         If Not My.Computer.FileSystem.DirectoryExists(DirPath) Then
@@ -58,7 +58,7 @@ Public Class Driver_Register
 
         ' Only the directory varies; the file name always comes from def_RegFileName. For example,
         ' a Def_Script_Directory of "c:\a\scripts" gives "c:\a\" plus that name.
-        regFileName = DirPath & "\" & My.Computer.FileSystem.GetName(myDome.def_RegFileName)
+        regFileName = DirPath & "\" & My.Computer.FileSystem.GetName(Dome_TopLevel_Command.def_RegFileName)
 
         Return regFileName
     End Function

@@ -17,7 +17,7 @@ Imports ASCOM.OpenWeatherMap
 ''' <summary>
 ''' Card driver for the MiveVia Arduino clamshell board. Commands go through Arduino_Command.
 ''' Input, output and button states are cached in arrays that a background worker refreshes from the
-''' board's STATUS reply. Most getters read those caches rather than the board.
+''' board's getStatus reply. Most getters read those caches rather than the board.
 ''' </summary>
 Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     '-----------------------------------------------------------------------------------------------------
@@ -181,9 +181,9 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
                     Dim timeDiff2 As Long
                     timeDiff2 = DateDiff(DateInterval.Second, last_Get_Status_Time, Now)
 
-                    ' In MASTER_THERMOMETER_CALLBACK mode, status is read on every pass. Otherwise
+                    ' In ClamshellSimulator mode, status is read on every pass. Otherwise
                     ' it is read at most once per elapsed second.
-                    If timeDiff2 >= 1 Or Communication_Mode_Get(My.Settings.Def_Arduino_Communication_Mode) = ArduinoLibrary.ArduinoDevice.Communication_Mode_Enum.MASTER_THERMOMETER_CALLBACK Then
+                    If timeDiff2 >= 1 Or Communication_Mode_Get(My.Settings.Def_Arduino_Communication_Mode) = ArduinoLibrary.ArduinoDevice.Communication_Mode_Enum.ClamshellSimulator Then
                         last_Get_Status_Time = Now
                         ' dome driver has a part that query main bored
                         ' here we update the p[ointer to status structure
@@ -277,7 +277,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
         End If
 
-        ' ErrorNum at this point comes from the last command, normally the VERSION_CHECK in
+        ' ErrorNum at this point comes from the last command, normally the getFirmwareVersion in
         ' Arduino_Set_Card_Parameters.
         If CardError.ErrorNum = 0 Then
             CardCounts = 1
@@ -340,7 +340,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
     ''' <summary>
     ''' Fills the device record from settings, registers it, points the library logs at the driver's
-    ''' log files, and connects. A VERSION_CHECK then acts as the real presence test.
+    ''' log files, and connects. A getFirmwareVersion then acts as the real presence test.
     ''' </summary>
     Private Sub Arduino_Set_Card_Parameters()
 
@@ -367,7 +367,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         ' here I test card versions
         Dim txt As String = ""
 
-        txt = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.VERSION_CHECK)
+        txt = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getFirmwareVersion)
         If CardError.ErrorNum <> 0 Then
             CardCounts = 0
         End If
@@ -375,7 +375,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
     End Sub
     ''' <summary>
-    ''' Maps a relay role to a pin name for SET_PIN and CLEAR_PIN. Main and slave roles use the same
+    ''' Maps a relay role to a pin name for switchOnRelay and switchOffRelay. Main and slave roles use the same
     ''' pin names; the board argument of the command chooses which board acts. Roles not listed
     ''' return 254.
     ''' </summary>
@@ -384,51 +384,51 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         Select Case role
 
             Case CardIo.TOutRole.RotateCW
-                Return ArduinoLibrary.Arduino.Pins.pin_side_cw_close
+                Return CType(1, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.RotateCCW
-                Return ArduinoLibrary.Arduino.Pins.pin_side_ccw_open
+                Return CType(2, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.TelescopeOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_telescope_light
+                Return CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.CCDOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_ccd_fan
+                Return CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Power_Reset_Main
-                Return ArduinoLibrary.Arduino.Pins.pin_side_power_reset
+                Return CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Main_InBox
-                Return ArduinoLibrary.Arduino.Pins.pin_side_inbox
+                Return CType(3, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Main_Motor
-                Return ArduinoLibrary.Arduino.Pins.pin_side_motor
+                Return CType(4, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_1_Main
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_1
+                Return CType(5, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_2_Main
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_2
+                Return CType(6, ArduinoLibrary.Arduino.Pins)
 
             Case CardIo.TOutRole.Shutter_1_Close
-                Return ArduinoLibrary.Arduino.Pins.pin_side_shuutter_1_close
+                Return CType(2, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_1_Open
-                Return ArduinoLibrary.Arduino.Pins.pin_side_shutter_1_open
+                Return CType(1, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_1_Selector
-                Return ArduinoLibrary.Arduino.Pins.pin_side_shutter_selector_1
+                Return CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_2_Selector
-                Return ArduinoLibrary.Arduino.Pins.pin_side_shutter_selector_2
+                Return CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_3_Selector
-                Return ArduinoLibrary.Arduino.Pins.pin_side_shutter_selector_3
+                Return CType(9, ArduinoLibrary.Arduino.Pins)
 
 
                 'slave board
             Case CardIo.TOutRole.LightOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_telescope_light
+                Return CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.FanOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_ccd_fan
+                Return CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Power_Reset_Shutter
-                Return ArduinoLibrary.Arduino.Pins.pin_side_power_reset
+                Return CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Shutter_InBox
-                Return ArduinoLibrary.Arduino.Pins.pin_side_inbox
+                Return CType(3, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Shutter_Motor
-                Return ArduinoLibrary.Arduino.Pins.pin_side_motor
+                Return CType(4, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_1_Slave
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_1
+                Return CType(5, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_2_Slave
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_2
+                Return CType(6, ArduinoLibrary.Arduino.Pins)
 
             Case Else
                 Return 254
@@ -477,8 +477,8 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         new_command = ArduinoLibrary.Arduino.Command_ToString(command, param1, param2, param3, param4, param5, param6, param7)
 
 
-        ' CUSTOM_COMMAND sends param1 exactly as given and ignores the formatted text.
-        If command = ArduinoLibrary.Arduino.Commands.CUSTOM_COMMAND Then
+        ' _none sends param1 exactly as given and ignores the formatted text.
+        If command = ArduinoLibrary.Arduino.Commands._none Then
             new_command = param1
         End If
 
@@ -496,7 +496,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
             ' A library-level failure is logged with the sent command, and the raw reply is handed
             ' back.
-            If arduino.last_command_Error_Status <> ArduinoLibrary.Arduino.command_error_status.NO_ERROR Then
+            If arduino.last_command_Error_Status <> ArduinoLibrary.Arduino.command_error_status.no_Error Then
                 'parsing error
                 'there should be no error
                 CardError.ErrorNum = 7000
@@ -572,7 +572,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     End Property
 
     ''' <summary>
-    ''' Requests STATUS from the main board. The library parses it into Status_Master, Status_Slave
+    ''' Requests getStatus from the main board. The library parses it into Status_Master, Status_Slave
     ''' and Status_Complex, and this routine copies those values into the caches and fields. The raw
     ''' reply is kept in CardState.
     ''' </summary>
@@ -594,11 +594,11 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
         'BUSSY
         'busy|busy|busy|busy|busy|
-        status_str = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STATUS)
+        status_str = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getStatus)
 
         CardState = status_str
 
-        Dim a = ArduinoLibrary.Helper.CheckStatusFormat(ArduinoLibrary.Arduino.Boards.Main, status_str)
+        Dim a = ArduinoLibrary.Helper.CheckStatusFormat(ArduinoLibrary.Arduino.Boards.master, status_str)
 
 
         Card_Rotary_Connected = arduino.Status_Complex.IS_SLAVE_ONLINE = CheckState.Checked
@@ -613,7 +613,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
         If Card_Main_Connected = True Then
 
-            If arduino.last_command_Error_Status = ArduinoLibrary.Arduino.command_error_status.NO_ERROR Then
+            If arduino.last_command_Error_Status = ArduinoLibrary.Arduino.command_error_status.no_Error Then
 
                 Status_Main = arduino.Status_Master
                 Status_Complex = arduino.Status_Complex
@@ -666,10 +666,10 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             End If
         End If
 
-        ' On a library error for the STATUS command, every slave cache keeps its previous value.
+        ' On a library error for the getStatus command, every slave cache keeps its previous value.
         If Card_Rotary_Connected = True Then
 
-            If arduino.last_command_Error_Status = ArduinoLibrary.Arduino.command_error_status.NO_ERROR Then
+            If arduino.last_command_Error_Status = ArduinoLibrary.Arduino.command_error_status.no_Error Then
 
                 Status_Slave = arduino.Status_Slave
                 Status_Complex = arduino.Status_Complex
@@ -761,7 +761,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         Set(value As Byte)
             Dim resset_him As Integer = 0
             If 0 <> value Then resset_him = 1
-            Dim a = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.RESET_READ_POW_UP_STATUS, resset_him)
+            Dim a = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.setFresh, resset_him)
 
         End Set
     End Property
@@ -902,11 +902,11 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     ''' </summary>
     Public Sub FindHome()
 
-        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.BUTTON_FIND_HOME_POSITION)
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.findHome)
     End Sub
     ''' <summary>
     ''' Checked only when the CCW relay is on and the CW relay is off. The setter starts an
-    ''' open-ended CCW rotation on Checked and sends STOP_DOME on Unchecked. STOP_DOME has no
+    ''' open-ended CCW rotation on Checked and sends stopDome on Unchecked. stopDome has no
     ''' direction, so it stops any rotation. Indeterminate sends nothing.
     ''' </summary>
     Public Property DomeRotateCCW As CheckState
@@ -919,8 +919,8 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             Return result
         End Get
         Set(ByVal value As CheckState)
-            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.DOME_CW_CCW, "CCW")
-            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_DOME)
+            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CCW")
+            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopDome)
         End Set
     End Property
     Public Property DomeRotateCW As CheckState
@@ -933,8 +933,8 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             Return result
         End Get
         Set(ByVal value As CheckState)
-            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.DOME_CW_CCW, "CW")
-            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_DOME)
+            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CW")
+            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopDome)
 
         End Set
     End Property
@@ -974,10 +974,10 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         Select Case direction
 
             Case CardIo.TDomeState.DomeRotateCW  ' start to go CW
-                Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.DOME_CW_CCW, "CW", DeltaAzCounter)
+                Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CW", DeltaAzCounter)
 
             Case CardIo.TDomeState.DomeRotateCCW  ' start to go CCW
-                Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.DOME_CW_CCW, "CCW", DeltaAzCounter)
+                Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CCW", DeltaAzCounter)
 
             Case Else
                 Exit Sub
@@ -1520,13 +1520,13 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
                     ' Every shutter command goes to the main board, with the shutter number as a
                     ' parameter. MaxOpeningTime is multiplied by 1000 before sending; for example,
                     ' a setting of 60 is sent as 60000.
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.SHUTTER_OPEN_CLOSE, "OPEN", 1,
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveClamshell, "OPEN", 1,
                                 My.Settings.Def_Shutter_1_MaxOpeningTime * 1000, My.Settings.Def_Shutter_1_SensorDelay)
                 Case 2
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.SHUTTER_OPEN_CLOSE, "OPEN", 2,
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveClamshell, "OPEN", 2,
                                 My.Settings.Def_Shutter_2_MaxOpeningTime * 1000, My.Settings.Def_Shutter_2_SensorDelay)
                 Case 3
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.SHUTTER_OPEN_CLOSE, "OPEN", 3,
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveClamshell, "OPEN", 3,
                                 My.Settings.Def_Shutter_3_MaxOpeningTime * 1000, My.Settings.Def_Shutter_3_SensorDelay)
             End Select
         End If
@@ -1534,13 +1534,13 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         If value = CheckState.Unchecked Then
             Select Case Shutter_Selector
                 Case 1
-                    ' STOP_SHUTTER carries no shutter number, so all three selectors send the same
+                    ' stopClamshell carries no shutter number, so all three selectors send the same
                     ' command.
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_SHUTTER)
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopClamshell)
                 Case 2
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_SHUTTER)
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopClamshell)
                 Case 3
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_SHUTTER)
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopClamshell)
             End Select
         End If
 
@@ -1637,13 +1637,13 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             Select Case Shutter_Selector
                 Case 1
                     ' Closing sends the same MaxOpeningTime value, times 1000, as opening does.
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.SHUTTER_OPEN_CLOSE, "CLOSE", 1,
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveClamshell, "CLOSE", 1,
                                 My.Settings.Def_Shutter_1_MaxOpeningTime * 1000, My.Settings.Def_Shutter_1_SensorDelay)
                 Case 2
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.SHUTTER_OPEN_CLOSE, "CLOSE", 2,
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveClamshell, "CLOSE", 2,
                                 My.Settings.Def_Shutter_2_MaxOpeningTime * 1000, My.Settings.Def_Shutter_2_SensorDelay)
                 Case 3
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.SHUTTER_OPEN_CLOSE, "CLOSE", 3,
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveClamshell, "CLOSE", 3,
                                 My.Settings.Def_Shutter_3_MaxOpeningTime * 1000, My.Settings.Def_Shutter_3_SensorDelay)
             End Select
         End If
@@ -1651,11 +1651,11 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         If value = CheckState.Unchecked Then
             Select Case Shutter_Selector
                 Case 1
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_SHUTTER)
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopClamshell)
                 Case 2
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_SHUTTER)
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopClamshell)
                 Case 3
-                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_SHUTTER)
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopClamshell)
             End Select
         End If
 
@@ -1674,7 +1674,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     End Property
 
     ''' <summary>
-    ''' Checked means the relay that selects this shutter is off. The setter sends STOP_SHUTTER for
+    ''' Checked means the relay that selects this shutter is off. The setter sends stopClamshell for
     ''' any value and any selector.
     ''' </summary>
     Public Property Shutter_Stop(Shutter_Selector As Byte) As CheckState
@@ -1703,7 +1703,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             Return result
         End Get
         Set(value As CheckState)
-            Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.STOP_SHUTTER)
+            Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopClamshell)
         End Set
     End Property
 
@@ -1845,14 +1845,14 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     Private Sub CardSetDigitalChannel(Board As CardIO.TBoardRole, relay As CardIo.TOutRole)
 
         If Card_Rotary_Connected = False And Board = CardIO.TBoardRole.Rotary Then Exit Sub
-        Arduino_Command(Board, ArduinoLibrary.Arduino.Commands.SET_PIN, CStr(OutRole_To_local_Out_Card_Pin(relay)))
+        Arduino_Command(Board, ArduinoLibrary.Arduino.Commands.switchOnRelay, CStr(OutRole_To_local_Out_Card_Pin(relay)))
 
     End Sub
 
     Private Sub CardClearDigitalChannel(Board As CardIO.TBoardRole, relay As CardIo.TOutRole)
 
         If Card_Rotary_Connected = False And Board = CardIO.TBoardRole.Rotary Then Exit Sub
-        Arduino_Command(Board, ArduinoLibrary.Arduino.Commands.CLEAR_PIN, CStr(OutRole_To_local_Out_Card_Pin(relay)))
+        Arduino_Command(Board, ArduinoLibrary.Arduino.Commands.switchOffRelay, CStr(OutRole_To_local_Out_Card_Pin(relay)))
 
     End Sub
     ''' <summary>
@@ -1883,13 +1883,13 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             '.-----../  Firmware_Version /..----------------|
             '''----------------------------------------------'
             Dim a As String = "0.0"
-            a = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.VERSION_CHECK).ToUpper
+            a = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             Dim b = a.IndexOf("ERROR")
             If b >= 0 Then
                 Return 0
             End If
 
-            Dim c = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.VERSION_CHECK).ToUpper
+            Dim c = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             a = a.Replace(c & " | " & c & "|OK|", "")
             a = a.Replace(vbCrLf, "")
 
@@ -1904,7 +1904,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             '.-----../  Firmware_Version /..----------------|
             '''----------------------------------------------'
             Dim a As String = "0.0"
-            a = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.VERSION_CHECK).ToUpper
+            a = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             Dim b = a.IndexOf("ERROR")
             If b >= 0 Then
                 ' ErrorNum is cleared on a failed query, so a missing version does not leave a
@@ -1913,7 +1913,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
                 Return 0
             End If
 
-            Dim c = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.VERSION_CHECK).ToUpper
+            Dim c = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             a = a.Replace(c & " | " & c & "|OK|", "")
             a = a.Replace(vbCrLf, "")
 
@@ -1973,7 +1973,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     ''' </summary>
     Public Sub CardRotateCounter_Reset()
         m_encoder_1_Dome_value = m_counter_base
-        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.SET_ENCODER_COUNT, CStr(m_encoder_1_Dome_value))
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.setEncoderA, CStr(m_encoder_1_Dome_value))
     End Sub
 
 
@@ -2218,7 +2218,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
         ' The 6 s pause comes before Wait_For_Dome_Stop. A learned count that is zero, negative or
         ' unparsable keeps the previous counts per turn.
-        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.DOME_LEARN_TO_ROTATE)
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.calibrate)
 
         Pause_Soft(6000)
 
@@ -2226,7 +2226,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
         Dim calibrated As Double
 
-        calibrated = My_CDbl(Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.LEARNED_COUNT), "TempDecimal", "TempGroup")
+        calibrated = My_CDbl(Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getCalibratedRotation), "TempDecimal", "TempGroup")
 
         If calibrated > 0 Then
             ' CUInt rounds to the nearest whole number; for example, 12345.6 becomes 12346.
@@ -2245,8 +2245,8 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     Sub Thermostats_Disable_All()
         ' The card's thermostats are cleared first. The local entries are then marked as not
         ' hardware-controlled to match.
-        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.TEMPERATURE_CONTROL_CLEAR_ALL)
-        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.TEMPERATURE_CONTROL_DEACTIVATE_ALL)
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.clearThermostats)
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.clearRelayInputSwitches)
         For Each item In th.thermometers
             With item
 
@@ -2294,9 +2294,9 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
             Case SolraVex.Class_Thermometers.Thermostate_Mode.Heater, SolraVex.Class_Thermometers.Thermostate_Mode.Cooler, SolraVex.Class_Thermometers.Thermostate_Mode.DevControl
 
                 If CompareThermometer_id = Thermometer_Id.none Then
-                    Arduino_Command(board, ArduinoLibrary.Arduino.Commands.TEMPERATURE_CONTROL_SET_THERMOSTAT, CStr(pin_thermometer), CStr(enabled), mode_txt, temp_temp_txt, temp_Histeresis_txt, CStr(pin1))
+                    Arduino_Command(board, ArduinoLibrary.Arduino.Commands.setThermostat, CStr(pin_thermometer), CStr(enabled), mode_txt, temp_temp_txt, temp_Histeresis_txt, CStr(pin1))
                 Else
-                    Arduino_Command(board, ArduinoLibrary.Arduino.Commands.TEMPERATURE_CONTROL_SET_THERMOSTAT, CStr(pin_thermometer), CStr(enabled), mode_txt, temp_temp_txt, temp_Histeresis_txt, CStr(pin1), CStr(comparer_thermometer))
+                    Arduino_Command(board, ArduinoLibrary.Arduino.Commands.setThermostat, CStr(pin_thermometer), CStr(enabled), mode_txt, temp_temp_txt, temp_Histeresis_txt, CStr(pin1), CStr(comparer_thermometer))
                 End If
 
             Case SolraVex.Class_Thermometers.Thermostate_Mode.DigitalInput
@@ -2306,7 +2306,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
                 ' When disabled, the input pin is sent as 0, the enum's default value.
                 If enabled = False Then digital_input_thermometer = Nothing
 
-                Arduino_Command(board, ArduinoLibrary.Arduino.Commands.TEMPERATURE_CONTROL_SET_DIGITAL_BUTTON, True, CStr(pin1), CStr(digital_input_thermometer), True)
+                Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchRelayWithInput, True, CStr(pin1), CStr(digital_input_thermometer), True)
 
         End Select
 
@@ -2325,45 +2325,45 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         Select Case role
 
             Case CardIo.TOutRole.RotateCW
-                Return ArduinoLibrary.Arduino.Pins.pin_side_ccw_open
+                Return CType(2, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.RotateCCW
-                Return ArduinoLibrary.Arduino.Pins.pin_side_cw_close
+                Return CType(1, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.TelescopeOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_telescope_light
+                Return CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.CCDOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_ccd_fan
+                Return CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Power_Reset_Main
-                Return ArduinoLibrary.Arduino.Pins.pin_side_power_reset
+                Return CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Main_InBox
-                Return ArduinoLibrary.Arduino.Pins.pin_side_inbox
+                Return CType(3, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Main_Motor
-                Return ArduinoLibrary.Arduino.Pins.pin_side_motor
+                Return CType(4, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_1_Main
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_1
+                Return CType(5, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_2_Main
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_2
+                Return CType(6, ArduinoLibrary.Arduino.Pins)
 
 
             Case CardIo.TOutRole.Shutter_1_Open
-                Return ArduinoLibrary.Arduino.Pins.pin_side_shuutter_1_close
+                Return CType(2, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_1_Close
-                Return ArduinoLibrary.Arduino.Pins.pin_side_shutter_1_open
+                Return CType(1, ArduinoLibrary.Arduino.Pins)
 
 
             Case CardIo.TOutRole.FanOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_ccd_fan
+                Return CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.LightOnOff
-                Return ArduinoLibrary.Arduino.Pins.pin_side_telescope_light
+                Return CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Power_Reset_Shutter
-                Return ArduinoLibrary.Arduino.Pins.pin_side_power_reset
+                Return CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Shutter_InBox
-                Return ArduinoLibrary.Arduino.Pins.pin_side_inbox
+                Return CType(3, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Shutter_Motor
-                Return ArduinoLibrary.Arduino.Pins.pin_side_motor
+                Return CType(4, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_1_Slave
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_1
+                Return CType(5, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_2_Slave
-                Return ArduinoLibrary.Arduino.Pins.pin_side_pwm_2
+                Return CType(6, ArduinoLibrary.Arduino.Pins)
 
             Case Else
 
@@ -2386,22 +2386,22 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
                 Select Case role
 
                     Case CardIo.TInpRole.Dome_Ls_Close
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_close_sensor
+                        Return CType(5, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_LS_Open
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_open_sensor
+                        Return CType(4, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_Encoder_Sensor
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_encoder_sensor
+                        Return CType(2, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_Rain
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_rain
+                        Return CType(6, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_Cloud
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_cloud
+                        Return CType(7, ArduinoLibrary.Arduino.Pins)
 
                     Case CardIo.TInpRole.Dome_Telescope_AtHome
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_telescope_athome
+                        Return CType(8, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_At_Home
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_home
+                        Return CType(3, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_230V_Detect
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                        Return CType(1, ArduinoLibrary.Arduino.Pins)
 
                     Case Else
                         'return nothing
@@ -2413,22 +2413,22 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
                 Select Case role
 
                     Case CardIo.TInpRole.Shutter_1_Close
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_close_sensor
+                        Return CType(5, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_1_Open
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_open_sensor
+                        Return CType(4, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_Encoder_Sensor
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_encoder_sensor
+                        Return CType(2, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_Rain
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_rain
+                        Return CType(6, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_Cloud
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_cloud
+                        Return CType(7, ArduinoLibrary.Arduino.Pins)
 
                     Case CardIo.TInpRole.Shutter_Telescope_AtHome
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_telescope_athome
+                        Return CType(8, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_At_Home
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_home
+                        Return CType(3, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_230V_Detect
-                        Return ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                        Return CType(1, ArduinoLibrary.Arduino.Pins)
 
                     Case Else
                         'return nothing
@@ -2442,10 +2442,10 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
     ''' <summary>
     ''' The board argument is not consulted; main and shutter IDs map to the same pins. Several IDs
-    ''' share a pin, such as the 230V detector pin. Unlisted IDs return pin_side_null.
+    ''' share a pin, such as the 230V detector pin. Unlisted IDs return 0.
     ''' </summary>
     Private Function ThermometerRole_To_Local_Card_Pin(board As CardIo.TBoardRole, thermometer_id As Thermometer_Id) As ArduinoLibrary.Arduino.Pins
-        Dim result = ArduinoLibrary.Arduino.Pins.pin_side_null
+        Dim result = CType(0, ArduinoLibrary.Arduino.Pins)
         'BOARD Rotary / shutter
 
         Select Case thermometer_id
@@ -2453,92 +2453,92 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
                 ' And Main thermometers
 #Region "MAIN BOARD"
             Case Thermometer_Id.Main_Temperature_InBox_Heater
-                result = ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                result = CType(1, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Temperature_Motor_Heater
-                result = ArduinoLibrary.Arduino.Pins.pin_side_home
+                result = CType(3, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Temperature_Mirror_1
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pwm_1
+                result = CType(5, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Temperature_Mirror_2
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pwm_2
+                result = CType(6, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Temperature_Out
-                result = ArduinoLibrary.Arduino.Pins.pin_side_open_sensor
+                result = CType(4, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Main_Humidity_Sensor_Temperature
-                result = ArduinoLibrary.Arduino.Pins.pin_side_cloud
+                result = CType(7, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Preasure_Sensor_Temperature
-                result = ArduinoLibrary.Arduino.Pins.pin_side_encoder_sensor
+                result = CType(2, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Temperature_Pirometer_Ambient
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pirometer_ambient
+                result = CType(8, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Temperature_Pirometer_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pirometer_sensor
+                result = CType(9, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Main_Dome_At_Home_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_home
+                result = CType(3, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Scope_At_Home_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_telescope_athome
+                result = CType(8, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Dome_Encoder_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_encoder_sensor
+                result = CType(2, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_LS_Open
-                result = ArduinoLibrary.Arduino.Pins.pin_side_open_sensor
+                result = CType(4, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_LS_Close
-                result = ArduinoLibrary.Arduino.Pins.pin_side_close_sensor
+                result = CType(5, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Rain_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_rain
+                result = CType(6, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Main_Cloud_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_cloud
+                result = CType(7, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Cloudy_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                result = CType(1, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Main_Power_Failure_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                result = CType(1, ArduinoLibrary.Arduino.Pins)
 #End Region
 
                 ' Main and Shutter thermometers
 #Region "SLAVE BOARD"
             Case Thermometer_Id.Shutter_Temperature_InBox_Heater
-                result = ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                result = CType(1, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Shutter_Temperature_Motor_Heater
-                result = ArduinoLibrary.Arduino.Pins.pin_side_home
+                result = CType(3, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Shutter_Temperature_Mirror_1
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pwm_1
+                result = CType(5, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Temperature_Mirror_2
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pwm_2
+                result = CType(6, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Temperature_Out
-                result = ArduinoLibrary.Arduino.Pins.pin_side_open_sensor
+                result = CType(4, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Shutter_Humidity_Sensor_Temperature
-                result = ArduinoLibrary.Arduino.Pins.pin_side_cloud
+                result = CType(7, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Shutter_Preasure_Sensor_Temperature
-                result = ArduinoLibrary.Arduino.Pins.pin_side_encoder_sensor
+                result = CType(2, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Temperature_Pirometer_Ambient
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pirometer_ambient
+                result = CType(8, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Temperature_Pirometer_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_pirometer_sensor
+                result = CType(9, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Shutter_Dome_At_Home_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_home
+                result = CType(3, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Scope_At_Home_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_telescope_athome
+                result = CType(8, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Dome_Encoder_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_encoder_sensor
+                result = CType(2, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_LS_Open
-                result = ArduinoLibrary.Arduino.Pins.pin_side_open_sensor
+                result = CType(4, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_LS_Close
 
-                result = ArduinoLibrary.Arduino.Pins.pin_side_close_sensor
+                result = CType(5, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Rain_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_rain
+                result = CType(6, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Shutter_Cloud_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_cloud
+                result = CType(7, ArduinoLibrary.Arduino.Pins)
             Case Thermometer_Id.Shutter_Cloudy_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                result = CType(1, ArduinoLibrary.Arduino.Pins)
 
             Case Thermometer_Id.Shutter_Power_Failure_Sensor
-                result = ArduinoLibrary.Arduino.Pins.pin_side_230V_dectector
+                result = CType(1, ArduinoLibrary.Arduino.Pins)
 
 #End Region
 
@@ -2567,60 +2567,60 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         '=======================================================================
         If setMain = True Then
             '-----------------------------------------------------------------------
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Link_Value, m_shutter_link)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Link_Value) = m_shutter_link
 
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Dome_Encoder_Value, m_CardRotateCounter)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Dome_Azimuth_Value, DomeAz)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Dome_Encoder_Value) = m_CardRotateCounter
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Dome_Azimuth_Value) = DomeAz
 
 
             'internal voltage  when using 5V suply we measure power suply otherwice we measure vcc
 
             'INTERNAL SENSORS
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Internal_Voltage, Status_Main.Vcc)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Battery_Voltage, Status_Main.Voltage064V)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_InBox_Heater, Status_Main.Thermometer_PCB)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Motor_Heater, Status_Main.Thermometer_OneWire_1)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Out, Status_Main.Thermometer_OneWire_2)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_1, Status_Main.Thermometer_OneWire_3)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_2, Status_Main.Thermometer_OneWire_4)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Pirometer_Ambient, Status_Main.Pirometer_Ambient)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Pirometer_Sensor, Status_Main.Pirometer_Sensor)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Internal_Voltage) = Status_Main.Vcc
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Battery_Voltage) = Status_Main.Voltage064V
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_InBox_Heater) = Status_Main.Thermometer_PCB
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Motor_Heater) = Status_Main.Thermometer_OneWire_1
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Out) = Status_Main.Thermometer_OneWire_2
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_1) = Status_Main.Thermometer_OneWire_3
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_2) = Status_Main.Thermometer_OneWire_4
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Pirometer_Ambient) = Status_Main.Pirometer_Ambient
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Temperature_Pirometer_Sensor) = Status_Main.Pirometer_Sensor
 
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Program_Temperature_Pirometer_Cloud_Sensor, Pirometer_Temp_Correction(Status_Main.Pirometer_Sensor, Status_Main.Pirometer_Ambient, Status_Main.Thermometer_OneWire_2, Status_Main.Rain, Status_Main.PWM_1))
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Program_Temperature_Pirometer_Cloud_Sensor) = Pirometer_Temp_Correction(Status_Main.Pirometer_Sensor, Status_Main.Pirometer_Ambient, Status_Main.Thermometer_OneWire_2, Status_Main.Rain, Status_Main.PWM_1)
 
 
             'EXTERNAL SENSORS
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Humidity_Sensor_Temperature, Status_Main.Higrometer_Temperature)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Humidity_Sensor_Humidity, Status_Main.Higrometer_Humidity)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Program_DewPoint, m_Weather.Dew_Point(Status_Main.Higrometer_Temperature, Status_Main.Higrometer_Humidity))
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Preasure_Sensor_Temperature, Status_Main.Barometer_Temperature)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Preasure_Sensor_Preasure, Status_Main.Barometer_Pressure)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Pt100, Status_Main.T_PT100)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Humidity_Sensor_Temperature) = Status_Main.Higrometer_Temperature
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Humidity_Sensor_Humidity) = Status_Main.Higrometer_Humidity
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Program_DewPoint) = m_Weather.Dew_Point(Status_Main.Higrometer_Temperature, Status_Main.Higrometer_Humidity)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Preasure_Sensor_Temperature) = Status_Main.Barometer_Temperature
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Preasure_Sensor_Preasure) = Status_Main.Barometer_Pressure
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Pt100) = Status_Main.T_PT100
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Loop_Time, Status_Main.LoopTime)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Loop_Time) = Status_Main.LoopTime
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Cloud_Sensor, Status_Main.Cloud)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Rain_Sensor, Status_Main.Rain)
-
-
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Dome_At_Home_Sensor, Status_Main.DomeAtHome)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Dome_Encoder_Sensor, Status_Main.EncoderSensor)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Cloud_Sensor) = Status_Main.Cloud
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Rain_Sensor) = Status_Main.Rain
 
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Scope_At_Home_Sensor, Status_Main.TelescopeAtHome)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_LS_Open, Status_Main.LS_Open)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_LS_Close, Status_Main.LS_Close)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Power_Failure_Sensor, Status_Main.Detect230V)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Cloudy_Sensor, Status_Main.Cloudy)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Dome_At_Home_Sensor) = Status_Main.DomeAtHome
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Dome_Encoder_Sensor) = Status_Main.EncoderSensor
+
+
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Scope_At_Home_Sensor) = Status_Main.TelescopeAtHome
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_LS_Open) = Status_Main.LS_Open
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_LS_Close) = Status_Main.LS_Close
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Power_Failure_Sensor) = Status_Main.Detect230V
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Main_Cloudy_Sensor) = Status_Main.Cloudy
 
             'internal voltage  when using 5V suply we measure power suply otherwice we measure vcc
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Internal_Voltage, Status_Slave.Vcc)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Internal_Voltage) = Status_Slave.Vcc
 
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Battery_Voltage, Status_Slave.Voltage064V)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Battery_Voltage) = Status_Slave.Voltage064V
 
         End If
 
@@ -2629,57 +2629,57 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
 
         If setRotary = True Then
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Link_Value, m_shutter_link)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Link_Value) = m_shutter_link
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Internal_Voltage, Status_Slave.Vcc)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_InBox_Heater, Status_Slave.Thermometer_PCB)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Motor_Heater, Status_Slave.Thermometer_OneWire_1)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Out, Status_Slave.Thermometer_OneWire_2)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Mirror_1, Status_Slave.Thermometer_OneWire_3)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Mirror_2, Status_Slave.Thermometer_OneWire_4)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Preasure_Sensor_Temperature, Status_Slave.Barometer_Temperature)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Preasure_Sensor_Preasure, Status_Slave.Barometer_Pressure)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Pt100, Status_Slave.T_PT100)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Pirometer_Ambient, Status_Slave.Pirometer_Ambient)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Pirometer_Sensor, Status_Slave.Pirometer_Sensor)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Internal_Voltage) = Status_Slave.Vcc
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_InBox_Heater) = Status_Slave.Thermometer_PCB
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Motor_Heater) = Status_Slave.Thermometer_OneWire_1
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Out) = Status_Slave.Thermometer_OneWire_2
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Mirror_1) = Status_Slave.Thermometer_OneWire_3
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Mirror_2) = Status_Slave.Thermometer_OneWire_4
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Preasure_Sensor_Temperature) = Status_Slave.Barometer_Temperature
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Preasure_Sensor_Preasure) = Status_Slave.Barometer_Pressure
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Pt100) = Status_Slave.T_PT100
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Pirometer_Ambient) = Status_Slave.Pirometer_Ambient
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Temperature_Pirometer_Sensor) = Status_Slave.Pirometer_Sensor
 
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Program_Temperature_Pirometer_Cloud_Sensor, Pirometer_Temp_Correction(Status_Slave.Pirometer_Sensor, Status_Slave.Pirometer_Ambient, Status_Slave.Thermometer_OneWire_2, Status_Slave.Rain, Status_Slave.PWM_1))
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Program_Temperature_Pirometer_Cloud_Sensor) = Pirometer_Temp_Correction(Status_Slave.Pirometer_Sensor, Status_Slave.Pirometer_Ambient, Status_Slave.Thermometer_OneWire_2, Status_Slave.Rain, Status_Slave.PWM_1)
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Humidity_Sensor_Temperature, Status_Slave.Higrometer_Temperature)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Humidity_Sensor_Temperature) = Status_Slave.Higrometer_Temperature
             'get shutter humidity
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Humidity_Sensor_Humidity, Status_Slave.Higrometer_Humidity)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Program_DewPoint, m_Weather.Dew_Point(Status_Slave.Higrometer_Temperature, Status_Slave.Higrometer_Humidity))
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Loop_Time, Status_Slave.LoopTime)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Humidity_Sensor_Humidity) = Status_Slave.Higrometer_Humidity
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Program_DewPoint) = m_Weather.Dew_Point(Status_Slave.Higrometer_Temperature, Status_Slave.Higrometer_Humidity)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Loop_Time) = Status_Slave.LoopTime
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Cloud_Sensor, Status_Slave.Cloud)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Rain_Sensor, Status_Slave.Rain)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Dome_At_Home_Sensor, Status_Slave.DomeAtHome)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Dome_Encoder_Sensor, Status_Slave.EncoderSensor)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Cloud_Sensor) = Status_Slave.Cloud
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Rain_Sensor) = Status_Slave.Rain
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Dome_At_Home_Sensor) = Status_Slave.DomeAtHome
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Dome_Encoder_Sensor) = Status_Slave.EncoderSensor
 
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Scope_At_Home_Sensor, Status_Slave.TelescopeAtHome)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_LS_Open, Status_Slave.LS_Open)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_LS_Close, Status_Slave.LS_Close)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Power_Failure_Sensor, Status_Slave.Detect230V)
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Cloudy_Sensor, Status_Slave.Cloudy)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Scope_At_Home_Sensor) = Status_Slave.TelescopeAtHome
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_LS_Open) = Status_Slave.LS_Open
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_LS_Close) = Status_Slave.LS_Close
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Power_Failure_Sensor) = Status_Slave.Detect230V
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Cloudy_Sensor) = Status_Slave.Cloudy
             ' Reading Shutter_Counter here is what advances the timed shutter counts, once per
             ' poll.
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_1_Encoder, Shutter_Counter(1))
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_1_State, Shutter_State(1))
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_2_Encoder, Shutter_Counter(2))
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_2_State, Shutter_State(2))
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_3_Encoder, Shutter_Counter(3))
-            th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_3_State, Shutter_State(3))
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_1_Encoder) = Shutter_Counter(1)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_1_State) = Shutter_State(1)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_2_Encoder) = Shutter_Counter(2)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_2_State) = Shutter_State(2)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_3_Encoder) = Shutter_Counter(3)
+            th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_3_State) = Shutter_State(3)
         End If
 
         ' Each combined flag is true when either board reports Checked.
-        th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Cloud_Sensor_Main_Or_Slave, (Status_Main.Cloud = CheckState.Checked Or Status_Slave.Cloud = CheckState.Checked))
+        th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Cloud_Sensor_Main_Or_Slave) = (Status_Main.Cloud = CheckState.Checked Or Status_Slave.Cloud = CheckState.Checked)
 
-        th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Rain_Sensor_Main_Or_Slave, (Status_Main.Rain = CheckState.Checked Or Status_Slave.Rain = CheckState.Checked))
-        th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Cloudy_Sensor_Main_Or_Slave, (Status_Main.Cloudy = CheckState.Checked Or Status_Slave.Cloudy = CheckState.Checked))
+        th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Rain_Sensor_Main_Or_Slave) = (Status_Main.Rain = CheckState.Checked Or Status_Slave.Rain = CheckState.Checked)
+        th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Cloudy_Sensor_Main_Or_Slave) = (Status_Main.Cloudy = CheckState.Checked Or Status_Slave.Cloudy = CheckState.Checked)
         ' Power failure is read from the slave board only. Any reading other than Checked,
         ' including Indeterminate, counts as a failure.
-        th.set_Thermometer_Value(Class_Thermometers.Thermometer_Id.Power_Failure_Sensor_Main_Or_Slave, (Status_Slave.Detect230V <> CheckState.Checked))
+        th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Power_Failure_Sensor_Main_Or_Slave) = (Status_Slave.Detect230V <> CheckState.Checked)
 
     End Sub
 

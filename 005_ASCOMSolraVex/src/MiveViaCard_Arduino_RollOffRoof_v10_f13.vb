@@ -164,11 +164,11 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                 ' tries again on the next pass.
                 Try
                     ' DateDiff counts whole seconds, so the status is read at most about once
-                    ' per second. In the close-every-time communication mode it is read on
+                    ' per second. In the RollOffRoofSimulator communication mode it is read on
                     ' every pass instead. last_Get_Status_Time starts at construction time, so
                     ' the first read comes at least one second after the object is created.
                     Dim delta_seconds As Long = DateDiff(DateInterval.Second, last_Get_Status_Time, Now())
-                    If delta_seconds >= 1 Or Communication_Mode_Get(My.Settings.Def_Arduino_Communication_Mode) = ArduinoLibrary.ArduinoDevice.Communication_Mode_Enum.NET_Communication_Close_Every_Time Then
+                    If delta_seconds >= 1 Or Communication_Mode_Get(My.Settings.Def_Arduino_Communication_Mode) = ArduinoLibrary.ArduinoDevice.Communication_Mode_Enum.RollOffRoofSimulator Then
 
                         last_Get_Status_Time = Now
                         ' Inputs and outputs are read first because the DomeState passed on
@@ -274,7 +274,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
             If CardCounts = 0 Then Arduino_Set_Card_Parameters()
             ' ErrorNum here is whatever Arduino_Set_Card_Parameters left behind, so its
             ' version query decides whether the card is counted.
-            If ErrorNum = ErrNum_NoError Then CardCounts = 1
+            If ErrorNum = 0 Then CardCounts = 1
 
             If CardCounts = 1 Then
 
@@ -304,7 +304,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
         If CardCounts > 0 Then
 
-            If ErrorNum = ErrNum_NoError Then
+            If ErrorNum = 0 Then
                 DomeAzCounterFor360 = My.Settings.Def_DomeAzCounterFor360
             End If
 
@@ -356,11 +356,11 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         arduino.Connect(arduino.arduinodevice, CardError.ErrorNum)
         ' The error left by Connect is cleared here. Whether the card answers is decided by
         ' the version query below, which sets CardCounts to 0 on failure.
-        CardError.ErrorNum = NO_ERROR
+        CardError.ErrorNum = 0
 
         Dim responce As String = ""
-        responce = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.version)
-        If ErrorNum <> NO_ERROR Then
+        responce = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getFirmwareVersion)
+        If ErrorNum <> 0 Then
             CardCounts = 0
             Exit Sub
         End If
@@ -375,32 +375,32 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
     '***
     '*****************************************************************************************
     Private Function OutRole_To_local_Out_Card_Pin(ByVal role As CardIo.TOutRole) As ArduinoLibrary.Arduino.Pins
-        ' This maps an output role to the pin number used by Digital_Write and Digital_Clear.
+        ' This maps an output role to the pin number used by switchOnRelay and switchOffRelay.
         ' Main and rotary roles reuse the same numbers because the board is passed separately,
-        ' and roles not listed give not_defined. OutRole_To_Card_Pin is a separate table used
+        ' and roles not listed give 254. OutRole_To_Card_Pin is a separate table used
         ' for thermostat relays, so a wiring change has to be made in both tables.
         Dim pin As Byte
         Select Case role
 
             Case CardIo.TOutRole.RotateCW
-                pin = ArduinoLibrary.Arduino.Pins.pin_1
+                pin = CType(1, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.RotateCCW
-                pin = ArduinoLibrary.Arduino.Pins.pin_2
+                pin = CType(2, ArduinoLibrary.Arduino.Pins)
 
             Case CardIo.TOutRole.TelescopeOnOff
-                pin = ArduinoLibrary.Arduino.Pins.pin_7
+                pin = CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.CCDOnOff
-                pin = ArduinoLibrary.Arduino.Pins.pin_9
+                pin = CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Power_Reset_Main
-                pin = ArduinoLibrary.Arduino.Pins.pin_8
+                pin = CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Main_InBox
-                pin = ArduinoLibrary.Arduino.Pins.pin_3
+                pin = CType(3, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Main_Motor
-                pin = ArduinoLibrary.Arduino.Pins.pin_4
+                pin = CType(4, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_1_Main
-                pin = ArduinoLibrary.Arduino.Pins.pin_5
+                pin = CType(5, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_2_Main
-                pin = ArduinoLibrary.Arduino.Pins.pin_6
+                pin = CType(6, ArduinoLibrary.Arduino.Pins)
 
 
 
@@ -408,36 +408,36 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
             Case CardIo.TOutRole.Shutter_1_Close
 
 
-                pin = ArduinoLibrary.Arduino.Pins.pin_2
+                pin = CType(2, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_1_Open
-                pin = ArduinoLibrary.Arduino.Pins.pin_1
+                pin = CType(1, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_2_Open
-                pin = ArduinoLibrary.Arduino.Pins.pin_7
+                pin = CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_2_Close
-                pin = ArduinoLibrary.Arduino.Pins.pin_9
+                pin = CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_1_Selector
-                pin = ArduinoLibrary.Arduino.Pins.pin_8
+                pin = CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_2_Selector
-                pin = ArduinoLibrary.Arduino.Pins.pin_7
+                pin = CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Shutter_3_Selector
-                pin = ArduinoLibrary.Arduino.Pins.pin_9
+                pin = CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.LightOnOff
-                pin = ArduinoLibrary.Arduino.Pins.pin_7
+                pin = CType(7, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.FanOnOff
-                pin = ArduinoLibrary.Arduino.Pins.pin_9
+                pin = CType(9, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Power_Reset_Shutter
-                pin = ArduinoLibrary.Arduino.Pins.pin_8
+                pin = CType(8, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Shutter_InBox
-                pin = ArduinoLibrary.Arduino.Pins.pin_3
+                pin = CType(3, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_Shutter_Motor
-                pin = ArduinoLibrary.Arduino.Pins.pin_4
+                pin = CType(4, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_1_Slave
-                pin = ArduinoLibrary.Arduino.Pins.pin_5
+                pin = CType(5, ArduinoLibrary.Arduino.Pins)
             Case CardIo.TOutRole.Heater_PWM_2_Slave
-                pin = ArduinoLibrary.Arduino.Pins.pin_6
+                pin = CType(6, ArduinoLibrary.Arduino.Pins)
 
             Case Else
-                pin = ArduinoLibrary.Arduino.Pins.not_defined
+                pin = CType(254, ArduinoLibrary.Arduino.Pins)
         End Select
 
         OutRole_To_local_Out_Card_Pin = pin
@@ -473,9 +473,9 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
         Dim command_string As String = ArduinoLibrary.Arduino.Command_ToString(command, param1, param2, param3, param4, param5, param6, param7)
         commands = command_string
-        ' A raw command sends param1 unchanged in place of the built command string. The built
+        ' A _none command sends param1 unchanged in place of the built command string. The built
         ' string is still used for the error text in the Catch.
-        If command = ArduinoLibrary.Arduino.Commands.raw Then commands = param1
+        If command = ArduinoLibrary.Arduino.Commands._none Then commands = param1
 
         ' Each command starts from error 0, so ErrorNum describes only the latest command, and
         ' that includes commands sent by the poll worker.
@@ -579,9 +579,9 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
     Private Sub Read_Card_Inputs_Outputs_Buttons_State()
 
-        ' A single Status_Complex_Get to the main board is sent, and the raw reply is kept as
+        ' A single getStatus to the main board is sent, and the raw reply is kept as
         ' CardState. The parsed records are then taken from the arduino object.
-        Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Status_Complex_Get)
+        Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getStatus)
         CardState = r
 
         Dim a = ArduinoLibrary.Helper.CheckStatusFormat(1, r)
@@ -602,7 +602,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         '***   Read Encoder Value
         '***
         If Card_Main_Connected Then
-            If arduino.last_command_Error_Status() = ArduinoLibrary.Arduino.command_error_status.NO_ERROR_2 Then
+            If arduino.last_command_Error_Status = ArduinoLibrary.Arduino.command_error_status.no_Error Then
 
                 Status_Main = arduino.Status_Master
                 Status_Complex = arduino.Status_Complex
@@ -651,9 +651,9 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
 
         If Card_Rotary_Connected Then
-            If arduino.last_command_Error_Status() = ArduinoLibrary.Arduino.command_error_status.NO_ERROR_2 Then
+            If arduino.last_command_Error_Status = ArduinoLibrary.Arduino.command_error_status.no_Error Then
 
-                ' The slave record is replaced only when the last command reported NO_ERROR_2,
+                ' The slave record is replaced only when the last command reported no_Error,
                 ' so after a failed poll the previous values stay in place.
                 Status_Slave = arduino.Status_Slave
                 Status_Complex = arduino.Status_Complex
@@ -734,7 +734,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
             ' the next poll reads the flag back.
             Dim v As Integer = 0
             If Value <> 0 Then v = 1
-            Dim result As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Status_Set_Fresh, v)
+            Dim result As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.setFresh, v)
         End Set
     End Property
 
@@ -867,9 +867,9 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
 
     Public Sub FindHome()
-        ' This sends find_home and returns at once without waiting for the dome; the reply is
+        ' This sends findHome and returns at once without waiting for the dome; the reply is
         ' not checked.
-        Dim RetVal As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.find_home)
+        Dim RetVal As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.findHome)
         Return
 
     End Sub
@@ -889,10 +889,10 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         End Get
         Set(ByVal Value As CheckState)
 
-            If Value = CheckState.Checked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.move_dome, "CCW")
-            ' Unchecked sends the general move_dome_stop, which stops the dome whichever way
+            If Value = CheckState.Checked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CCW")
+            ' Unchecked sends the general stopDome, which stops the dome whichever way
             ' it turns. Indeterminate sends nothing.
-            If Value = CheckState.Unchecked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.move_dome_stop)
+            If Value = CheckState.Unchecked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopDome)
 
         End Set
     End Property
@@ -908,8 +908,8 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
             If Out(CardIo.TOutRole.RotateCW) = CheckState.Checked And Out(CardIo.TOutRole.RotateCCW) = CheckState.Unchecked Then DomeRotateCW = CheckState.Checked
         End Get
         Set(ByVal Value As CheckState)
-            If Value = CheckState.Checked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.move_dome, "CW")
-            If Value = CheckState.Unchecked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.move_dome_stop)
+            If Value = CheckState.Checked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CW")
+            If Value = CheckState.Unchecked Then Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopDome)
 
         End Set
     End Property
@@ -947,9 +947,9 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
         Select Case direction
             Case CardIo.TDomeState.DomeRotateCW
-                Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.move_dome, "CW", DeltaAzCounter)
+                Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CW", DeltaAzCounter)
             Case CardIo.TDomeState.DomeRotateCCW
-                Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.move_dome, "CCW", DeltaAzCounter)
+                Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CCW", DeltaAzCounter)
         End Select
 
     End Sub
@@ -1389,7 +1389,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                     ' timeout in milliseconds (for example, a 30 second maximum opening time
                     ' is sent as 30000) and the sensor delay. Shutter 2 switches its relay
                     ' directly through the rotary board.
-                    Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.shutter, "OPEN", My.Settings.Def_Shutter_1_MaxOpeningTime * 1000, My.Settings.Def_Shutter_1_SensorDelay)
+                    Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveShutter, "OPEN", My.Settings.Def_Shutter_1_MaxOpeningTime * 1000, My.Settings.Def_Shutter_1_SensorDelay)
                 Case 2
                     setStateOutDigitalChannel(CardIo.TBoardRole.Rotary, CardIo.TOutRole.Shutter_2_Open, CheckState.Checked)
 
@@ -1483,7 +1483,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                     Dim r As String
                     ' This uses the same millisecond timeout and sensor delay as the shutter 1
                     ' open command.
-                    r = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.shutter, "CLOSE", My.Settings.Def_Shutter_1_MaxOpeningTime * 1000, My.Settings.Def_Shutter_1_SensorDelay)
+                    r = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveShutter, "CLOSE", My.Settings.Def_Shutter_1_MaxOpeningTime * 1000, My.Settings.Def_Shutter_1_SensorDelay)
                 Case 2
                     setStateOutDigitalChannel(CardIo.TBoardRole.Rotary, CardIo.TOutRole.Shutter_2_Close, CheckState.Checked)
             End Select
@@ -1540,11 +1540,11 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
         Set(value As CheckState)
             ' Any assigned value stops the shutter, because the value itself is not examined.
-            ' Shutter 1 uses the board's shutter_stop command, and shutter 2 clears both of
+            ' Shutter 1 uses the board's stopShutter command, and shutter 2 clears both of
             ' its relays.
             Select Case Shutter_Selector
                 Case 1
-                    Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.shutter_stop)
+                    Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopShutter)
 
                 Case 2
                     setStateOutDigitalChannel(CardIo.TBoardRole.Rotary, CardIo.TOutRole.Shutter_2_Open, False)
@@ -1676,7 +1676,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         If Not Card_Rotary_Connected And (board = CardIo.TBoardRole.Rotary) Then Exit Sub
 
 
-        Dim r As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.Digital_Write, OutRole_To_local_Out_Card_Pin(relay))
+        Dim r As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchOnRelay, OutRole_To_local_Out_Card_Pin(relay))
 
 
     End Sub
@@ -1688,7 +1688,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
         If Not Card_Rotary_Connected And board = CardIo.TBoardRole.Rotary Then Exit Sub
 
-        Dim r As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.Digital_Clear, OutRole_To_local_Out_Card_Pin(relay))
+        Dim r As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchOffRelay, OutRole_To_local_Out_Card_Pin(relay))
 
     End Sub
 
@@ -1717,11 +1717,11 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
             Dim responce As String = "0.0"
 
-            responce = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.version).ToUpper
+            responce = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             If responce.IndexOf("ERROR") >= 0 Then
-                Return NO_ERROR
+                Return 0
             End If
-            Dim s As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.version).ToUpper
+            Dim s As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             ' The reply is uppercased first so that the echo "VERSION | VERSION|OK|", built
             ' from the same uppercased command name, matches and is removed. Only the version
             ' text is left once line breaks are removed as well.
@@ -1736,14 +1736,14 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
             Dim responce As String = "0.0"
 
-            responce = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.version).ToUpper
+            responce = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             If responce.IndexOf("ERROR") >= 0 Then
-                CardError.ErrorNum = NO_ERROR
-                Return NO_ERROR
+                CardError.ErrorNum = 0
+                Return 0
 
             End If
 
-            Dim s As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.version).ToUpper
+            Dim s As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper
             responce = responce.Replace(s & " | " & s & "|OK|", "")
             responce = responce.Replace(vbCrLf, "")
             Firmware_Version_Rotary = responce
@@ -1789,11 +1789,11 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         Get
 
 
-            If (ErrorNum = NO_ERROR) Then
+            If (ErrorNum = 0) Then
                 ' The board encoder runs around m_counter_base, and the dome count is its
                 ' offset with the sign inverted. For example, encoder 31990 gives 10 and
                 ' encoder 32025 gives -25. The count is refreshed only while ErrorNum is
-                ' NO_ERROR; otherwise the last good count is returned.
+                ' 0; otherwise the last good count is returned.
                 m_CardRotateCounter = (-1) * (m_encoder_1_Dome_value - m_counter_base)
 
                 Return m_CardRotateCounter
@@ -1816,7 +1816,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
         ' Writing the base back to the board makes CardRotateCounter_Read return 0 at once and
         ' also after the next poll, which reads the same base back.
-        Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.encoder_set, m_encoder_1_Dome_value)
+        Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.setEncoderA, m_encoder_1_Dome_value)
     End Sub
 
     '*****************************************************************************************
@@ -1892,7 +1892,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
             ' so the same value reads back. For example, 150 is sent as 32150. The board is
             ' written only when the shutter has an encoder; otherwise only the local counters
             ' change.
-            Dim r As String = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.encoder_set, m_counter_base + value)
+            Dim r As String = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.setEncoderA, m_counter_base + value)
         End If
 
     End Sub
@@ -2010,11 +2010,11 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         ' The 360 counter is read only after the dome has stopped. Only a positive result
         ' replaces the stored DomeAzCounterFor360, so a failed or zero reply keeps the old
         ' calibration.
-        Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.system_cal)
+        Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.calibrate)
         Pause_Soft(6000)
 
         Wait_For_Dome_Stop(ScriptName)
-        Dim result2 As Double = My_CDbl(Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Status_Get_360_Value), "TempDecimal", "TempGroup")
+        Dim result2 As Double = My_CDbl(Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getCalibratedRotation), "TempDecimal", "TempGroup")
         ' The Double is converted to UInt32 by rounding to the nearest whole number. For
         ' example, 4000.6 is stored as 4001.
         If result2 > 0 Then DomeAzCounterFor360 = result2
@@ -2029,13 +2029,13 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
     Public Sub Thermostats_Disable_All()
         ' Both disable commands go to both boards. The local thermometer modes are then
         ' cleared, so the displayed thermostat settings match the boards.
-        Dim result As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Master_Controller_Disable_All)
-        result = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.Master_Controller_Disable_All)
+        Dim result As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.clearThermostats)
+        result = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.clearThermostats)
 
-        result = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.slave_Disable_All)
-        result = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.slave_Disable_All)
+        result = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.clearRelayInputSwitches)
+        result = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.clearRelayInputSwitches)
 
-        For Each thermometer In th.thermometers
+        For Each thermometer As Class_Thermometers.Class_Thrmometer In th.thermometers
             thermometer.Thermostate_Mode = Class_Thermometers.Thermostate_Mode.none
             thermometer.Thermostate_Controlled_By_Card_Hardware = False
         Next
@@ -2047,9 +2047,9 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
     Public Sub Thermostat_Set_Settings_In_Card(ByVal board As CardIo.TBoardRole, thermometer_id As Class_Thermometers.Thermometer_Id, enabled As Boolean, ByVal mode As Class_Thermometers.Thermostate_Mode, ByVal Temperature As Double, ByVal Histeresis As Double, ByVal Relay_Number_1 As CardIo.TOutRole, ByVal Relay_Number_2 As CardIo.TOutRole, ByVal CompareThermometer_id As Class_Thermometers.Thermometer_Id)
         ' This sends one thermostat rule to a board. Heater, Cooler and DevControl use
-        ' Master_TempController with the relay pin from OutRole_To_Card_Pin and the sensor
+        ' setThermostat with the relay pin from OutRole_To_Card_Pin and the sensor
         ' pins from ThermometerRole_To_Local_Card_Pin. DigitalInput uses
-        ' Slave_TempController_Every_Min, and any other mode sends nothing.
+        ' switchRelayWithInput, and any other mode sends nothing.
         Dim s As String = "NONE"
         If mode = Class_Thermometers.Thermostate_Mode.Cooler Then s = "COOLER"
         If mode = Class_Thermometers.Thermostate_Mode.Heater Then s = "HEATER"
@@ -2071,9 +2071,9 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                 ' The compare pin is appended only when a compare thermometer is given, so the
                 ' board receives either six or seven parameters.
                 If CompareThermometer_id = Class_Thermometers.Thermometer_Id.none Then
-                    Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.Master_TempController, ThermPin, enabled, s, v1, v2, RelayPin1)
+                    Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.setThermostat, ThermPin, enabled, s, v1, v2, RelayPin1)
                 Else
-                    Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.Master_TempController, ThermPin, enabled, s, v1, v2, RelayPin1, ComparePin)
+                    Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.setThermostat, ThermPin, enabled, s, v1, v2, RelayPin1, ComparePin)
 
                 End If
             Case Class_Thermometers.Thermostate_Mode.DigitalInput
@@ -2084,7 +2084,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                 If Not enabled Then h2 = 0
 
 
-                Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.Slave_TempController_Every_Min, True, RelayPin1, h2, True)
+                Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchRelayWithInput, True, RelayPin1, h2, True)
 
         End Select
 
@@ -2092,31 +2092,31 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
     Private Function OutRole_To_Card_Pin(ByVal board As CardIo.TBoardRole, role As CardIo.TOutRole) As ArduinoLibrary.Arduino.Pins
         ' Unlisted roles on a known board leave pin at the enum's zero value, while an unknown
-        ' board gives not_defined.
+        ' board gives 254.
         Dim pin As ArduinoLibrary.Arduino.Pins
         Select Case board
             Case CardIo.TBoardRole.Main
                 Select Case role
 
                     Case CardIo.TOutRole.RotateCW
-                        pin = ArduinoLibrary.Arduino.Pins.pin_2
+                        pin = CType(2, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.RotateCCW
-                        pin = ArduinoLibrary.Arduino.Pins.pin_1
+                        pin = CType(1, ArduinoLibrary.Arduino.Pins)
 
                     Case CardIo.TOutRole.TelescopeOnOff
-                        pin = ArduinoLibrary.Arduino.Pins.pin_7
+                        pin = CType(7, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.CCDOnOff
-                        pin = ArduinoLibrary.Arduino.Pins.pin_9
+                        pin = CType(9, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Power_Reset_Main
-                        pin = ArduinoLibrary.Arduino.Pins.pin_8
+                        pin = CType(8, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_Main_InBox
-                        pin = ArduinoLibrary.Arduino.Pins.pin_3
+                        pin = CType(3, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_Main_Motor
-                        pin = ArduinoLibrary.Arduino.Pins.pin_4
+                        pin = CType(4, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_PWM_1_Main
-                        pin = ArduinoLibrary.Arduino.Pins.pin_5
+                        pin = CType(5, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_PWM_2_Main
-                        pin = ArduinoLibrary.Arduino.Pins.pin_6
+                        pin = CType(6, ArduinoLibrary.Arduino.Pins)
 
                     Case Else
                 End Select
@@ -2128,29 +2128,29 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                     Case CardIo.TOutRole.Shutter_1_Open
 
 
-                        pin = ArduinoLibrary.Arduino.Pins.pin_2
+                        pin = CType(2, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Shutter_1_Close
-                        pin = ArduinoLibrary.Arduino.Pins.pin_1
+                        pin = CType(1, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.FanOnOff
-                        pin = ArduinoLibrary.Arduino.Pins.pin_9
+                        pin = CType(9, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.LightOnOff
-                        pin = ArduinoLibrary.Arduino.Pins.pin_7
+                        pin = CType(7, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Power_Reset_Shutter
-                        pin = ArduinoLibrary.Arduino.Pins.pin_8
+                        pin = CType(8, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_Shutter_InBox
-                        pin = ArduinoLibrary.Arduino.Pins.pin_3
+                        pin = CType(3, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_Shutter_Motor
-                        pin = ArduinoLibrary.Arduino.Pins.pin_4
+                        pin = CType(4, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_PWM_1_Slave
-                        pin = ArduinoLibrary.Arduino.Pins.pin_5
+                        pin = CType(5, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TOutRole.Heater_PWM_2_Slave
-                        pin = ArduinoLibrary.Arduino.Pins.pin_6
+                        pin = CType(6, ArduinoLibrary.Arduino.Pins)
                     Case Else
                 End Select
                 Exit Select
 
             Case Else
-                pin = ArduinoLibrary.Arduino.Pins.not_defined
+                pin = CType(254, ArduinoLibrary.Arduino.Pins)
         End Select
 
         OutRole_To_Card_Pin = pin
@@ -2166,21 +2166,21 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                 Select Case role
 
                     Case CardIo.TInpRole.Dome_Ls_Close
-                        pin = ArduinoLibrary.Arduino.Pins.pin_5
+                        pin = CType(5, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_LS_Open
-                        pin = ArduinoLibrary.Arduino.Pins.pin_4
+                        pin = CType(4, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_Encoder_Sensor
-                        pin = ArduinoLibrary.Arduino.Pins.pin_2
+                        pin = CType(2, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_Rain
-                        pin = ArduinoLibrary.Arduino.Pins.pin_6
+                        pin = CType(6, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_Cloud
-                        pin = ArduinoLibrary.Arduino.Pins.pin_7
+                        pin = CType(7, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_Telescope_AtHome
-                        pin = ArduinoLibrary.Arduino.Pins.pin_8
+                        pin = CType(8, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_At_Home
-                        pin = ArduinoLibrary.Arduino.Pins.pin_3
+                        pin = CType(3, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Dome_230V_Detect
-                        pin = ArduinoLibrary.Arduino.Pins.pin_1
+                        pin = CType(1, ArduinoLibrary.Arduino.Pins)
 
 
                     Case Else
@@ -2190,27 +2190,27 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                 Select Case role
 
                     Case CardIo.TInpRole.Shutter_1_Close
-                        pin = ArduinoLibrary.Arduino.Pins.pin_5
+                        pin = CType(5, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_1_Open
-                        pin = ArduinoLibrary.Arduino.Pins.pin_4
+                        pin = CType(4, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_Encoder_Sensor
-                        pin = ArduinoLibrary.Arduino.Pins.pin_2
+                        pin = CType(2, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_Rain
-                        pin = ArduinoLibrary.Arduino.Pins.pin_6
+                        pin = CType(6, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_Cloud
-                        pin = ArduinoLibrary.Arduino.Pins.pin_7
+                        pin = CType(7, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_Telescope_AtHome
-                        pin = ArduinoLibrary.Arduino.Pins.pin_8
+                        pin = CType(8, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_At_Home
-                        pin = ArduinoLibrary.Arduino.Pins.pin_3
+                        pin = CType(3, ArduinoLibrary.Arduino.Pins)
                     Case CardIo.TInpRole.Shutter_230V_Detect
-                        pin = ArduinoLibrary.Arduino.Pins.pin_1
+                        pin = CType(1, ArduinoLibrary.Arduino.Pins)
 
                     Case Else
                 End Select
                 Exit Select
             Case Else
-                pin = ArduinoLibrary.Arduino.Pins.not_defined
+                pin = CType(254, ArduinoLibrary.Arduino.Pins)
         End Select
 
         InpRole_To_local_Inp_Card_Pin = pin
@@ -2224,56 +2224,56 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
             Case CardIo.TBoardRole.Main
                 Select Case thermometer_id
                     Case Class_Thermometers.Thermometer_Id.Main_Temperature_InBox_Heater
-                        id = ArduinoLibrary.Arduino.Pins.pin_1
+                        id = CType(1, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Main_Temperature_Motor_Heater
-                        id = ArduinoLibrary.Arduino.Pins.pin_3
+                        id = CType(3, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_1
-                        id = ArduinoLibrary.Arduino.Pins.pin_5
+                        id = CType(5, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_2
-                        id = ArduinoLibrary.Arduino.Pins.pin_6
+                        id = CType(6, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Main_Temperature_Out
-                        id = ArduinoLibrary.Arduino.Pins.pin_4
+                        id = CType(4, ArduinoLibrary.Arduino.Pins)
 
 
                     Case Class_Thermometers.Thermometer_Id.Main_Humidity_Sensor_Temperature
-                        id = ArduinoLibrary.Arduino.Pins.pin_7
+                        id = CType(7, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Main_Preasure_Sensor_Temperature
-                        id = ArduinoLibrary.Arduino.Pins.pin_2
+                        id = CType(2, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Main_Temperature_Pirometer_Ambient
-                        id = ArduinoLibrary.Arduino.Pins.pin_8
+                        id = CType(8, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Main_Temperature_Pirometer_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_9
+                        id = CType(9, ArduinoLibrary.Arduino.Pins)
 
 
                     Case Class_Thermometers.Thermometer_Id.Main_Dome_At_Home_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_3
+                        id = CType(3, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Main_Scope_At_Home_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_8
+                        id = CType(8, ArduinoLibrary.Arduino.Pins)
 
 
                     Case Class_Thermometers.Thermometer_Id.Main_Dome_Encoder_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_2
+                        id = CType(2, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Main_LS_Open
-                        id = ArduinoLibrary.Arduino.Pins.pin_4
+                        id = CType(4, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Main_LS_Close
-                        id = ArduinoLibrary.Arduino.Pins.pin_5
+                        id = CType(5, ArduinoLibrary.Arduino.Pins)
 
 
 
                     Case Class_Thermometers.Thermometer_Id.Main_Rain_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_6
+                        id = CType(6, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Main_Cloud_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_7
+                        id = CType(7, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Main_Cloudy_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_1
+                        id = CType(1, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Main_Power_Failure_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_1
+                        id = CType(1, ArduinoLibrary.Arduino.Pins)
 
                 End Select
 
@@ -2282,52 +2282,52 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                 Select Case thermometer_id
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Temperature_InBox_Heater
-                        id = ArduinoLibrary.Arduino.Pins.pin_1
+                        id = CType(1, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_Temperature_Motor_Heater
-                        id = ArduinoLibrary.Arduino.Pins.pin_3
+                        id = CType(3, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_Temperature_Mirror_1
-                        id = ArduinoLibrary.Arduino.Pins.pin_5
+                        id = CType(5, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_Temperature_Mirror_2
-                        id = ArduinoLibrary.Arduino.Pins.pin_6
+                        id = CType(6, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_Temperature_Out
-                        id = ArduinoLibrary.Arduino.Pins.pin_4
+                        id = CType(4, ArduinoLibrary.Arduino.Pins)
 
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Humidity_Sensor_Temperature
-                        id = ArduinoLibrary.Arduino.Pins.pin_7
+                        id = CType(7, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_Preasure_Sensor_Temperature
-                        id = ArduinoLibrary.Arduino.Pins.pin_2
+                        id = CType(2, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Temperature_Pirometer_Ambient
-                        id = ArduinoLibrary.Arduino.Pins.pin_8
+                        id = CType(8, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_Temperature_Pirometer_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_9
+                        id = CType(9, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Dome_At_Home_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_3
+                        id = CType(3, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Scope_At_Home_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_8
+                        id = CType(8, ArduinoLibrary.Arduino.Pins)
 
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Dome_Encoder_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_2
+                        id = CType(2, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_LS_Open
-                        id = ArduinoLibrary.Arduino.Pins.pin_4
+                        id = CType(4, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_LS_Close
-                        id = ArduinoLibrary.Arduino.Pins.pin_5
+                        id = CType(5, ArduinoLibrary.Arduino.Pins)
                     Case Class_Thermometers.Thermometer_Id.Shutter_Rain_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_6
+                        id = CType(6, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Cloud_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_7
+                        id = CType(7, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Cloudy_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_1
+                        id = CType(1, ArduinoLibrary.Arduino.Pins)
 
                     Case Class_Thermometers.Thermometer_Id.Shutter_Power_Failure_Sensor
-                        id = ArduinoLibrary.Arduino.Pins.pin_1
+                        id = CType(1, ArduinoLibrary.Arduino.Pins)
 
 
                 End Select
@@ -2347,55 +2347,55 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         If th Is Nothing Then Exit Sub
 
         If update_main Then
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Link_Value, m_shutter_link)
-            th.set_Thermometer_Value(Thermometer_Id.Dome_Encoder_Value, m_CardRotateCounter)
-            th.set_Thermometer_Value(Thermometer_Id.Dome_Azimuth_Value, DomeAz)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Link_Value) = m_shutter_link
+            th.Thermometer_Value(Thermometer_Id.Dome_Encoder_Value) = m_CardRotateCounter
+            th.Thermometer_Value(Thermometer_Id.Dome_Azimuth_Value) = DomeAz
 
-            th.set_Thermometer_Value(Thermometer_Id.Main_Internal_Voltage, Status_Main.Vcc)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Battery_Voltage, Status_Main.Voltage064V)
+            th.Thermometer_Value(Thermometer_Id.Main_Internal_Voltage) = Status_Main.Vcc
+            th.Thermometer_Value(Thermometer_Id.Main_Battery_Voltage) = Status_Main.Voltage064V
 
-            th.set_Thermometer_Value(Thermometer_Id.Main_Temperature_InBox_Heater, Status_Main.Thermometer_PCB)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Temperature_Motor_Heater, Status_Main.Thermometer_OneWire_1)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Temperature_Out, Status_Main.Thermometer_OneWire_2)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Temperature_Mirror_1, Status_Main.Thermometer_OneWire_3)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Temperature_Mirror_2, Status_Main.Thermometer_OneWire_4)
+            th.Thermometer_Value(Thermometer_Id.Main_Temperature_InBox_Heater) = Status_Main.Thermometer_PCB
+            th.Thermometer_Value(Thermometer_Id.Main_Temperature_Motor_Heater) = Status_Main.Thermometer_OneWire_1
+            th.Thermometer_Value(Thermometer_Id.Main_Temperature_Out) = Status_Main.Thermometer_OneWire_2
+            th.Thermometer_Value(Thermometer_Id.Main_Temperature_Mirror_1) = Status_Main.Thermometer_OneWire_3
+            th.Thermometer_Value(Thermometer_Id.Main_Temperature_Mirror_2) = Status_Main.Thermometer_OneWire_4
 
-            th.set_Thermometer_Value(Thermometer_Id.Main_Temperature_Pirometer_Ambient, Status_Main.Pirometer_Ambient)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Temperature_Pirometer_Sensor, Status_Main.Pirometer_Sensor)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Program_Temperature_Pirometer_Cloud_Sensor, Pirometer_Temp_Correction(Status_Main.Pirometer_Sensor, Status_Main.Pirometer_Ambient, Status_Main.Thermometer_OneWire_2, Status_Main.Rain, Status_Main.PWM_1))
-
-
-            th.set_Thermometer_Value(Thermometer_Id.Main_Humidity_Sensor_Temperature, Status_Main.Higrometer_Temperature)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Humidity_Sensor_Humidity, Status_Main.Higrometer_Humidity)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Program_DewPoint, m_Weather.Dew_Point(Status_Main.Higrometer_Temperature, Status_Main.Higrometer_Humidity))
-
-            th.set_Thermometer_Value(Thermometer_Id.Main_Preasure_Sensor_Temperature, Status_Main.Barometer_Temperature)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Preasure_Sensor_Preasure, Status_Main.Barometer_Pressure)
-
-            th.set_Thermometer_Value(Thermometer_Id.Main_Pt100, Status_Main.T_PT100)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Loop_Time, Status_Main.LoopTime)
-
-            th.set_Thermometer_Value(Thermometer_Id.Main_Cloud_Sensor, Status_Main.Cloud)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Rain_Sensor, Status_Main.Rain)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Dome_At_Home_Sensor, Status_Main.DomeAtHome)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Dome_Encoder_Sensor, Status_Main.EncoderSensor)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Scope_At_Home_Sensor, Status_Main.TelescopeAtHome)
-            th.set_Thermometer_Value(Thermometer_Id.Main_LS_Open, Status_Main.LS_Open)
-            th.set_Thermometer_Value(Thermometer_Id.Main_LS_Close, Status_Main.LS_Close)
+            th.Thermometer_Value(Thermometer_Id.Main_Temperature_Pirometer_Ambient) = Status_Main.Pirometer_Ambient
+            th.Thermometer_Value(Thermometer_Id.Main_Temperature_Pirometer_Sensor) = Status_Main.Pirometer_Sensor
+            th.Thermometer_Value(Thermometer_Id.Main_Program_Temperature_Pirometer_Cloud_Sensor) = Pirometer_Temp_Correction(Status_Main.Pirometer_Sensor, Status_Main.Pirometer_Ambient, Status_Main.Thermometer_OneWire_2, Status_Main.Rain, Status_Main.PWM_1)
 
 
-            th.set_Thermometer_Value(Thermometer_Id.Main_Power_Failure_Sensor, Status_Main.Detect230V)
-            th.set_Thermometer_Value(Thermometer_Id.Main_Cloudy_Sensor, Status_Main.Cloudy)
+            th.Thermometer_Value(Thermometer_Id.Main_Humidity_Sensor_Temperature) = Status_Main.Higrometer_Temperature
+            th.Thermometer_Value(Thermometer_Id.Main_Humidity_Sensor_Humidity) = Status_Main.Higrometer_Humidity
+            th.Thermometer_Value(Thermometer_Id.Main_Program_DewPoint) = m_Weather.Dew_Point(Status_Main.Higrometer_Temperature, Status_Main.Higrometer_Humidity)
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_1_Encoder, m_encoder_Shutter_1_value)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_1_State, CInt(Shutter_State(1)))
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_2_Encoder, m_encoder_Shutter_1_value)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_2_State, CInt(Shutter_State(2)))
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_3_Encoder, m_encoder_Shutter_3_value)
+            th.Thermometer_Value(Thermometer_Id.Main_Preasure_Sensor_Temperature) = Status_Main.Barometer_Temperature
+            th.Thermometer_Value(Thermometer_Id.Main_Preasure_Sensor_Preasure) = Status_Main.Barometer_Pressure
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_3_State, CInt(Shutter_State(3)))
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Internal_Voltage, Status_Slave.Vcc)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Battery_Voltage, Status_Slave.Voltage064V)
+            th.Thermometer_Value(Thermometer_Id.Main_Pt100) = Status_Main.T_PT100
+            th.Thermometer_Value(Thermometer_Id.Main_Loop_Time) = Status_Main.LoopTime
+
+            th.Thermometer_Value(Thermometer_Id.Main_Cloud_Sensor) = Status_Main.Cloud
+            th.Thermometer_Value(Thermometer_Id.Main_Rain_Sensor) = Status_Main.Rain
+            th.Thermometer_Value(Thermometer_Id.Main_Dome_At_Home_Sensor) = Status_Main.DomeAtHome
+            th.Thermometer_Value(Thermometer_Id.Main_Dome_Encoder_Sensor) = Status_Main.EncoderSensor
+            th.Thermometer_Value(Thermometer_Id.Main_Scope_At_Home_Sensor) = Status_Main.TelescopeAtHome
+            th.Thermometer_Value(Thermometer_Id.Main_LS_Open) = Status_Main.LS_Open
+            th.Thermometer_Value(Thermometer_Id.Main_LS_Close) = Status_Main.LS_Close
+
+
+            th.Thermometer_Value(Thermometer_Id.Main_Power_Failure_Sensor) = Status_Main.Detect230V
+            th.Thermometer_Value(Thermometer_Id.Main_Cloudy_Sensor) = Status_Main.Cloudy
+
+            th.Thermometer_Value(Thermometer_Id.Shutter_1_Encoder) = m_encoder_Shutter_1_value
+            th.Thermometer_Value(Thermometer_Id.Shutter_1_State) = CInt(Shutter_State(1))
+            th.Thermometer_Value(Thermometer_Id.Shutter_2_Encoder) = m_encoder_Shutter_1_value
+            th.Thermometer_Value(Thermometer_Id.Shutter_2_State) = CInt(Shutter_State(2))
+            th.Thermometer_Value(Thermometer_Id.Shutter_3_Encoder) = m_encoder_Shutter_3_value
+
+            th.Thermometer_Value(Thermometer_Id.Shutter_3_State) = CInt(Shutter_State(3))
+            th.Thermometer_Value(Thermometer_Id.Shutter_Internal_Voltage) = Status_Slave.Vcc
+            th.Thermometer_Value(Thermometer_Id.Shutter_Battery_Voltage) = Status_Slave.Voltage064V
 
 
         End If
@@ -2408,51 +2408,51 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
             '***
             '***   Shutter
             '***
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Link_Value, m_shutter_link)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Link_Value) = m_shutter_link
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Internal_Voltage, Status_Slave.Vcc)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Battery_Voltage, Status_Slave.Voltage064V)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Internal_Voltage) = Status_Slave.Vcc
+            th.Thermometer_Value(Thermometer_Id.Shutter_Battery_Voltage) = Status_Slave.Voltage064V
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Temperature_InBox_Heater, Status_Slave.Thermometer_PCB)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Temperature_Motor_Heater, Status_Slave.Thermometer_OneWire_1)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Temperature_Out, Status_Slave.Thermometer_OneWire_2)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Temperature_Mirror_1, Status_Slave.Thermometer_OneWire_3)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Temperature_Mirror_2, Status_Slave.Thermometer_OneWire_4)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Temperature_InBox_Heater) = Status_Slave.Thermometer_PCB
+            th.Thermometer_Value(Thermometer_Id.Shutter_Temperature_Motor_Heater) = Status_Slave.Thermometer_OneWire_1
+            th.Thermometer_Value(Thermometer_Id.Shutter_Temperature_Out) = Status_Slave.Thermometer_OneWire_2
+            th.Thermometer_Value(Thermometer_Id.Shutter_Temperature_Mirror_1) = Status_Slave.Thermometer_OneWire_3
+            th.Thermometer_Value(Thermometer_Id.Shutter_Temperature_Mirror_2) = Status_Slave.Thermometer_OneWire_4
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Temperature_Pirometer_Ambient, Status_Slave.Pirometer_Ambient)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Temperature_Pirometer_Sensor, Status_Slave.Pirometer_Sensor)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Program_Temperature_Pirometer_Cloud_Sensor, Pirometer_Temp_Correction(Status_Slave.Pirometer_Sensor, Status_Slave.Pirometer_Ambient, Status_Slave.Thermometer_OneWire_2, Status_Slave.Rain, Status_Slave.PWM_1))
+            th.Thermometer_Value(Thermometer_Id.Shutter_Temperature_Pirometer_Ambient) = Status_Slave.Pirometer_Ambient
+            th.Thermometer_Value(Thermometer_Id.Shutter_Temperature_Pirometer_Sensor) = Status_Slave.Pirometer_Sensor
+            th.Thermometer_Value(Thermometer_Id.Shutter_Program_Temperature_Pirometer_Cloud_Sensor) = Pirometer_Temp_Correction(Status_Slave.Pirometer_Sensor, Status_Slave.Pirometer_Ambient, Status_Slave.Thermometer_OneWire_2, Status_Slave.Rain, Status_Slave.PWM_1)
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Humidity_Sensor_Temperature, Status_Slave.Higrometer_Temperature)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Humidity_Sensor_Humidity, Status_Slave.Higrometer_Humidity)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Program_DewPoint, m_Weather.Dew_Point(Status_Slave.Higrometer_Temperature, Status_Slave.Higrometer_Humidity))
+            th.Thermometer_Value(Thermometer_Id.Shutter_Humidity_Sensor_Temperature) = Status_Slave.Higrometer_Temperature
+            th.Thermometer_Value(Thermometer_Id.Shutter_Humidity_Sensor_Humidity) = Status_Slave.Higrometer_Humidity
+            th.Thermometer_Value(Thermometer_Id.Shutter_Program_DewPoint) = m_Weather.Dew_Point(Status_Slave.Higrometer_Temperature, Status_Slave.Higrometer_Humidity)
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Preasure_Sensor_Temperature, Status_Slave.Barometer_Temperature)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Preasure_Sensor_Preasure, Status_Slave.Barometer_Pressure)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Preasure_Sensor_Temperature) = Status_Slave.Barometer_Temperature
+            th.Thermometer_Value(Thermometer_Id.Shutter_Preasure_Sensor_Preasure) = Status_Slave.Barometer_Pressure
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Pt100, Status_Slave.T_PT100)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Loop_Time, Status_Slave.LoopTime)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Pt100) = Status_Slave.T_PT100
+            th.Thermometer_Value(Thermometer_Id.Shutter_Loop_Time) = Status_Slave.LoopTime
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Cloud_Sensor, Status_Slave.Cloud)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Rain_Sensor, Status_Slave.Rain)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Dome_At_Home_Sensor, Status_Slave.DomeAtHome)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Dome_Encoder_Sensor, Status_Slave.EncoderSensor)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Scope_At_Home_Sensor, Status_Slave.TelescopeAtHome)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_LS_Open, Status_Slave.LS_Open)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_LS_Close, Status_Slave.LS_Close)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Cloud_Sensor) = Status_Slave.Cloud
+            th.Thermometer_Value(Thermometer_Id.Shutter_Rain_Sensor) = Status_Slave.Rain
+            th.Thermometer_Value(Thermometer_Id.Shutter_Dome_At_Home_Sensor) = Status_Slave.DomeAtHome
+            th.Thermometer_Value(Thermometer_Id.Shutter_Dome_Encoder_Sensor) = Status_Slave.EncoderSensor
+            th.Thermometer_Value(Thermometer_Id.Shutter_Scope_At_Home_Sensor) = Status_Slave.TelescopeAtHome
+            th.Thermometer_Value(Thermometer_Id.Shutter_LS_Open) = Status_Slave.LS_Open
+            th.Thermometer_Value(Thermometer_Id.Shutter_LS_Close) = Status_Slave.LS_Close
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Power_Failure_Sensor, Status_Slave.Detect230V)
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_Cloudy_Sensor, Status_Slave.Cloudy)
+            th.Thermometer_Value(Thermometer_Id.Shutter_Power_Failure_Sensor) = Status_Slave.Detect230V
+            th.Thermometer_Value(Thermometer_Id.Shutter_Cloudy_Sensor) = Status_Slave.Cloudy
 
             ' These calls go through Shutter_Counter, so each poll advances an encoder-less
             ' counter by one step while its shutter moves.
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_1_Encoder, Shutter_Counter(1))
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_1_State, CInt(Shutter_State(1)))
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_2_Encoder, Shutter_Counter(2))
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_2_State, CInt(Shutter_State(2)))
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_3_Encoder, Shutter_Counter(3))
+            th.Thermometer_Value(Thermometer_Id.Shutter_1_Encoder) = Shutter_Counter(1)
+            th.Thermometer_Value(Thermometer_Id.Shutter_1_State) = CInt(Shutter_State(1))
+            th.Thermometer_Value(Thermometer_Id.Shutter_2_Encoder) = Shutter_Counter(2)
+            th.Thermometer_Value(Thermometer_Id.Shutter_2_State) = CInt(Shutter_State(2))
+            th.Thermometer_Value(Thermometer_Id.Shutter_3_Encoder) = Shutter_Counter(3)
 
-            th.set_Thermometer_Value(Thermometer_Id.Shutter_3_State, CInt(Shutter_State(3)))
+            th.Thermometer_Value(Thermometer_Id.Shutter_3_State) = CInt(Shutter_State(3))
 
 
 
@@ -2460,13 +2460,13 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         ' These combined flags are built with CLng of a Boolean, and in Visual Basic
         ' CLng(True) is -1. A sensor active on either board is therefore stored as -1, and
         ' inactive on both as 0, so code reading these entries must not expect 1.
-        th.set_Thermometer_Value(Thermometer_Id.Cloud_Sensor_Main_Or_Slave, CLng(Status_Main.Cloud = CheckState.Checked Or Status_Slave.Cloud = CheckState.Checked))
-        th.set_Thermometer_Value(Thermometer_Id.Rain_Sensor_Main_Or_Slave, CLng(Status_Main.Rain = CheckState.Checked Or Status_Slave.Rain = CheckState.Checked))
-        th.set_Thermometer_Value(Thermometer_Id.Cloudy_Sensor_Main_Or_Slave, CLng(Status_Main.Cloudy = CheckState.Checked Or Status_Slave.Cloudy = CheckState.Checked))
+        th.Thermometer_Value(Thermometer_Id.Cloud_Sensor_Main_Or_Slave) = CLng(Status_Main.Cloud = CheckState.Checked Or Status_Slave.Cloud = CheckState.Checked)
+        th.Thermometer_Value(Thermometer_Id.Rain_Sensor_Main_Or_Slave) = CLng(Status_Main.Rain = CheckState.Checked Or Status_Slave.Rain = CheckState.Checked)
+        th.Thermometer_Value(Thermometer_Id.Cloudy_Sensor_Main_Or_Slave) = CLng(Status_Main.Cloudy = CheckState.Checked Or Status_Slave.Cloudy = CheckState.Checked)
 
         ' This uses the same -1/0 encoding. The power failure value is -1 whenever the slave's
         ' 230V detect input is not Checked, and that includes Indeterminate.
-        th.set_Thermometer_Value(Thermometer_Id.Power_Failure_Sensor_Main_Or_Slave, CLng(Status_Slave.Detect230V <> CheckState.Checked))
+        th.Thermometer_Value(Thermometer_Id.Power_Failure_Sensor_Main_Or_Slave) = CLng(Status_Slave.Detect230V <> CheckState.Checked)
 
     End Sub
 

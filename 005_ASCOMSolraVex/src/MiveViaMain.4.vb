@@ -16,9 +16,9 @@ Partial Public Class MiveViaMain
 
     Dim DomeAction_List_Log_Counter_Old As Integer = -1
 
-    Private Point_SkyCondition_Small As Dome_TopLevel_Command.MapPoint = Nothing
-    Private Point_Dome_Action As Dome_TopLevel_Command.MapPoint = Nothing
-    Private Point_Telescope_Position As Dome_TopLevel_Command.MapPoint = Nothing
+    Private Point_SkyCondition_Small As System.Drawing.Point = Nothing
+    Private Point_Dome_Action As System.Drawing.Point = Nothing
+    Private Point_Telescope_Position As System.Drawing.Point = Nothing
 
     Private Shared _Stop_userfast_Monitor_Thread As Boolean
 
@@ -155,6 +155,10 @@ Partial Public Class MiveViaMain
             ScriptName.Items.Add(Script_Relay_Post_1_ReSet)
         Next
 
+        ' The designed size is the full size; the layout and topmost state come back from the settings.
+        formMaxWidth = Me.Width : formMaxHeight = Me.Height
+        FormSizeState = My.Settings.Def_FormSizeState
+        FormTopMostState = My.Settings.Def_FormTopMostState
         MinMaxInterface()
         SetTopMost()
 

@@ -70,11 +70,11 @@ Partial Public Class MiveViaMain
         If card.Status_Complex.IS_COMPLEX_COMMAND_CALIBRATING = CheckState.Unchecked And card.Status_Complex.IS_COMPLEX_COMMAND_FINDING_HOME = CheckState.Unchecked And card.Status_Complex.IS_COMPLEX_COMMAND_MOVE_SHUTTER_ON_HOME = CheckState.Unchecked Then
             S_Label_Error.Text = ""
         End If
-        If CardError.ErrorNum <> CardIo.TCardError.Err_no_Error Then
+        If CardError.ErrorNum <> st_Errors._NoErrors Then
             S_Label_Error.Text = CardError.Error2Txt(CardError.ErrorNum)
         End If
 
-        If (DriverError.ErrorNum <> Driver_Error.TDriverError.Err_no_Error) Then
+        If (DriverError.ErrorNum <> st_Errors._NoErrors) Then
             S_Label_Error.Text = DriverError.Error2Txt(DriverError.ErrorNum)
         End If
 

@@ -392,16 +392,16 @@ Partial Public Class MiveViaMain
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_1_Counter_MaxValue.Text = Dome_TopLevel_Command.card.Shutter_Counter_MaxValue(1)
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_1_Position_In_Degree.Text = Math.Round(Dome_TopLevel_Command.card.Shutter_Degrees_Position(1), 0) & "°"
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_1_Status.Text = Dome_TopLevel_Command.card.Shutter_State(1).ToString
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Open_Sensor.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_1_Open)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Close_Sensor.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_1_Close)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Open_Sensor.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_1_Open)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Close_Sensor.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_1_Close)
 
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_2_Counter_Value.Text = Dome_TopLevel_Command.card.Shutter_Counter_Get(2)
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_2_Counter_Value_In_Degree.Text = Math.Round(Dome_TopLevel_Command.card.Shutter_Degrees_Position(2)) & "°"
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_2_Counter_MaxValue.Text = Dome_TopLevel_Command.card.Shutter_Counter_MaxValue(2)
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_2_Position_In_Degree.Text = Math.Round(Dome_TopLevel_Command.card.Shutter_Degrees_Position(2), 0) & "°"
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_2_Status.Text = Dome_TopLevel_Command.card.Shutter_State(2).ToString
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Open_Sensor.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_2_Open)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Close_Sensor.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_2_Close)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Open_Sensor.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_2_Open)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Close_Sensor.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_2_Close)
 
 
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_3_Counter_Value.Text = Dome_TopLevel_Command.card.Shutter_Counter_Get(3)
@@ -409,17 +409,17 @@ Partial Public Class MiveViaMain
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_3_Counter_MaxValue.Text = Dome_TopLevel_Command.card.Shutter_Counter_MaxValue(3)
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_3_Position_In_Degree.Text = Math.Round(Dome_TopLevel_Command.card.Shutter_Degrees_Position(3), 0) & "°"
         If Not Dome_TopLevel_Command.card Is Nothing Then Label_Shutter_3_Status.Text = Dome_TopLevel_Command.card.Shutter_State(3).ToString
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Open_Sensor.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_3_Open)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Close_Sensor.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_3_Close)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Open_Sensor.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_3_Open)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Close_Sensor.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_3_Close)
 
 
         ' Second set of checkboxes showing the same six shutter inputs as those above.
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Open_Sensors.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_1_Open)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Close_Sensors.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_1_Close)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Open_Sensors.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_2_Open)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Close_Sensors.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_2_Close)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Open_Sensors.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_3_Open)
-        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Close_Sensors.CheckState = Dome_TopLevel_Command.card.Get_Inp(CardIo.TInpRole.Shutter_3_Close)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Open_Sensors.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_1_Open)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_1_Close_Sensors.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_1_Close)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Open_Sensors.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_2_Open)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_2_Close_Sensors.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_2_Close)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Open_Sensors.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_3_Open)
+        If Not Dome_TopLevel_Command.card Is Nothing Then CheckBox_Shutter_3_Close_Sensors.CheckState = Dome_TopLevel_Command.card.Inp(CardIo.TInpRole.Shutter_3_Close)
 
     End Sub
 

@@ -446,7 +446,7 @@ Partial Public Class MiveViaMain
         ' While a CCW rotation is already active, a press does nothing, so holding or re-pressing
         ' does not queue the command again.
         If card.DomeRotateCCW = CheckState.Checked Then Exit Sub
-        log.AddToLog(DomeLog.LogType.DomeNormal, DomeAzCounter, m_ScriptName)
+        log.AddToLog(Action_Command.Dome_Rotate_CCW, DomeAzCounter, m_ScriptName)
         DomeAction_List_Add_Command(Action_Command.Dome_Rotate_CCW, "", "", m_ScriptName)
 
     End Sub
@@ -455,7 +455,7 @@ Partial Public Class MiveViaMain
     ''' Releasing the button always stops the dome, which gives press-and-hold rotation.
     ''' </summary>
     Private Sub ButtonCCW_MouseUp(sender As Object, e As EventArgs) Handles ButtonCCW.MouseUp
-        log.AddToLog(DomeLog.LogType.DomeTerm, DomeAzCounter, m_ScriptName)
+        log.AddToLog(Action_Command.Dome_Stop, DomeAzCounter, m_ScriptName)
         myDome_StopDome_Click(m_ScriptName)
     End Sub
 
@@ -463,13 +463,13 @@ Partial Public Class MiveViaMain
         ' While a CW rotation is already active, a press does nothing. The log type here differs
         ' from the CCW press.
         If card.DomeRotateCW = CheckState.Checked Then Exit Sub
-        log.AddToLog(DomeLog.LogType.DomeInfo, DomeAzCounter, m_ScriptName)
+        log.AddToLog(Action_Command.Dome_Rotate_CW, DomeAzCounter, m_ScriptName)
         DomeAction_List_Add_Command(Action_Command.Dome_Rotate_CW, "", "", m_ScriptName)
 
     End Sub
 
     Private Sub ButtonCW_MouseUp(sender As Object, e As EventArgs) Handles ButtonCW.MouseUp
-        log.AddToLog(DomeLog.LogType.DomeTerm, DomeAzCounter, m_ScriptName)
+        log.AddToLog(Action_Command.Dome_Stop, DomeAzCounter, m_ScriptName)
 
         myDome_StopDome_Click(m_ScriptName)
     End Sub
@@ -751,10 +751,10 @@ Partial Public Class MiveViaMain
     ''' </summary>
     Private Sub Button_LCD_Click(sender As Object, e As EventArgs) Handles Button_LCD.Click
         If LcdState = False Then
-            card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Display_light, "LEDON", "", "", "", "", "", "")
+            card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.display, "LEDON", "", "", "", "", "", "")
             LcdState = True
         Else
-            card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.Display_light, "LEDOFF", "", "", "", "", "", "")
+            card.Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.display, "LEDOFF", "", "", "", "", "", "")
             LcdState = False
         End If
     End Sub

@@ -10,7 +10,7 @@ Public Class Quick_Setup
     ''' The card type stays Simulator until the constructor copies the type detected by the main
     ''' form.
     ''' </summary>
-    Dim Detected_Card_Type As Dome_TopLevel_Command.CardTypes = Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_Simulator
+    Dim Detected_Card_Type As Class_Card_Types.TCardTypes = Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13
     Dim steps_info As New List(Of String)
 
     Sub New()
@@ -19,7 +19,7 @@ Public Class Quick_Setup
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        Detected_Card_Type = myDome.MiveViaMainForm.Detected_Card_Type
+        Detected_Card_Type = card.Detected_Card_Type
 
     End Sub
 
@@ -27,16 +27,16 @@ Public Class Quick_Setup
 
         Form_Location_Point_Set(Me, FormNameId.QuickSetup)
 
-        Label_Detected_Card_Type.Text = CardType_To_Txt(Detected_Card_Type)
+        Label_Detected_Card_Type.Text = Class_Card_Types.Get_Name(Detected_Card_Type)
 
         ' Only the simulator is highlighted, to warn that no real card was detected.
-        If Detected_Card_Type = Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_Simulator Then
+        If My.Settings.Def_Arduino_Communication_Mode.EndsWith("Simulator") Then
             Label_Detected_Card_Type.ForeColor = Drawing.Color.Maroon
             Label_Detected_Card_Type.Enabled = True
         End If
 
         ' Add items to the combo box
-        Dim setup_guider As New Dome_Types()
+        Dim setup_guider As New Class_Dome_Types()
 
         setup_guider.Set_Combo_Box_List(Dome_Type)
 
@@ -46,7 +46,7 @@ Public Class Quick_Setup
     ''' Closing this wizard, by any route, also closes the main form.
     ''' </summary>
     Private Sub Quick_Setup_Closed(sender As Object, e As EventArgs) Handles Me.Closed
-        myDome.MiveViaMainForm.Close()
+        MiveViaMainForm.Close()
     End Sub
 
     ''' <summary>
@@ -92,9 +92,9 @@ Public Class Quick_Setup
         Dim f2 As New Config
 
         f2.Show()
-        f2.Def_Card_Name.Text = CardType_To_Txt(Detected_Card_Type)
+        f2.Def_Card_Type.Text = Class_Card_Types.Get_Name(Detected_Card_Type)
 
-        My.Settings.Def_Card_Name = CardType_To_Txt(Detected_Card_Type)
+        My.Settings.Def_Card_Type = Class_Card_Types.Get_Name(Detected_Card_Type)
 
         ' The card defaults are applied first so the dome-type presets below override them. The
         ' registry save here stores the defaults; the presets are only persisted by the saves
@@ -128,11 +128,11 @@ Public Class Quick_Setup
                 f2.Def_DomeRadius.Text = 1500
                 f2.Def_DomeAzCounterFor360.Text = 3280
                 f2.Def_Shutter_Powered_By_Cable.CheckState = CheckState.Unchecked
-                f2.Def_Use_Two_Shutters.CheckState = CheckState.Checked
+                f2.Def_Shutter_2_Active.CheckState = CheckState.Checked
                 f2.Def_Dome_Inertia_Calibration_Steps.Text = 120
             Case "Roll Off Roof"
                 f2.Def_Card_Disable_Calibration_Request.CheckState = CheckState.Checked
-                f2.Def_Shutter_Open_Only_If_Telescope_is_Parked.CheckState = CheckState.Checked
+                My.Settings.Def_Shutter_Open_Only_If_Telescope_is_Parked_Card = True
                 f2.Def_DomeRadius.Text = 1500
                 f2.Def_DomeAzCounterFor360.Text = 3280
                 f2.Def_Shutter_Powered_By_Cable.CheckState = CheckState.Checked
@@ -153,31 +153,9 @@ Public Class Quick_Setup
         ' 5.
         f2.Def_Precision.Text = Math.Round(My.Settings.Def_DomeAzCounterFor360 / 720)
 
-        ' These cards replace the travel limits and inertia steps set above, so this block must
-        ' stay after both the dome-type presets and the limit lines.
-        If (Detected_Card_Type = Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_v09) Or _
-         (Detected_Card_Type = Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_v10) Or _
-         (Detected_Card_Type = Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_v11) Or _
-         (Detected_Card_Type = Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_v12) Then
-            f2.Def_DomeAzCounter_Max.Text = 9000
-            f2.Def_DomeAzCounter_Min.Text = -9000
-            f2.Def_Dome_Inertia_Calibration_Steps.Text = 100
-        End If
-
-        ' Set heater time for USB 2.x cards, disable it for other cards
-        Select Case (Detected_Card_Type)
-            Case Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_v20
-                f2.Heat_Card_2_0_Preset()
-            Case Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_v201
-                f2.Heat_Card_2_0_Preset()
-            Case Dome_TopLevel_Command.CardTypes.stMiveViaUSBCard_v21
-                f2.Heat_Card_2_1_Preset()
-            Case Else
-                f2.Heat_Disable()
-        End Select
 
         ' Write default values with table function
-        Dim write_default As New Dome_Types()
+        Dim write_default As New Class_Dome_Types()
         ' The inertia table defaults are chosen by the same dome-type text used for the presets
         ' above.
         write_default.Dome_Inertia_Table_Load_Default(Dome_Type.Text)
@@ -195,7 +173,7 @@ Public Class Quick_Setup
         Background_Worker_Stop_Dome_Command()
         Background_Worker_Stop_Dome_State()
 
-        DomeCardConnect_Top(True, Detected_Card_Type)
+        Dome_Card_Connect_Top(True, Detected_Card_Type)
 
         Background_Worker_Start_Dome_Command()
         Background_Worker_Start_Dome_State()
@@ -228,12 +206,10 @@ Public Class Quick_Setup
 
         ' The dome must start at home. The azimuth and rotate counters are zeroed here, so Enc=0
         ' means the home position for the moves below.
-        If card.Input(TInpRole.AtHome) = CheckState.Checked Then
+        If card(CardIo.TInpRole.Dome_At_Home) = CheckState.Checked Then
 
             Info("Step no. 2 - Ok. - Dome AtHome Sensor is On")
             Button_Done_2.Enabled = False
-            My.Settings.Def_Dome_Counter_Az = 0
-            card.CardResetCounter(My.Settings.Def_Sensor_Role_Number_01_Az_Counter)
             DomeAzCounter = 0
             My.Settings.Def_Dome_Counter_Rotate = 0
             card.CardRotateCounter_Reset()
@@ -244,7 +220,7 @@ Public Class Quick_Setup
 
             ' A link strength below 30 fails the step. Done 2 is re-enabled so the user can retry
             ' without restarting.
-            If card.Multimeter_LinkStrength_Get < 30 Then
+            If th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Shutter_Link_Value) < 30 Then
                 Info("-------------------------------------------------------")
                 Info("Step no. 2 - Bad - radio connection not works well")
                 Info("Step no. 2 - Inf - please check shutter part of the card")
@@ -269,10 +245,10 @@ Public Class Quick_Setup
             ' go idle.
             Pause_Soft(10000)
 
-            Wait_For_Dome_Action(TAction.DomeDoNothing, TAction.DomeDoNothing)
+            Wait_For_Dome_Action(Action_Command.Dome_Do_Nothing, Action_Command.Dome_Do_Nothing)
 
             ' The encoder must land within ±50 counts of the 200 target.
-            If Not InRange(150, 250, card.CardRotateCounter_Get) Then
+            If Not InRange(150, 250, card.CardRotateCounter_Read) Then
                 Info("Step no. 2 - Bad - check dome rotate motor and encoder")
                 Button_Done_2.Enabled = True
                 obj_dome.Connected = False
@@ -284,7 +260,7 @@ Public Class Quick_Setup
 
             ' At Enc=200 the dome is away from home, so an active home input here points to wiring
             ' or the NegativeHomeSensor setting.
-            If card.Input(TInpRole.AtHome) = CheckState.Checked Then
+            If card(CardIo.TInpRole.Dome_At_Home) = CheckState.Checked Then
 
                 Info("Step no. 2 - Bad - Your HomeSensor have a same problem")
                 Info("Step no. 2 - Inf - Check HomeSensor wires")
@@ -302,7 +278,7 @@ Public Class Quick_Setup
 
             Pause_Soft(2000)
 
-            Wait_For_Dome_Action(TAction.DomeDoNothing, TAction.DomeDoNothing)
+            Wait_For_Dome_Action(Action_Command.Dome_Do_Nothing, Action_Command.Dome_Do_Nothing)
 
             Info("Step no. 2 - Act - now rotate dome back to Enc=0")
 
@@ -310,10 +286,10 @@ Public Class Quick_Setup
 
             Pause_Soft(10000)
 
-            Wait_For_Dome_Action(TAction.DomeDoNothing, TAction.DomeDoNothing)
+            Wait_For_Dome_Action(Action_Command.Dome_Do_Nothing, Action_Command.Dome_Do_Nothing)
 
             ' Returning to 0 must also land within ±50 counts.
-            If Not InRange(-50, 50, card.CardRotateCounter_Get) Then
+            If Not InRange(-50, 50, card.CardRotateCounter_Read) Then
                 Info("Step no. 2 - Bad - check dome rotate motor and encoder")
                 Button_Done_2.Enabled = True
                 obj_dome.Connected = False
@@ -389,8 +365,8 @@ Public Class Quick_Setup
 
         Info("Step no. 4 - Act - Calibrate Dome Inertia")
 
-        Mode = TAction.Dome_Calibrate_Motor_Inertia
-        DomeAction_List_Add_Command(TAction.Dome_Calibrate_Motor_Inertia, 0, 0, "")
+        Mode = Action_Mode.Calibrate_Dome_Inertia
+        DomeAction_List_Add_Command(Action_Command.Dome_Calibrate_Motor_Inertia, 0, 0, "")
 
         Button_Calibration_Inertia.Enabled = False
         Button_Done_4.Enabled = False
@@ -399,7 +375,7 @@ Public Class Quick_Setup
         ' has returned to idle.
         Pause_Soft(10000)
 
-        Wait_For_Dome_Action(TAction.DomeDoNothing, TAction.DomeDoNothing)
+        Wait_For_Dome_Action(Action_Command.Dome_Do_Nothing, Action_Command.Dome_Do_Nothing)
 
         Button_Done_4.Enabled = True
 
@@ -422,8 +398,8 @@ Public Class Quick_Setup
             Info("Step no. 3 - Act - calibrate dome encoder")
 
             waitForHomeSensor = False
-            DomeAction_List_Add_Command(TAction.Dome_Calibrate, 0, 0, "")
-            Mode = TAction.Dome_Calibrate
+            DomeAction_List_Add_Command(Action_Command.Dome_Calibrate_Encoder, 0, 0, "")
+            Mode = Action_Mode.Calibrate_Encoder
 
             Pause_Soft(1000)
 
@@ -432,7 +408,7 @@ Public Class Quick_Setup
 
             Pause_Soft(10000)
 
-            Wait_For_Dome_Action(TAction.DomeDoNothing, TAction.DomeDoNothing)
+            Wait_For_Dome_Action(Action_Command.Dome_Do_Nothing, Action_Command.Dome_Do_Nothing)
 
             Dim obj_dome As New ASCOM.SolraVex.Dome
 
@@ -446,7 +422,7 @@ Public Class Quick_Setup
 
             Pause_Soft(10000)
 
-            Wait_For_Dome_Action(TAction.DomeDoNothing, TAction.DomeDoNothing)
+            Wait_For_Dome_Action(Action_Command.Dome_Do_Nothing, Action_Command.Dome_Do_Nothing)
 
             Info("Step no. 3 - Ok. - dome derotated ")
             Button_Done_3.Enabled = True

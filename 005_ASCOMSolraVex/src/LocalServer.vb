@@ -1,0 +1,101 @@
+' The local server that serves Dome, Switch, SafetyMonitor and ObservingConditions: its start (Sub Main),
+' the base class of the served classes and the attribute naming them. With no COM here the served classes
+' are made in-process by their clients (CreateObject/ProgID).
+
+''' <summary>
+''' Names a class the local server serves.
+''' </summary>
+<AttributeUsage(AttributeTargets.Class)>
+Public Class ServedClassNameAttribute
+    Inherits Attribute
+
+    Public ReadOnly Property DisplayName As String
+
+    Public Sub New(ByVal servedClassName As String)
+        DisplayName = servedClassName
+    End Sub
+End Class
+
+''' <summary>
+''' The Dome driver's members as the local server hands them out: the IDomeV2 members again.
+''' </summary>
+Public Interface IMiveViaLSInterface
+    Inherits Global.ASCOM.DeviceInterface.IDomeV2
+    Property Connected As Boolean
+    Sub AbortSlew()
+    ReadOnly Property Altitude As Double
+    ReadOnly Property AtHome As Boolean
+    ReadOnly Property AtPark As Boolean
+    ReadOnly Property Azimuth As Double
+    ReadOnly Property CanFindHome As Boolean
+    ReadOnly Property CanPark As Boolean
+    ReadOnly Property CanSetAltitude As Boolean
+    ReadOnly Property CanSetAzimuth As Boolean
+    ReadOnly Property CanSetPark As Boolean
+    ReadOnly Property CanSetShutter As Boolean
+    ReadOnly Property CanSlave As Boolean
+    ReadOnly Property CanSyncAzimuth As Boolean
+    Sub CommandBlind(ByVal Command As String, Optional ByVal Raw As Boolean = False)
+    Function CommandBool(ByVal Command As String, Optional ByVal Raw As Boolean = False) As Boolean
+    Function CommandString(ByVal Command As String, Optional ByVal Raw As Boolean = False) As String
+    ReadOnly Property Description As String
+    ReadOnly Property DriverInfo As String
+    ReadOnly Property DriverVersion As String
+    ReadOnly Property InterfaceVersion As Short
+    ReadOnly Property Name As String
+    Sub CloseShutter()
+    Sub OpenShutter()
+    Sub Park()
+    Sub FindHome()
+    Sub SetPark()
+    Sub SetupDialog()
+    ReadOnly Property ShutterStatus As Global.ASCOM.DeviceInterface.ShutterState
+    Property Slaved As Boolean
+    ReadOnly Property Slewing As Boolean
+    Sub SlewToAltitude(ByVal Altitude As Double)
+    Sub SlewToAzimuth(ByVal Azimuth As Double)
+    Sub SyncToAzimuth(ByVal Azimuth As Double)
+    ReadOnly Property SupportedActions As ArrayList
+    Function Action(ByVal ActionName As String, ByVal ActionParameters As String) As String
+    Sub Dispose()
+End Interface
+
+Namespace LocalServer.ASCOM.SolraVex
+
+    ''' <summary>
+    ''' Base of every served class: counts the objects the server has handed out.
+    ''' </summary>
+    Public MustInherit Class ReferenceCountedObjectBase
+        Private Shared s_objectCount As Integer = 0
+
+        Public Shared ReadOnly Property ObjectCount As Integer
+            Get
+                Return s_objectCount
+            End Get
+        End Property
+
+        Public Sub New()
+            Threading.Interlocked.Increment(s_objectCount)
+        End Sub
+
+        Protected Overrides Sub Finalize()
+            Threading.Interlocked.Decrement(s_objectCount)
+            MyBase.Finalize()
+        End Sub
+    End Class
+
+    Friend Module Server
+
+        ''' <summary>
+        ''' Creates the main window (its constructor starts the driver, hands the command line to
+        ''' Command_Line_Procesor and shows the window) and runs the message loop until it closes.
+        ''' </summary>
+        <STAThread()>
+        Sub Main()
+            Application.EnableVisualStyles()
+            Application.Run(New MiveViaMain())
+        End Sub
+
+    End Module
+
+End Namespace
