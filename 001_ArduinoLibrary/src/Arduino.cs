@@ -313,7 +313,14 @@ namespace ArduinoLibrary
 
             //clamshell only
             moveClamshell,
-            stopClamshell
+            stopClamshell,
+
+            // power switch: card clock and relay on/off times
+            getBootloaderVersion,
+            setCardTime,
+            getCardTime,
+            setRelayOnOffTime,
+            clear_on_off_time
         }
 
         public enum command_error_status
@@ -1795,6 +1802,69 @@ namespace ArduinoLibrary
             execute_lock = false;
 
             return Result;
+        }
+
+        //======================================
+        // POWER SWITCH
+        //======================================
+
+        /// <summary>
+        /// The part of a reply after its last '|', as "5.6" from "getFirmwareVersion | getFirmwareVersion|OK|5.6".
+        /// </summary>
+        private static String Reply_Value(String result)
+        {
+            return result.Substring(result.LastIndexOf('|') + 1);
+        }
+
+        public String getBootloaderVersion(Boards board)
+        {
+            String KQ = Reply_Value(execute(arduinodevice, board, Command_ToString(Commands.getBootloaderVersion)));
+            if (last_command_Error_Status != command_error_status.no_Error) KQ = "?";
+            return KQ;
+        }
+
+        /// <summary>
+        /// The card clock runs in UTC, sent and read as seconds since 1970-01-01.
+        /// </summary>
+        public String setCardTime(Arduino card, Boards board)
+        {
+            long seconds = (long)(DateTime.UtcNow - new DateTime(1970, 1, 1)).TotalSeconds;
+            return card.execute(card.arduinodevice, board, Command_ToString(Commands.setCardTime, seconds.ToString()));
+        }
+
+        /// <summary>
+        /// An unreadable reply gives 1970-01-01 00:00:00, the time of a card whose clock was never set.
+        /// </summary>
+        public DateTime GetCardTime(Arduino card, Boards board)
+        {
+            long seconds = 0;
+            long.TryParse(Reply_Value(card.execute(card.arduinodevice, board, Command_ToString(Commands.getCardTime))), out seconds);
+            return new DateTime(1970, 1, 1).AddSeconds(seconds);
+        }
+
+        /// <summary>
+        /// The offset of this computer's local time from UTC, to be added to GetCardTime.
+        /// </summary>
+        public TimeSpan TimeZone()
+        {
+            return TimeZoneInfo.Local.GetUtcOffset(DateTime.Now);
+        }
+
+        /// <summary>
+        /// on and off are local "HH:mm" times and go to the card as minutes of its UTC day;
+        /// a blank or unreadable time goes as -1, which switches nothing.
+        /// </summary>
+        public String SetRelayOnOffTime(Arduino card, Boards board, pins_Relays relay, String on, String off)
+        {
+            return card.execute(card.arduinodevice, board, Command_ToString(Commands.setRelayOnOffTime, ((int)relay).ToString(), Card_Minutes(on), Card_Minutes(off)));
+        }
+
+        private String Card_Minutes(String local_time)
+        {
+            TimeSpan t;
+            if (local_time == null || !TimeSpan.TryParse(local_time.Trim(), out t) || t.TotalMinutes >= 1440 || t.Ticks < 0) return "-1";
+            int minutes = ((int)(t.TotalMinutes - TimeZone().TotalMinutes) % 1440 + 1440) % 1440;
+            return minutes.ToString();
         }
     }
 }

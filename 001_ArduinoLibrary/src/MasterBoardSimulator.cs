@@ -217,7 +217,32 @@ namespace ArduinoLibrary
             }
             double res = th12.Th() / 255.75447570332477;
             InpA[0] = res;
+
+            // On the first poll in a minute of the card day that a relay's on or off time names,
+            // that relay is switched.
+            int minute = (int)(CardTime() / 60 % 1440);
+            if (minute != lastTimedMinute)
+            {
+                lastTimedMinute = minute;
+                for (int i = 0; i < Relays.Length; i++)
+                {
+                    if (RelayOnTime[i] == minute) Relays[i] = true;
+                    if (RelayOffTime[i] == minute) Relays[i] = false;
+                }
+            }
         }
+
+        // The card clock: seconds since 1970-01-01 UTC, counting from 0 until setCardTime.
+        private long cardTimeSet = 0;
+        private DateTime cardTimeSetAt = DateTime.UtcNow;
+        private long CardTime()
+        {
+            return cardTimeSet + (long)(DateTime.UtcNow - cardTimeSetAt).TotalSeconds;
+        }
+        // Minutes of the card day per relay; -1 switches nothing.
+        private int[] RelayOnTime = new int[] { -1, -1, -1, -1, -1, -1, -1, -1, -1 };
+        private int[] RelayOffTime = new int[] { -1, -1, -1, -1, -1, -1, -1, -1, -1 };
+        private int lastTimedMinute = -1;
 
         int loopCounter = 0;
         public string execute(string command)
@@ -274,6 +299,15 @@ namespace ArduinoLibrary
                     directionDome = directions.CCW;
                 }
                 res = Arduino.Command_ToString(Arduino.Commands.findHome) + "|OK|";
+            }
+            if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.getCardTime).ToLower())
+            {
+                res = Arduino.Command_ToString(Arduino.Commands.getCardTime) + "|OK|" + CardTime().ToString();
+            }
+            if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.clear_on_off_time).ToLower())
+            {
+                for (int i = 0; i < Relays.Length; i++) { RelayOnTime[i] = -1; RelayOffTime[i] = -1; }
+                res = command + "|OK|";
             }
             if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.clearEmergencys).ToLower())
             {
@@ -394,6 +428,20 @@ namespace ArduinoLibrary
                 }
                 if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.setLogging).ToLower())
                 {
+                    res = command + "|OK|";
+                }
+                if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.setCardTime).ToLower())
+                {
+                    cardTimeSet = Convert.ToInt64(command_Params[1]);
+                    cardTimeSetAt = DateTime.UtcNow;
+                    res = command + "|OK|";
+                }
+                if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.setRelayOnOffTime).ToLower())
+                {
+                    // "setRelayOnOffTime=8:450:-1": relay 1..9, then on and off minutes of the card day.
+                    int relay = Convert.ToInt16(command_Params[1]) - 1;
+                    RelayOnTime[relay] = Convert.ToInt16(command_Params[2]);
+                    RelayOffTime[relay] = Convert.ToInt16(command_Params[3]);
                     res = command + "|OK|";
                 }
             }

@@ -101,13 +101,9 @@ Public Class EvvoBex
                 If command = "?" Or command = "/?" Or command = "help" Or command = "/help" Then
                     Dim msg As String = ""
                     msg &= "Commands:" & vbNewLine
-                    msg &= "REL_1_ON" & vbNewLine
-                    msg &= "REL_1_OFF" & vbNewLine
-                    msg &= "REL_1_Reset" & vbNewLine
-                    msg &= "REL_2_ON" & vbNewLine
-                    msg &= "REL_2_OFF" & vbNewLine
-                    msg &= "REL_3_ON" & vbNewLine
-                    msg &= "REL_3_OFF" & vbNewLine
+                    For i As Integer = 1 To 9
+                        msg &= "REL_" & i & "_ON" & vbNewLine & "REL_" & i & "_OFF" & vbNewLine & "REL_" & i & "_Reset" & vbNewLine
+                    Next
                     msg &= "for eq. MiveVia IP Power.exe REL_1_ON" & vbNewLine
                     msg &= "for eq. MiveVia IP Power.exe REL_1_OFF" & vbNewLine
                     msg &= "for eq. MiveVia IP Power.exe REL_1_RESET" & vbNewLine
@@ -136,7 +132,7 @@ Public Class EvvoBex
         Text = "Power: " & My.Settings.Def_Device_Name
         If My.Settings.ConnectOnStart Then
             Connect(False)
-            arduinoCard.setCardTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current)
+            arduinoCard.setCardTime(arduinoCard, arduinoCard.DetectedBoardMode)
             Set_Relay_On_Time(REL_1_TimeOn, REL_1_TimeOff)
             Set_Relay_On_Time(REL_2_TimeOn, REL_2_TimeOff)
             Set_Relay_On_Time(REL_3_TimeOn, REL_3_TimeOff)
@@ -146,7 +142,7 @@ Public Class EvvoBex
             Set_Relay_On_Time(REL_7_TimeOn, REL_7_TimeOff)
             Set_Relay_On_Time(REL_8_TimeOn, REL_8_TimeOff)
             Set_Relay_On_Time(REL_9_TimeOn, REL_9_TimeOff)
-            Label_Card_Time.Text = Format(arduinoCard.GetCardTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current) + arduinoCard.TimeZone(), "HH:mm:ss")
+            Label_Card_Time.Text = Format(arduinoCard.GetCardTime(arduinoCard, arduinoCard.DetectedBoardMode) + arduinoCard.TimeZone(), "HH:mm:ss")
             Timer_Thick_Start_Location = Label_Time_Thick.Location
         End If
 
@@ -170,8 +166,8 @@ Public Class EvvoBex
         If arduinoCard Is Nothing Then Exit Sub
         Try
             If arduinoCard.Connected Then
-                Dim cmd As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.state_relay)
-                Dim ss As String = arduinoCard.execute(arduinoCard.arduinodevice, ArduinoLibrary.Arduino.Boards.current, cmd)
+                Dim cmd As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getStatus)
+                Dim ss As String = arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, cmd)
                 Display_On_Off_Buttons_State()
             End If
         Catch ex As Exception
@@ -395,7 +391,7 @@ Public Class EvvoBex
         arduinoCard.arduinodevice.com_port_name = My.Settings.def_COM_Port
         arduinoCard.arduinodevice.communication_mode = Get_Communication_Mode(My.Settings.def_Communication_Mode)
         arduinoCard.Connect(arduinoCard.arduinodevice, cardError)
-        If cardError <> Arduino.command_error_status.OK Then
+        If cardError <> Arduino.command_error_status.no_Error Then
             If displayMessage Then MsgBox("Card connection error", vbOKOnly + vbExclamation)
             Pause_Soft(2000)
         End If
@@ -405,9 +401,9 @@ Public Class EvvoBex
                 Button_Connect.Enabled = False
                 Button_Disconnect.Enabled = True
                 GroupBox_CardInfo.Enabled = True
-                Label_Firmware_Ver.Text = "Firmware: " & arduinoCard.getFirmwareVersion(ArduinoLibrary.Arduino.Boards.current)
-                Label_Bootloader_Version.Text = "Bootloader: " & arduinoCard.getBootloaderVersion(ArduinoLibrary.Arduino.Boards.current)
-                Label_Mode.Text = "Mode: " & arduinoCard.getMode(ArduinoLibrary.Arduino.Boards.current)
+                Label_Firmware_Ver.Text = "Firmware: " & arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, Arduino.Command_ToString(Arduino.Commands.getFirmwareVersion)).Split("|"c).Last
+                Label_Bootloader_Version.Text = "Bootloader: " & arduinoCard.getBootloaderVersion(arduinoCard.DetectedBoardMode)
+                Label_Mode.Text = "Mode: " & arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, Arduino.Command_ToString(Arduino.Commands.getMode)).Split("|"c).Last
                 ' The connected path returns here, so button states are first filled in by the
                 ' next Timer_Status tick.
                 Exit Sub
@@ -433,7 +429,7 @@ Public Class EvvoBex
         ' With the normally-closed setting, the requested state is inverted and current_state is
         ' forced to its opposite. The skip checks below therefore never drop a command for this
         ' relay. The display side inverts button 1, which RelayNum_To_Card_Relay_Number maps to
-        ' Rel_8.
+        ' Power_Reset (8).
         If relayNumber = 8 And My.Settings.def_REL_8_NC Then
             If state = "ON" Then
                 state = "OFF"
@@ -453,12 +449,12 @@ Public Class EvvoBex
             cmd = ""
             Select Case state.ToUpper
                 Case "ON"
-                    cmd = Arduino.Command_ToString(Arduino.Commands.relay_on)
+                    cmd = Arduino.Command_ToString(Arduino.Commands.switchOnRelay)
                 Case "OFF"
-                    cmd = Arduino.Command_ToString(Arduino.Commands.relay_off)
+                    cmd = Arduino.Command_ToString(Arduino.Commands.switchOffRelay)
             End Select
             cmd = cmd & "=" & relayNumber
-            Dim cs = arduinoCard.execute(arduinoCard.arduinodevice, ArduinoLibrary.Arduino.Boards.current, cmd)
+            Dim cs = arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, cmd)
             ' Each command sent costs a 500 ms pause; the reply in cs is not read.
             Pause_Soft(500)
             Relay_State(scope_relay_no) = (state = "ON")
@@ -473,15 +469,15 @@ Public Class EvvoBex
     Private Function RelayNum_To_Card_Relay_Number(ByVal button_number As Integer) As Arduino.pins_Relays
         Dim r As Arduino.pins_Relays = Nothing
         Select Case button_number
-            Case 1 : r = Arduino.pins_Relays.Rel_8
-            Case 2 : r = Arduino.pins_Relays.Rel_7
-            Case 3 : r = Arduino.pins_Relays.Rel_9
-            Case 4 : r = Arduino.pins_Relays.Rel_3
-            Case 5 : r = Arduino.pins_Relays.Rel_4
-            Case 6 : r = Arduino.pins_Relays.Rel_1
-            Case 7 : r = Arduino.pins_Relays.Rel_2
-            Case 8 : r = Arduino.pins_Relays.Rel_5
-            Case 9 : r = Arduino.pins_Relays.Rel_6
+            Case 1 : r = Arduino.pins_Relays.Power_Reset
+            Case 2 : r = Arduino.pins_Relays.Telescope_Light
+            Case 3 : r = Arduino.pins_Relays.CCD_Fan
+            Case 4 : r = Arduino.pins_Relays.InBox_Heater
+            Case 5 : r = Arduino.pins_Relays.Motor_Heater
+            Case 6 : r = Arduino.pins_Relays.CW_Close
+            Case 7 : r = Arduino.pins_Relays.CCW_Open
+            Case 8 : r = Arduino.pins_Relays.PWM_1
+            Case 9 : r = Arduino.pins_Relays.PWM_2
         End Select
         Return r
     End Function
@@ -491,15 +487,15 @@ Public Class EvvoBex
     Private Function Card_Relay_Number_To_RelayNum(ByVal card_pin As Arduino.pins_Relays) As Integer
         Dim r As Integer = Nothing
         Select Case card_pin
-            Case Arduino.pins_Relays.Rel_8 : r = 1
-            Case Arduino.pins_Relays.Rel_7 : r = 2
-            Case Arduino.pins_Relays.Rel_9 : r = 3
-            Case Arduino.pins_Relays.Rel_3 : r = 4
-            Case Arduino.pins_Relays.Rel_4 : r = 5
-            Case Arduino.pins_Relays.Rel_1 : r = 6
-            Case Arduino.pins_Relays.Rel_2 : r = 7
-            Case Arduino.pins_Relays.Rel_5 : r = 8
-            Case Arduino.pins_Relays.Rel_6 : r = 9
+            Case Arduino.pins_Relays.Power_Reset : r = 1
+            Case Arduino.pins_Relays.Telescope_Light : r = 2
+            Case Arduino.pins_Relays.CCD_Fan : r = 3
+            Case Arduino.pins_Relays.InBox_Heater : r = 4
+            Case Arduino.pins_Relays.Motor_Heater : r = 5
+            Case Arduino.pins_Relays.CW_Close : r = 6
+            Case Arduino.pins_Relays.CCW_Open : r = 7
+            Case Arduino.pins_Relays.PWM_1 : r = 8
+            Case Arduino.pins_Relays.PWM_2 : r = 9
         End Select
         Return r
     End Function
@@ -694,6 +690,7 @@ Public Class EvvoBex
     ''' Runs when either time box loses focus and sends both times of that relay to the card.
     ''' </summary>
     Private Sub Time_On_Off_TextChanged(sender As Object, e As EventArgs) Handles REL_8_TimeOn.Leave, REL_7_TimeOn.Leave, REL_6_TimeOn.Leave, REL_9_TimeOn.Leave, REL_5_TimeOn.Leave, REL_4_TimeOn.Leave, REL_3_TimeOn.Leave, REL_2_TimeOn.Leave, REL_1_TimeOn.Leave, REL_9_TimeOff.Leave, REL_8_TimeOff.Leave, REL_7_TimeOff.Leave, REL_6_TimeOff.Leave, REL_5_TimeOff.Leave, REL_4_TimeOff.Leave, REL_3_TimeOff.Leave, REL_2_TimeOff.Leave, REL_1_TimeOff.Leave
+        If arduinoCard Is Nothing Then Exit Sub
         Dim relay_no As Integer = Get_Button_Number(sender)
         Dim new_relay_no As Arduino.pins_Relays = Nothing
         new_relay_no = RelayNum_To_Card_Relay_Number(relay_no)
@@ -701,29 +698,29 @@ Public Class EvvoBex
         Select Case relay_no
 
             Case 1
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_1_TimeOn.Text, REL_1_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_1_TimeOn.Text, REL_1_TimeOff.Text)
             Case 2
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_2_TimeOn.Text, REL_2_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_2_TimeOn.Text, REL_2_TimeOff.Text)
             Case 3
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_3_TimeOn.Text, REL_3_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_3_TimeOn.Text, REL_3_TimeOff.Text)
             Case 4
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_4_TimeOn.Text, REL_4_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_4_TimeOn.Text, REL_4_TimeOff.Text)
             Case 5
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_5_TimeOn.Text, REL_5_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_5_TimeOn.Text, REL_5_TimeOff.Text)
             Case 6
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_6_TimeOn.Text, REL_6_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_6_TimeOn.Text, REL_6_TimeOff.Text)
             Case 7
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_7_TimeOn.Text, REL_7_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_7_TimeOn.Text, REL_7_TimeOff.Text)
             Case 8
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_8_TimeOn.Text, REL_8_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_8_TimeOn.Text, REL_8_TimeOff.Text)
             Case 9
-                arduinoCard.SetRelayOnOffTime(arduinoCard, ArduinoLibrary.Arduino.Boards.current, new_relay_no, REL_9_TimeOn.Text, REL_9_TimeOff.Text)
+                arduinoCard.SetRelayOnOffTime(arduinoCard, arduinoCard.DetectedBoardMode, new_relay_no, REL_9_TimeOn.Text, REL_9_TimeOff.Text)
         End Select
 
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Label_Card_Time.Text = Format(arduinoCard.GetCardTime(arduinoCard, ArduinoLibrary.Arduino.Boards.SD_ROLLOFF) + arduinoCard.TimeZone(), "HH:mm:ss")
+        Label_Card_Time.Text = Format(arduinoCard.GetCardTime(arduinoCard, arduinoCard.DetectedBoardMode) + arduinoCard.TimeZone(), "HH:mm:ss")
     End Sub
 
     Private Sub Button_Clear_On_Off_Time_Click(sender As Object, e As EventArgs) Handles Button_Clear_On_Off_Time.Click
@@ -749,7 +746,8 @@ Public Class EvvoBex
         REL_8_TimeOff.Text = ""
         REL_9_TimeOff.Text = ""
 
-        Dim a As String = arduinoCard.execute(arduinoCard.arduinodevice, ArduinoLibrary.Arduino.Boards.current, ArduinoLibrary.Arduino.Commands.clear_on_off_time.ToString)
+        If arduinoCard Is Nothing Then Exit Sub
+        Dim a As String = arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, ArduinoLibrary.Arduino.Commands.clear_on_off_time.ToString)
 
     End Sub
 
