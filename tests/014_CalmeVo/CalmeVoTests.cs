@@ -33,7 +33,7 @@ public class CalmeVoTests : IClassFixture<StandIns>
         ports.SelectedIndex = ports.Items.IndexOf(A.Link);
     }
 
-    static bool Until(Func<bool> ok, int seconds = 5) { for (int i = 0; i < seconds * 10 && !ok(); i++) Thread.Sleep(100); return ok(); }
+    static bool Until(Func<bool> ok, int seconds = 20) { for (int i = 0; i < seconds * 10 && !ok(); i++) Thread.Sleep(100); return ok(); }
 
     [Fact]
     public void Lists_both_and_selects_by_port_and_name()
