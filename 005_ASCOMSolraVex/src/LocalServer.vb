@@ -87,13 +87,17 @@ Namespace LocalServer.ASCOM.SolraVex
     Friend Module Server
 
         ''' <summary>
-        ''' Creates the main window (its constructor starts the driver, hands the command line to
-        ''' Command_Line_Procesor and shows the window) and runs the message loop until it closes.
+        ''' Creates the main window through the Dome driver (the window's constructor starts the driver
+        ''' and shows it), hands the command line to the driver's command processor and runs the
+        ''' message loop until the window closes.
         ''' </summary>
         <STAThread()>
-        Sub Main()
+        Sub Main(args As String())
             Application.EnableVisualStyles()
-            Application.Run(New MiveViaMain())
+            Dim driver As New Dome()
+            Dim window As Form = driver.Form
+            driver.ProcessParameters(args)
+            Application.Run(window)
         End Sub
 
     End Module

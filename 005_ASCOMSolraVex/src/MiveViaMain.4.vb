@@ -121,8 +121,6 @@ Partial Public Class MiveViaMain
 
         Analize_Number_Format()
 
-        Command_Line_Procesor(Nothing)
-
     End Sub
 
     Private Sub MyLoad()

@@ -1,0 +1,39 @@
+Imports System.Threading
+
+<Collection("005")>
+Public Class M1FinishTests
+
+    ' The start as Sub Main makes it, on default settings (Dome card on the DomeSimulator): the
+    ' command line "Dome_GoToAzPosition 2" moves the simulated dome to 2 degrees.
+    <Fact>
+    Public Sub CommandLineGoToMovesTheSimulatedDome()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "m1f-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", dir)
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", IO.Path.Combine(dir, "Profile.xml"))
+        Dim az As Double = -1
+        Dim failure As Exception = Nothing
+        Dim t As New Thread(
+            Sub()
+                Try
+                    Dim driver As New Global.ASCOM.SolraVex.Dome()
+                    Dim window As Form = driver.Form
+                    driver.ProcessParameters({"Dome_GoToAzPosition", "2"})
+                    Dim until As Date = Now.AddSeconds(90)
+                    Do
+                        Application.DoEvents()
+                        Thread.Sleep(50)
+                        az = driver.Azimuth
+                    Loop Until Math.Abs(az - 2) < 0.2 Or Now > until
+                    driver.Dispose()
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        Assert.Null(failure)
+        Assert.InRange(az, 1.8, 2.2)
+    End Sub
+
+End Class
