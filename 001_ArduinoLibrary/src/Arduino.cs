@@ -448,9 +448,10 @@ namespace ArduinoLibrary
 
         private CredentialCache cache = null;
 
-        private ClamshellBoardSimulator ClamshellBoardSimulator = new ClamshellBoardSimulator();
-        private RollOffRoofBoardSimulator RollOffRoofBoardSimulator = new RollOffRoofBoardSimulator();
-        private DomeBoardSimulator DomeBoardSimulator = new DomeBoardSimulator();
+        // One simulated board of each kind per process, as one card answers every connection to it.
+        private static ClamshellBoardSimulator ClamshellBoardSimulator = new ClamshellBoardSimulator();
+        private static RollOffRoofBoardSimulator RollOffRoofBoardSimulator = new RollOffRoofBoardSimulator();
+        private static DomeBoardSimulator DomeBoardSimulator = new DomeBoardSimulator();
 
         //======================================
         // Helpers

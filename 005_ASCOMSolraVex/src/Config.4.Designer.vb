@@ -616,7 +616,7 @@ Partial Class Config
         'Def_telescopeWakeUpPause
         '
         Me.Def_telescopeWakeUpPause.Location = New System.Drawing.Point(136, 40)
-        Me.Def_telescopeWakeUpPause.Name = "Def_telescopeWakeUpPause"
+        Me.Def_telescopeWakeUpPause.Name = "Def_TelescopeWakeUpPause"
         Me.Def_telescopeWakeUpPause.Size = New System.Drawing.Size(50, 20)
         Me.Def_telescopeWakeUpPause.TabIndex = 23
         Me.Def_telescopeWakeUpPause.Text = "2"

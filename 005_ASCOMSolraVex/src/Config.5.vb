@@ -67,17 +67,18 @@ Partial Public Class Config
 
         SaveSettings()          'Zapisz obecne ant zeby imiona plikow byly ok
 
-        ' Default files are named after the dome type, not the card type, with spaces made
-        ' underscores. For example, "Dome A" gives "Dome_A.ini" and
-        ' "Dome_A_DomeInertia_Table.txt".
+        ' The default ini is named after the card type, with spaces made underscores, and the
+        ' inertia table after the dome type, as Class_Dome_Types names it. For example,
+        ' "MiveVia Arduino Dome v10 f13" gives "MiveVia_Arduino_Dome_v10_f13.ini" and "MiveVia 3M"
+        ' gives "MiveVia_DomeInertia_Table_3M.txt".
         Def_Card_Type_String = Def_Dome_Type.Text.Replace(" ", "_")                ' Replace spaces with underscores
         Dim Def_Card_Sn_String As String = Def_Card_Type.Text.Replace(" ", "_")
         ' The date goes into the backup name, giving "<table name>_yyyy-MM-dd.txt".
         Dim everyday As String = Format(Now, "yyyy-MM-dd")                       'zawsze aktualna data
 
 
-        Dim DefFileName = My.Computer.FileSystem.GetParentPath(My.Application.Info.DirectoryPath) & "\_Def_Config_Files\" & Def_Card_Type_String & ".ini"
-        Dim pfname_Inertia = My.Computer.FileSystem.GetParentPath(My.Application.Info.DirectoryPath) & "\_Def_Config_Files\" & Def_Card_Type_String & "_DomeInertia_Table.txt"
+        Dim DefFileName = My.Computer.FileSystem.GetParentPath(My.Application.Info.DirectoryPath) & "\_Def_Config_Files\" & Def_Card_Sn_String & ".ini"
+        Dim pfname_Inertia = My.Computer.FileSystem.GetParentPath(My.Application.Info.DirectoryPath) & "\_Def_Config_Files\MiveVia_DomeInertia_Table_" & Def_Dome_Type.Text.Replace("MiveVia ", "").Replace(" ", "") & ".txt"
 
         Try
             ' A failed backup is ignored and the old table is still deleted below. CopyFile does
@@ -107,6 +108,7 @@ Partial Public Class Config
 
         End Try
         My.Settings.Reset()                                                                                     ' Reset setting to default  
+        LoadSettings()
         Settings_Load_From_File(DefFileName)
         ' If the chosen config file does not exist, saving falls back to a fixed ini in the parent
         ' of the application folder.
@@ -269,9 +271,9 @@ Partial Public Class Config
     End Sub
 
     Private Sub Def_WeatherScanInterval_TextChanged(sender As Object, e As EventArgs) Handles Def_WeatherScanInterval.TextChanged
-        If m_Weather IsNot Nothing Then
-            ' Applied at once only when the weather object exists. Empty or non-numeric text makes
-            ' CInt throw.
+        If m_Weather IsNot Nothing AndAlso IsNumeric(Def_WeatherScanInterval.Text) Then
+            ' Applied at once only when the weather object exists and the text is a number (the
+            ' mask raises this event with prompt characters while the form is built).
             m_Weather.RefreshInterval = CInt(Def_WeatherScanInterval.Text)
             zn_DefUpdated = True
         End If
@@ -461,13 +463,11 @@ Partial Public Class Config
     End Sub
 
     Private Sub Button_Reg_ASCOM_Click(sender As Object, e As EventArgs) Handles Button_Reg_ASCOM.Click
-        Dim filename As String = App_Root_Directory & "\Driver_LS\_ASCOM_Local_Server_Register.bat"
-        Dim proc As Process = Process.Start(filename)
+        ASCOM_Local_Server_Register(True)
     End Sub
 
     Private Sub Button_UnReg_ASCOM_Click(sender As Object, e As EventArgs) Handles Button_UnReg_ASCOM.Click
-        Dim filename As String = App_Root_Directory & "\Driver_LS\_ASCOM_Local_Server_UnRegister.bat"
-        Dim proc As Process = Process.Start(filename)
+        ASCOM_Local_Server_Register(False)
     End Sub
 
     Private Sub reset_Soft_Master_Click(sender As Object, e As EventArgs) Handles reset_Soft_Master.Click

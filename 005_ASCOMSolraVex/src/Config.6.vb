@@ -286,9 +286,9 @@ Partial Public Class Config
     ''' </summary>
     Private Sub DataGridView_Thermostates_Double() Handles DataGridView_Thermostates.CellValueChanged, DataGridView_Thermostates.CellLeave
         Dim Label As Class_Thermometers.Thermometer_Id
-        ' An empty grid has no current row to read, so nothing is saved when the filter leaves no
-        ' rows.
-        If DataGridView_Thermostates.Rows.Count > 0 Then
+        ' A grid with no current row (empty, or being filled) has nothing to read, so nothing is
+        ' saved.
+        If DataGridView_Thermostates.CurrentRow IsNot Nothing Then
             Dim Col1 As Object = DataGridView_Thermostates.CurrentRow.Cells(0).Value
             Label = th.Get_Thermometer_Id(Col1)
             ' The combo index is used directly as a Thermometer_Id. This holds only while the
