@@ -1,0 +1,143 @@
+Imports System.Reflection
+Imports ASCOM.SolraVex
+
+' The settings window's jobs, run through Config and the program's module as the window calls them.
+<Collection("005")>
+Public Class M3Tests
+
+    Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
+    Private ReadOnly Prog As Assembly = GetType(Config).Assembly
+    Private ReadOnly Settings As Object = Prog.GetType("ASCOM.SolraVex.My.MySettings").GetProperty("Default", Any).GetValue(Nothing)
+
+    Private Function Setting(name As String) As Object
+        Return Settings.GetType().GetProperty("Item").GetValue(Settings, {name})
+    End Function
+
+    Private Function Modul(name As String) As Object
+        Return Prog.GetType("ASCOM.SolraVex.Dome_TopLevel_Command").GetField(name, Any).GetValue(Nothing)
+    End Function
+
+    Private Shared Function Ctl(f As Form, name As String) As Control
+        Return f.Controls.Find(name, True)(0)
+    End Function
+
+    ' Answers OK to every My_Msg_Box the job shows while it runs.
+    Private Shared Sub Answering(job As Action)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of My_Message_Form)().ToList().ForEach(Sub(m) m.DialogResult = DialogResult.OK)
+        t.Start()
+        Try
+            job()
+        Finally
+            t.Dispose()
+        End Try
+    End Sub
+
+    Public Sub New()
+        ' The INI reader stand-in is found beside the program when no library path names it.
+        Dim so As String = IO.Path.GetFullPath(IO.Path.Combine(AppContext.BaseDirectory, "../../../../../stubs/kernel32/libkernel32.so"))
+        Dim here As String = IO.Path.Combine(IO.Path.GetDirectoryName(Prog.Location), "libkernel32.so")
+        If IO.File.Exists(so) AndAlso Not IO.File.Exists(here) Then IO.File.Copy(so, here)
+        ' The default config files go where the program looks for them (a runner may shadow-copy it).
+        Dim defaults As String = IO.Path.Combine(CStr(Modul("App_Root_Directory")), "_Def_Config_Files")
+        IO.Directory.CreateDirectory(defaults)
+        For Each file In IO.Directory.GetFiles(IO.Path.Combine(AppContext.BaseDirectory, "../_Def_Config_Files"))
+            IO.File.Copy(file, IO.Path.Combine(defaults, IO.Path.GetFileName(file)), True)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndLoadCopyEachControlToItsSettingAndBack()
+        Using f As New Config
+            Ctl(f, "Def_DomeRadius").Text = "1777"
+            CType(Ctl(f, "Def_TelescopeWakeUpPause"), TextBox).Text = "7"
+            f.SaveSettings()
+            Assert.Equal(1777.0, CDbl(Setting("Def_DomeRadius")))
+            Ctl(f, "Def_DomeRadius").Text = "1"
+            f.LoadSettings()
+            Assert.Equal("1777", Ctl(f, "Def_DomeRadius").Text)
+            Assert.Equal("7", Ctl(f, "Def_TelescopeWakeUpPause").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SettingsFileSavedThenLoadedRestoresTheControls()
+        Dim file As String = IO.Path.GetTempFileName()
+        Using f As New Config
+            Ctl(f, "Def_DomeRadius").Text = "1500"
+            f.Settings_Save_To_File(file)
+            Ctl(f, "Def_DomeRadius").Text = "99"
+            f.Settings_Load_From_File(file)
+            Assert.Equal("1500", Ctl(f, "Def_DomeRadius").Text)
+        End Using
+    End Sub
+
+    ' Restore for a card type: every value back to its default, then the card's default file on
+    ' top, and the dome type's default inertia table in place of the program's.
+    <Fact>
+    Public Sub RestoreDefaultsForACardTypeLoadsItsFilesAndResetsTheRest()
+        Dim table As String = CStr(Modul("DefaultProgramDomeInertiaTableFileName")).Replace("\", "/")
+        Using f As New Config
+            f.LoadSettings()
+            Ctl(f, "Def_DomeAzCounterFor360").Text = "3999"
+            Ctl(f, "Def_Dome_Type").Text = "MiveVia 4M"
+            Answering(Sub() f.RestoreDefaultsSettings(Class_Card_Types.TCardTypes.MiveVia_Arduino_Clamshell_v10_f13))
+        End Using
+        Assert.Equal("MiveVia Arduino Clamshell v10 f13", Setting("Def_Card_Type"))
+        Assert.Equal("MiveVia Clamshell 3M", Setting("Def_Dome_Type"))
+        Assert.True(CBool(Setting("Def_Card_Disable_Calibration_Request")))
+        Assert.Equal(3681.0, CDbl(Setting("Def_DomeAzCounterFor360")))
+        Assert.StartsWith("4  ; 6 ", IO.File.ReadAllLines(table)(4))
+    End Sub
+
+    ' Send to the card: the simulated Dome board takes the encoder range it is sent.
+    <Fact>
+    Public Sub SendSettingsReachTheSimulatedCard()
+        Using f As New Config
+            f.LoadSettings()
+            Ctl(f, "Def_Arduino_Communication_Mode").Text = "DomeSimulator"
+            Ctl(f, "Def_DomeAzCounter_Max").Text = "10000"
+            f.SaveSettings()
+            Answering(Sub() f.Send_Settings_To_Card(Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13))
+        End Using
+        Dim sim As Object = GetType(ArduinoLibrary.Arduino).GetField("DomeBoardSimulator", Any).GetValue(Nothing)
+        Dim master As Object = sim.GetType().GetField("Master", Any).GetValue(sim)
+        Assert.Equal(32000 + 19800, CInt(master.GetType().GetField("Enc_Max", Any).GetValue(master)))
+    End Sub
+
+    <Fact>
+    Public Sub RegisterAndUnregisterTheServedDriversInTheProfile()
+        Using f As New Config, p As New ASCOM.Utilities.Profile With {.DeviceType = "Switch"}
+            Dim click = Sub(name As String) Answering(Sub() GetType(Config).GetMethod(name & "_Click", Any).Invoke(f, {Nothing, EventArgs.Empty}))
+            click("Button_UnReg_ASCOM")
+            Assert.False(p.IsRegistered("ASCOM.SolraVex.DomeLS.Switch"))
+            click("Button_Reg_ASCOM")
+            Assert.True(p.IsRegistered("ASCOM.SolraVex.DomeLS.Switch"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThermostatPresetsSetTheCardsHeatersAndDisableClearsThem()
+        Dim th As Class_Thermometers = CType(Modul("th"), Class_Thermometers)
+        Dim box As Class_Thermometers.Class_Thrmometer = th.thermometers(Class_Thermometers.Thermometer_Id.Main_Temperature_InBox_Heater)
+        Using f As New Config
+            f.Thermostates_Enable(Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13, 15)
+            Assert.Equal(Class_Thermometers.Thermostate_Mode.Heater, box.Thermostate_Mode)
+            Assert.Equal(15.0, box.Triger_Themperature)
+            f.Thermostates_Disable()
+            Assert.Equal(Class_Thermometers.Thermostate_Mode.none, box.Thermostate_Mode)
+        End Using
+    End Sub
+
+    ' Quick help: pointing at a control shows its tooltip in the help window.
+    <Fact>
+    Public Sub QuickHelpShowsTheControlsTip()
+        Using f As New Config
+            f.Display_Tips_On(Ctl(f, "Def_TelescopeWakeUpPause"), EventArgs.Empty)
+            Dim help As Quick_Help = Application.OpenForms.OfType(Of Quick_Help)().Single()
+            Assert.Equal("Telescope Wake Up time", help.Controls.Find("TextBox_Help", True)(0).Text)
+            help.Close()
+        End Using
+    End Sub
+
+End Class
