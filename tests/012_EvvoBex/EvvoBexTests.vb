@@ -55,6 +55,7 @@ Public Class EvvoBexTests
     Public Sub Toggle_relay_comes_back_in_status_and_is_logged()
         Using f = NewForm()
             Run(f, "Connect", False)
+            If Shown(f, 4) = "On" Then Run(f, "REL_Click", Ctl(f, "REL_4_ON"), EventArgs.Empty) ' one simulated card per process
             Assert.Equal("Off", Shown(f, 4))
             Run(f, "REL_Click", Ctl(f, "REL_4_ON"), EventArgs.Empty)
             Assert.Equal("On", Ctl(f, "REL_4_ON").Text)
