@@ -512,7 +512,9 @@ Public Class DomeScriptProcesor
         Dim TextString As String = ""
         Dim Row As Integer = 0
 
-        ' Every line is written with CRLF, and the file is overwritten.
+        ' The Scripts folder is made on the first save. Every line is written with CRLF, and the
+        ' file is overwritten.
+        IO.Directory.CreateDirectory(filename.Remove(filename.LastIndexOf("\")))
         For Each item In ScriptRichTextBox.Lines
             TextString = TextString & ScriptRichTextBox.Lines(Row) & vbCrLf
             Row += 1

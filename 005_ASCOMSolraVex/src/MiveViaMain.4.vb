@@ -27,7 +27,9 @@ Partial Public Class MiveViaMain
 
     Public Sub New()
 
-        _semaphore.Release(1)
+        ' A window made again after Stop_The_Driver finds the semaphore already free: take it first,
+        ' so Release does not pass its maximum of 1.
+        _semaphore.WaitOne(0) : _semaphore.Release(1)
 
         If log Is Nothing Then
             log = New MyLog()

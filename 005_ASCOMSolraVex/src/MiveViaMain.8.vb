@@ -257,9 +257,10 @@ Partial Public Class MiveViaMain
     End Sub
     ''' <summary>
     ''' Unlike the selection handler, this appends to the editor without clearing it, and it loads
-    ''' into the shared Script object.
+    ''' into the shared Script object, emptied first so an earlier load's lines are not shown again.
     ''' </summary>
     Private Sub ButtonScript_Load_Click(sender As Object, e As EventArgs) Handles ButtonScript_Load.Click
+        Script.m_Script.Clear()
         Script.ScriptLoad(ScriptName.Text, Script)
         For Each ScriptLine As DomeScriptProcesor.TScriptLine In Script.m_Script
             ScriptRichTextBox.Text = ScriptRichTextBox.Text + ScriptLine.ScriptCommand + " " + ScriptLine.CommandParam1 + " " + ScriptLine.CommandParam2 + "" + vbNewLine

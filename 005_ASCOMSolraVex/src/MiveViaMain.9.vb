@@ -50,6 +50,19 @@ Partial Public Class MiveViaMain
         Relay_Click(CardIo.TOutRole.FanOnOff)
     End Sub
 
+    ''' <summary>
+    ''' Switches the telescope, CCD, light and fan relays enabled on the Relays tab all on, or all
+    ''' off when every one of them is already on.
+    ''' </summary>
+    Private Sub ToolStripMenuOnOffAll_Click(sender As Object, e As EventArgs) Handles ToolStripMenuOnOffAll.Click
+        Dim relays As New Dictionary(Of CheckBox, CardIo.TOutRole) From {{Relay_Scope, CardIo.TOutRole.TelescopeOnOff}, {Relay_CCD, CardIo.TOutRole.CCDOnOff}, {Relay_Light, CardIo.TOutRole.LightOnOff}, {Relay_Fan, CardIo.TOutRole.FanOnOff}}
+        Dim enabled = relays.Where(Function(r) r.Key.Enabled).Select(Function(r) r.Value).ToList()
+        Dim state As CheckState = If(enabled.All(Function(r) Relay_Get_State(r) = CheckState.Checked), CheckState.Unchecked, CheckState.Checked)
+        For Each r In enabled
+            Relay_Set_State(r, state, m_ScriptName)
+        Next
+    End Sub
+
     Private Sub Global_Telescope_Display_Info_For_Disconnected_Telescope()
         ButtonTelescopeConnect.Text = "Conn"
         Telescope_Status.Text = "Not Connected"

@@ -181,10 +181,10 @@ Partial Public Class MiveViaMain
     Private image_DomeImage As System.Drawing.Image
 
     ''' <summary>
-    ''' Public, so code outside this form can read and replace the script processor. It is Nothing
-    ''' until assigned, and every caller must allow for that.
+    ''' Public, so code outside this form can read and replace the script processor. It is made
+    ''' with the form, so the Scripts tab's save and load always have one.
     ''' </summary>
-    Public Script As DomeScriptProcesor
+    Public Script As New DomeScriptProcesor
 
     ''' <summary>
     ''' Untyped, so this is an Object that starts as Nothing rather than False or 0. Any test on it

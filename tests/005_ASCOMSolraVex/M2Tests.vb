@@ -1,0 +1,169 @@
+Imports System.Drawing
+Imports System.Reflection
+Imports System.Threading
+
+' The main window's jobs, run through its own handlers on the simulated cards, as Sub Main starts it.
+<Collection("005")>
+Public Class M2Tests
+
+    Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
+    Private Shared ReadOnly Program As Assembly = GetType(Global.ASCOM.SolraVex.Dome).Assembly
+    Private Shared ReadOnly TopLevel As Type = Program.GetType("ASCOM.SolraVex.Dome_TopLevel_Command")
+    Private window As Form
+
+    Private Shared Function Settings() As Global.System.Configuration.ApplicationSettingsBase
+        Return Program.GetType("ASCOM.SolraVex.My.MySettings").GetProperty("Default").GetValue(Nothing)
+    End Function
+
+    ' Starts the window on the given card and simulator, as Sub Main does, runs the job, and stops the driver.
+    Private Sub Run(card As String, mode As String, domeType As String, job As Action)
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "m2-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", dir)
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", IO.Path.Combine(dir, "Profile.xml"))
+        Dim failure As Exception = Nothing
+        Dim t As New Thread(
+            Sub()
+                Try
+                    ' The driver loads the settings from the ASCOM profile; the window reads them.
+                    Dim driver As New Global.ASCOM.SolraVex.Dome()
+                    Dim s = Settings()
+                    s("Def_Driver_First_Run") = False : s("Def_FormSizeState") = 1 : s("Def_Card_Type") = card : s("Def_Arduino_Communication_Mode") = mode : s("Def_Dome_Type") = domeType
+                    s("Def_Shutter_2_Active") = mode = "ClamshellSimulator" : s("Def_Shutter_3_Active") = mode = "ClamshellSimulator"
+                    window = driver.Form
+                    Pump(2)
+                    job()
+                    driver.Dispose()
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString())
+    End Sub
+
+    Private Shared Sub Pump(seconds As Double, Optional done As Func(Of Boolean) = Nothing)
+        Dim until As Date = Now.AddSeconds(seconds)
+        Do
+            Application.DoEvents()
+            Thread.Sleep(50)
+        Loop Until Now > until Or (done IsNot Nothing AndAlso done())
+    End Sub
+
+    Private Sub Click(handler As String)
+        window.GetType().GetMethod(handler, Any).Invoke(window, {Nothing, EventArgs.Empty})
+    End Sub
+
+    Private Function Ctl(name As String) As Control
+        Return window.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Function Top(name As String) As Object
+        Return TopLevel.GetField(name, Any).GetValue(Nothing)
+    End Function
+
+    Private Shared Function Card(member As String, ParamArray args As Object()) As Object
+        Return CallByName(Top("card"), member, CallType.Get, args)
+    End Function
+
+    <Fact>
+    Public Sub DomeTurnsWhileCwIsHeldAndGoesToTheTypedAzimuth()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Click("ButtonCW_MouseDown")
+                Pump(6, Function() CDbl(Top("DomeAz")) > 0.5)
+                Click("ButtonCW_MouseUp")
+                Pump(2)
+                Assert.Equal("DomeStop", Card("DomeState").ToString())
+                Ctl("CurrentDomeGoToPosition").Text = "12"
+                Click("ButtonGoTo_Click")
+                Pump(60, Function() Math.Abs(CDbl(Top("DomeAz")) - 12) < 1.5 And Card("DomeState").ToString() = "DomeStop")
+                Assert.InRange(CDbl(Top("DomeAz")), 10.5, 13.5)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClamshellOpensAllThreeShuttersInTurn()
+        Run("MiveVia Arduino Clamshell v10 f13", "ClamshellSimulator", "MiveVia Clamshell 3M",
+            Sub()
+                Assert.False(Ctl("ButtonCW").Enabled)
+                Click("Button_ASCOM_Shutter_Open_Click")
+                Pump(120, Function() Card("Shutter_State", 1).ToString() = "ShutterIsOpen")
+                For i As Byte = 1 To 3
+                    Assert.Equal("ShutterIsOpen", Card("Shutter_State", i).ToString())
+                Next
+                Click("Shutter_3_Counter_Reset_Click")
+                Assert.Equal(0L, CLng(Card("Shutter_Counter_Get", CByte(3))))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RollOffRoofOpensAndStops()
+        Run("MiveVia Arduino RollOffRoof v10 f13", "RollOffRoofSimulator", "MiveVia RollOff Roof",
+            Sub()
+                Click("Button_Shutter_1_Open_Click")
+                Pump(10, Function() Card("Shutter_State", CByte(1)).ToString() = "ShutterIsOpening")
+                Click("Button_Shutter_1_Stop_Click")
+                Pump(3)
+                Assert.Equal("ShutterStop", Card("Shutter_State", CByte(1)).ToString())
+            End Sub)
+    End Sub
+
+    ' Sky track toggles on the card; "On/Off All Relays" switches the four power relays on, then off.
+    <Fact>
+    Public Sub ModesAndRelaysSwitchOnTheCard()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Click("ButtonSkyTrack_Click")
+                Pump(2)
+                Assert.Equal(CheckState.Checked, Card("TrackSky"))
+                Dim roles = {"TelescopeOnOff", "CCDOnOff", "LightOnOff", "FanOnOff"}.Select(Function(r) [Enum].Parse(Program.GetType("ASCOM.SolraVex.CardIo+TOutRole"), r)).ToList()
+                For Each target In {CheckState.Checked, CheckState.Unchecked}
+                    Click("ToolStripMenuOnOffAll_Click")
+                    Pump(20, Function() roles.All(Function(r) CType(Card("Out", r), CheckState) = target))
+                    Assert.All(roles, Sub(r) Assert.Equal(target, CType(Card("Out", r), CheckState)))
+                Next
+            End Sub)
+    End Sub
+
+    ' Save writes the editor under the script name (making the Scripts folder); two loads show it once.
+    <Fact>
+    Public Sub ScriptSavedThenLoadedComesBackOnce()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim editor = Ctl("ScriptRichTextBox")
+                Ctl("ScriptName").Text = "m2test_" & Guid.NewGuid().ToString("N")
+                Ctl("ComboBox_Script_Command").Text = "Relay_Light_On"
+                Click("Button_Add_Line_Click")
+                Click("ButtonScript_Save_Click")
+                Click("Button_ScriptClear_Click")
+                Click("ButtonScript_Load_Click")
+                Click("Button_ScriptClear_Click")
+                Click("ButtonScript_Load_Click")
+                Assert.Equal("Relay_Light_On", editor.Text.Trim())
+            End Sub)
+    End Sub
+
+    ' The size button cycles full, interface only and small; the topmost button toggles and is kept.
+    <Fact>
+    Public Sub WindowSizeAndTopmostCycle()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim full As Size = window.Size
+                Assert.True(full.Width > 300 And full.Height > 300)
+                Click("ButtonMinMaxInterface_Click")
+                Assert.Equal(New Size(260, full.Height), window.Size)
+                Click("ButtonMinMaxInterface_Click")
+                Assert.Equal(New Size(260, 197), window.Size)
+                Click("ButtonMinMaxInterface_Click")
+                Assert.Equal(full, window.Size)
+                Click("ButtonTopMost_Click")
+                Assert.True(window.TopMost)
+                Assert.True(CBool(Settings()("Def_FormTopMostState")))
+                Click("ButtonTopMost_Click")
+                Assert.False(window.TopMost)
+            End Sub)
+    End Sub
+
+End Class
