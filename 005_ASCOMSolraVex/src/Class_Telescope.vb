@@ -710,10 +710,11 @@ Public Class Class_Telescope
 
         End Get
         Set(value)
-            ' The value is not used: the site of the settings becomes the site of this telescope.
+            ' The value is not used: the site of the settings is written into the telescope.
             Local_Site_Lat = Get_Site_Latitude_From_Settings()
             Local_Site_Long = Get_Site_Longitude_From_Settings()
             Local_Site_Elevation = Get_Site_Elevation_From_Settings()
+            O_Telescope.Site_Info_Set(Local_Site_Elevation, Local_Site_Long, Local_Site_Lat)
         End Set
     End Property
 
