@@ -251,7 +251,8 @@ Public Class Cloud_Sensor_Statistic
         Path_filename &= Format(Current_Minute, "00")
         Path_filename &= ".jpg"
         Try
-            I.Save(Path_filename, System.Drawing.Imaging.ImageFormat.Jpeg)
+            ' Image.Save hands the name to the imaging library as it is, so the separators are made native.
+            I.Save(Path_filename.Replace("\"c, IO.Path.DirectorySeparatorChar), System.Drawing.Imaging.ImageFormat.Jpeg)
         Catch ex As Exception
 
         End Try

@@ -199,7 +199,7 @@ Partial Public Class MiveViaMain
         ' directory.
         Dim path As String = My.Computer.FileSystem.CurrentDirectory
         path = My.Computer.FileSystem.GetParentPath(path)
-        Dim AllSkyDestination_FName As String = path & "\" & "CurrentSky.jpg"
+        Dim AllSkyDestination_FName As String = IO.Path.Combine(path, "CurrentSky.jpg")
 
         Try
             ' The previous image is removed first because CopyFile and DownloadFile without an
