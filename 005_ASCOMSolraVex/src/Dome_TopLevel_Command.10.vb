@@ -36,7 +36,8 @@ Partial Module Dome_TopLevel_Command
         Try
             ' The existing file is removed first so the save writes a new file.
             If My.Computer.FileSystem.FileExists(Filename) Then My.Computer.FileSystem.DeleteFile(Filename)
-            image.Save(Filename, ImageFormat.Jpeg)
+            ' Image.Save hands the name to the imaging library as it is, so the separators are made native.
+            image.Save(Filename.Replace("\"c, IO.Path.DirectorySeparatorChar), ImageFormat.Jpeg)
         Catch e As Exception
         End Try
     End Sub

@@ -566,6 +566,7 @@ Partial Module Dome_TopLevel_Command
         If My.Settings.Def_Ftp_Server_HTML_Export_DomeState_JPG Then
             Try
                 Local_Img_Export_InProgress = True
+                Local_Dome_Status_Image = MiveViaMainForm.Draw_Dome_State(MiveViaMainForm.PictureBox_DomeImage)
                 FTP_Write_Img_To_Local_File(DomeStateJpgFile, Local_Dome_Status_Image)
                 Dim FtpServer_Addres As Uri = Ftp_Get_Server_Addres(My.Settings.Def_Ftp_Server_Address, DomeStateJpgFile)
 
@@ -595,7 +596,7 @@ Partial Module Dome_TopLevel_Command
         If My.Settings.Def_Ftp_Server_HTML_Export_DomeRadar_JPG Then
             Try
                 Local_Img_Export_InProgress = True
-
+                Local_Dome_Radar_Image = MiveViaMainForm.Draw_Dome_Radar(MiveViaMainForm.PictureBox_Radar)
                 FTP_Write_Img_To_Local_File(DomeRadarJpgFile, Local_Dome_Radar_Image)
                 Dim FtpServer_Addres As Uri = Ftp_Get_Server_Addres(My.Settings.Def_Ftp_Server_Address, DomeRadarJpgFile)
 

@@ -350,7 +350,7 @@ Partial Public Class MiveViaMain
     ''' Picks the picture set by dome type. Several blocks can draw over each other when a type
     ''' matches more than one test.
     ''' </summary>
-    Private Function Draw_Dome_State(PictureBox As PictureBox) As Image
+    Public Function Draw_Dome_State(PictureBox As PictureBox) As Image
         Dim bm As New Bitmap(PictureBox.Width, PictureBox.Height, Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(bm)
         Dim lastX As Integer = 0

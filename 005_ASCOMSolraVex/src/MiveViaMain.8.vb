@@ -14,7 +14,7 @@ Partial Public Class MiveViaMain
     ''' A new bitmap the size of the box is drawn from scratch on every call. The result is set on
     ''' PictureBox_Radar and also returned.
     ''' </summary>
-    Private Function Draw_Dome_Radar(ByVal PictureBox As PictureBox) As Image
+    Public Function Draw_Dome_Radar(ByVal PictureBox As PictureBox) As Image
 
         Dim ReturnImage As Image
         Dim MyBitmap As New Bitmap(PictureBox.Width, PictureBox.Height, Imaging.PixelFormat.Format24bppRgb)
