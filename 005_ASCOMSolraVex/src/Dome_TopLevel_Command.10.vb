@@ -246,6 +246,8 @@ Partial Module Dome_TopLevel_Command
             My.Settings.Reload()
             Config_Read_Write_to_Registry(DomeProfile, csDriverID, csDriverDescription, TReadWriteSelector.selSave)
         End If
+        ' After a restart on the same day the day number comes from the settings, so the object is worked out here.
+        If Planet.Name = "" Then Planet = Get_Planet(My.Settings.Def_Daily_Object_Selector) : Calculate_Current_Sun_Moon_Position(Planet, Time0)
         Dim Start_Time As Double = 0.0
         Dim Finish_Time As Double = 0.0
         ' The clock-time options below are assigned later, so they override the rise and set
