@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 Partial Public Class Config
 
     ''' <summary>
@@ -11,24 +9,10 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' What the local server's register/unregister batch files do: every class the server serves
-    ''' (marked ServedClassName) is registered, or unregistered, in the ASCOM profile under its
-    ''' ProgId, with its device type taken from the class name (Dome, Switch, SafetyMonitor,
-    ''' ObservingConditions).
+    ''' What the local server's register/unregister batch files do (the server's register switches).
     ''' </summary>
     Private Sub ASCOM_Local_Server_Register(ByVal bRegister As Boolean)
-        For Each served As Type In GetType(Config).Assembly.GetTypes()
-            Dim attr = CType(Attribute.GetCustomAttribute(served, GetType(ServedClassNameAttribute)), ServedClassNameAttribute)
-            If attr Is Nothing Then Continue For
-            Dim progId As String = Marshal.GenerateProgIdForType(served)
-            Using P As New ASCOM.Utilities.Profile() With {.DeviceType = served.Name}
-                If bRegister Then
-                    P.Register(progId, attr.DisplayName)
-                Else
-                    P.Unregister(progId)
-                End If
-            End Using
-        Next
+        LocalServer.ASCOM.SolraVex.Server.RegisterObjects(bRegister)
         My_Msg_Box(If(bRegister, "Drivers registered", "Drivers unregistered"), MsgBoxStyle.Information, "ASCOM")
     End Sub
 

@@ -93,11 +93,43 @@ Namespace LocalServer.ASCOM.SolraVex
         ''' </summary>
         <STAThread()>
         Sub Main(args As String())
+            If args.Length > 0 Then
+                Select Case args(0).ToLower()
+                    Case "-register", "/register", "-regserver", "/regserver"
+                        RegisterObjects(True) : Return
+                    Case "-unregister", "/unregister", "-unregserver", "/unregserver"
+                        RegisterObjects(False) : Return
+                End Select
+            End If
             Application.EnableVisualStyles()
             Dim driver As New Dome()
             Dim window As Form = driver.Form
             driver.ProcessParameters(args)
             Application.Run(window)
+        End Sub
+
+        ''' <summary>
+        ''' Registers, or unregisters, every served class (marked ServedClassName) in the ASCOM profile
+        ''' under its ProgId, with its device type taken from the class name, and runs the class's own
+        ''' COM registration function where it has one.
+        ''' </summary>
+        Friend Sub RegisterObjects(ByVal bRegister As Boolean)
+            For Each served As Type In GetType(Server).Assembly.GetTypes()
+                Dim attr = CType(Attribute.GetCustomAttribute(served, GetType(ServedClassNameAttribute)), ServedClassNameAttribute)
+                If attr Is Nothing Then Continue For
+                Dim progId As String = Runtime.InteropServices.Marshal.GenerateProgIdForType(served)
+                Using P As New Global.ASCOM.Utilities.Profile() With {.DeviceType = served.Name}
+                    If bRegister Then
+                        P.Register(progId, attr.DisplayName)
+                    Else
+                        P.Unregister(progId)
+                    End If
+                End Using
+                Dim registration As Type = If(bRegister, GetType(Runtime.InteropServices.ComRegisterFunctionAttribute), GetType(Runtime.InteropServices.ComUnregisterFunctionAttribute))
+                For Each m In served.GetMethods(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
+                    If m.IsDefined(registration, False) Then m.Invoke(Nothing, {served})
+                Next
+            Next
         End Sub
 
     End Module

@@ -21,7 +21,7 @@ Public Class ObservingConditions
   '
   ' Driver ID and descriptive string that shows in the Chooser
   '
-  Friend Shared driverID As String = "ASCOM.SolraVex.ObservingConditions"
+  Friend Shared driverID As String = "ASCOM.SolraVex.DomeLS.ObservingConditions"
   Private Shared driverDescription As String = "MiveVia ObservingConditions"
 
   Friend Shared comPortProfileName As String = "COM Port" 'Constants used for Profile persistence

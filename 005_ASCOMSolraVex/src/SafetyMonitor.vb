@@ -24,7 +24,7 @@ Public Class SafetyMonitor : Inherits LocalServer.ASCOM.SolraVex.ReferenceCounte
     '
     ' Driver ID and descriptive string that shows in the Chooser
     '
-    Friend Shared driverID As String = "ASCOM.SolraVex.SafetyMonitor"
+    Friend Shared driverID As String = "ASCOM.SolraVex.DomeLS.SafetyMonitor"
     Private Shared driverDescription As String = "MiveVia SafetyMonitor"
 
     ''' <summary>

@@ -61,10 +61,8 @@ Public Class Switch
     End Sub
 
     Public Function Action(ActionName As String, ActionParameters As String) As String Implements ISwitchV2.Action
-        ' The dome's command processor receives ActionName alone, and the reply is always an
-        ' empty string.
-        Class_Ascom_Dome.ASCOM_Command_Procesor(ActionName)
-        Return ""
+        ' Handed on to the dome's Action, so the parameters reach the command processor and its reply comes back.
+        Return Class_Ascom_Dome.Action(ActionName, ActionParameters)
     End Function
 
     Public Function CanWrite(id As Short) As Boolean Implements ISwitchV2.CanWrite
@@ -79,7 +77,7 @@ Public Class Switch
     End Sub
 
     Public Function CommandBool(Command As String, Optional Raw As Boolean = False) As Boolean Implements ISwitchV2.CommandBool
-        Class_Ascom_Dome.CommandBool(Command, Raw)
+        Return Class_Ascom_Dome.CommandBool(Command, Raw)
     End Function
 
     Public Function CommandString(Command As String, Optional Raw As Boolean = False) As String Implements ISwitchV2.CommandString

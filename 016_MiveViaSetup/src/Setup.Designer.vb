@@ -112,7 +112,7 @@ Partial Class Setup
         'ComboBox_Language
         '
         Me.ComboBox_Language.FormattingEnabled = True
-        Me.ComboBox_Language.Items.AddRange(New Object() {"Polski", "English"})
+        Me.ComboBox_Language.Items.AddRange(New Object() {"Polski", "English", "Germany"})
         Me.ComboBox_Language.Location = New System.Drawing.Point(662, 446)
         Me.ComboBox_Language.Name = "ComboBox_Language"
         Me.ComboBox_Language.Size = New System.Drawing.Size(110, 21)

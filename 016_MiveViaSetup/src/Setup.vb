@@ -359,8 +359,8 @@ Public Class Setup
             Dome = GetObject("", progid)
         End If
         Dome.Connected = True
-        ' Every action is preceded by "dome_wait_1000ms" on the same connection.
-        Dome.Action("dome_wait_1000ms", "")
+        ' Every action is preceded by a 1000 ms Dome_Pause on the same connection.
+        Dome.Action("Dome_Pause", "1000")
         Dome.Action(ActionName, "")
     End Sub
 
@@ -398,9 +398,9 @@ Public Class Setup
     Private Sub SelectControlInConfigWindow(ByVal TabPageIdx As Integer, ByVal ControlName As String)
         OpenConfigWindow()
         Dim _TabControl As New TabControl
-        ' The Config form must contain "TabControl1" and a control named ControlName, or First
+        ' The Config form must contain "ConfigTabs" and a control named ControlName, or First
         ' throws InvalidOperationException. TabPageIdx is zero-based.
-        _TabControl = Me.ConfigWindow.Controls.Find("TabControl1", True).First()
+        _TabControl = Me.ConfigWindow.Controls.Find("ConfigTabs", True).First()
         Dim TabPage As New TabPage
         TabPage = _TabControl.TabPages.Item(TabPageIdx)
         ' The tab is selected first so the target control is on the visible page when it gets
@@ -422,46 +422,46 @@ Public Class Setup
 
 
     Private Sub DomeRadius()
-        SelectControlInConfigWindow(0, "Def_DomeRadius")
+        SelectControlInConfigWindow(1, "Def_DomeRadius")
     End Sub
 
     Private Sub CardType()
-        SelectControlInConfigWindow(1, "Def_Card_Name")
+        SelectControlInConfigWindow(0, "Def_Card_Type")
     End Sub
 
 
     Private Sub CalibrateEncoder()
-        Ascom_Dome_Action("Calibrate_Dome_Az_Encoder")
+        Ascom_Dome_Action("Dome_Calibrate_Encoder")
     End Sub
 
     Private Sub ResetAzEncoder()
-        Ascom_Dome_Action("reset_dome_az_encoder")
+        Ascom_Dome_Action("Dome_FindHome")
     End Sub
 
     Private Sub ResetRotateEncoder()
-        Ascom_Dome_Action("reset_dome_rotate_encoder")
+        SelectControlInConfigWindow(0, "Button_ResetDerotateCounter")
     End Sub
 
     Private Sub CalibrateInertia()
-        Ascom_Dome_Action("calibrate_dome_inertia")
+        Ascom_Dome_Action("Dome_Calibrate_Motor_Inertia")
     End Sub
 
     Private Sub HomeSensorPositionSet()
-        SelectControlInConfigWindow(0, "Def_DomeHomePosition")
+        SelectControlInConfigWindow(1, "Def_DomeHomePosition")
     End Sub
 
     Private Sub SiteLocation()
-        SelectControlInConfigWindow(2, "Def_Site_Latitude_Degrees")
+        SelectControlInConfigWindow(4, "Def_Site_Latitude_Degrees")
     End Sub
 
     Private Sub XZYGem()
-        SelectControlInConfigWindow(0, "Def_Scope_X0")
+        SelectControlInConfigWindow(1, "Def_Scope_X0")
     End Sub
 
     Private Sub RestoreDefault()
         ' Cancel leaves all settings untouched and opens no window.
         If MsgBox("Do you want restore dafault values", MsgBoxStyle.OkCancel, "Restore Default") = MsgBoxResult.Ok Then
-            SelectControlInConfigWindow(0, "Def_DomeHomePosition")
+            SelectControlInConfigWindow(1, "Def_DomeHomePosition")
             ' SelectControlInConfigWindow must run first because it creates the ConfigWindow used
             ' here. Defaults follow the card type chosen in that window, so the CardType step must
             ' come before this one.
@@ -471,11 +471,11 @@ Public Class Setup
 
 
     Private Sub SelectHomeSensor()
-        SelectControlInConfigWindow(1, "Def_Card_NegHomeSensor")
+        SelectControlInConfigWindow(0, "Def_Home_Sensor_Negative")
     End Sub
 
     Private Sub SelectShutterPower()
-        SelectControlInConfigWindow(1, "Def_Shutter_Powered_By_Cable")
+        SelectControlInConfigWindow(2, "Def_Shutter_Powered_By_Cable")
     End Sub
 
 
@@ -486,11 +486,11 @@ Public Class Setup
     End Sub
 
     Private Sub NextSteps()
-        SelectControlInConfigWindow(2, "Def_SideOfPier_Use")
+        SelectControlInConfigWindow(4, "Def_SideOfPier_Use")
     End Sub
 
     Private Sub SideOfPier()
-        SelectControlInConfigWindow(2, "Def_SideOfPier_Use")
+        SelectControlInConfigWindow(4, "Def_SideOfPier_Use")
     End Sub
 
     Private Sub SelectTelescope()

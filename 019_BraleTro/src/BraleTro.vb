@@ -373,11 +373,6 @@ Public Class BraleTro
             If ((Not (Dome Is Nothing)) AndAlso (Not Dome.Slewing) AndAlso (Dome.Connected)) Then
                 Cycle_Counter += 1
 
-                ' rotate the listbox 
-                If (CommandListBox.Items.Count > 15) Then
-                    CommandListBox.Items.RemoveAt(0)
-                End If
-
                 ' RANDOMIZE DOME COMMAND
                 Command = RandomizeDomeComand()
 
@@ -427,8 +422,9 @@ Public Class BraleTro
                         Dome.SlewToAzimuth(Limits_From)
 
                     Case "Pause"
-                        ' Seconds become milliseconds, so "1.5" gives 1500.
-                        Dome.Wait(CDbl(Limits_From) * 1000)
+                        ' Seconds become milliseconds, so "1.5" gives 1500. Sent as the Dome_Pause
+                        ' action, which both the DriverAccess dome and 005's Dome take.
+                        Dome.Action("Dome_Pause", CStr(CInt(CDbl(Limits_From) * 1000)))
                     Case "Derotate"
                         Dome.Dome_Derotate
 
@@ -557,6 +553,10 @@ Public Class BraleTro
         ' Only one line is logged per new cycle. Ticks that skipped because the dome was slewing
         ' leave the counter unchanged and add nothing. Example line: "0007. GoTo 123°30'00''".
         If (Cycle_Counter <> OldCycleCounter) Then
+            ' rotate the listbox (here on the window's thread, not in the worker)
+            If (CommandListBox.Items.Count > 15) Then
+                CommandListBox.Items.RemoveAt(0)
+            End If
             CommandListBox.Items.Add(Format(Cycle_Counter, "0000") + ". " + Command + " " + parameter_formated)
             OldCycleCounter = Cycle_Counter
             Refresh()
@@ -566,14 +566,13 @@ Public Class BraleTro
 
 
     ''' <summary>
-    ''' The selected list index is used as the switch number. With nothing selected the index is -1,
-    ''' GetItemCheckState raises, and the message is shown.
+    ''' The ticked list index is used as the switch number, and the new tick state is sent.
     ''' </summary>
-    Private Sub Switch_List_SelectedValueChanged(sender As Object, e As EventArgs) Handles Switch_List.SelectedValueChanged
-        Dim SwitchNo As Integer = Switch_List.SelectedIndex
+    Private Sub Switch_List_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles Switch_List.ItemCheck
+        Dim SwitchNo As Integer = e.Index
 
         Try
-            Dim SwitchState As CheckState = Switch_List.GetItemCheckState(SwitchNo)
+            Dim SwitchState As CheckState = e.NewValue
 
             Switch.SetSwitch(SwitchNo, SwitchState)
 

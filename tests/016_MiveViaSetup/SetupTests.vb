@@ -1,0 +1,40 @@
+' The setup wizard's steps run as the user runs them: pick the step, press its action button.
+Public Class SetupTests
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", IO.Path.Combine(IO.Path.GetTempPath(), "SetupTests-Profile.xml"))
+    End Sub
+
+    Private Shared Function RunStep(stepNo As Integer) As Global.MiveVia_Setup.Setup
+        Dim f As New Global.MiveVia_Setup.Setup()
+        f.Show()
+        CType(f.Controls.Find("ComboBox_Steps", True)(0), ComboBox).SelectedIndex = stepNo
+        Dim act = CType(f.Controls.Find("Button_Action", True)(0), Button)
+        act.Enabled = True
+        act.PerformClick()
+        Return f
+    End Function
+
+    ' Steps that point at a setting focus that control of 005's Config window, on its tab page.
+    <Theory>
+    <InlineData(7, "Def_Card_Type")>
+    <InlineData(9, "Def_Home_Sensor_Negative")>
+    <InlineData(14, "Button_ResetDerotateCounter")>
+    <InlineData(18, "Def_Site_Latitude_Degrees")>
+    Public Sub ConfigStepFocusesItsControl(stepNo As Integer, control As String)
+        Dim f = RunStep(stepNo)
+        Assert.Equal(control, f.ConfigWindow.ActiveControl.Name)
+        Assert.True(f.ConfigWindow.ActiveControl.Visible)
+        f.Close()
+    End Sub
+
+    ' A dome step reaches the driver by its ProgID and queues an existing dome command.
+    <Fact>
+    Public Sub DomeStepQueuesItsCommand()
+        Dim f = RunStep(13)
+        Dim log = CType(GetType(ASCOM.SolraVex.Dome).Assembly.GetType("ASCOM.SolraVex.Dome_TopLevel_Command").GetField("DomeAction_List_Log").GetValue(Nothing), List(Of String))
+        Assert.Contains(log, Function(l) l.EndsWith("| Pause 1000"))
+        Assert.Contains(log, Function(l) l.EndsWith("| FindHome"))
+        f.Close()
+    End Sub
+End Class

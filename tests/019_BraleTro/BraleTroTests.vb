@@ -1,0 +1,84 @@
+Imports System.Threading
+Imports ASCOM.DriverAccess
+
+' 005's four drivers as their client 019 reaches them (Dome and Switch through DriverAccess by ProgID, the
+' others by the ProgID the Chooser hands out), then 019's own window. The drivers share one card (the board
+' simulator of 001), so the tests run one after another.
+Public Class BraleTroTests
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", IO.Path.Combine(IO.Path.GetTempPath(), "BraleTroTests-Profile.xml"))
+    End Sub
+
+    ' Polls cond for up to 20 s; the card is read about once a second.
+    Private Shared Function Soon(cond As Func(Of Boolean)) As Boolean
+        For i = 1 To 40
+            If cond() Then Return True
+            Thread.Sleep(500)
+        Next
+        Return cond()
+    End Function
+
+    Private Shared Function Chosen(deviceType As String) As Object
+        Dim c As Object = CreateObject("DriverHelper.Chooser")
+        c.DeviceType = deviceType
+        Dim o As Object = CreateObject(c.Choose())
+        o.Connected = True
+        Return o
+    End Function
+
+    ' The dome as 019's ASCOM branch makes it; connecting it starts the driver and its card.
+    Private Shared Function ConnectedDome() As Dome
+        Dim d As New Dome("ASCOM.SolraVex.DomeLS")
+        d.Connected = True
+        Return d
+    End Function
+
+    <Fact>
+    Public Sub DomeConnectsSlewsAndTakesCommands()
+        Dim d = ConnectedDome()
+        Assert.True(d.Connected)
+        d.SlewToAzimuth(2)
+        Assert.True(Soon(Function() Math.Abs(d.Azimuth - 2) < 1))
+        Assert.Equal("Ok", d.CommandString("Relay_Light_On"))
+        Assert.True(Soon(Function() New ASCOM.SolraVex.Dome().Light))
+        Assert.Equal(CStr(New ASCOM.SolraVex.ObservingConditions().Temperature), d.Action("th_Shutter_Temperature_Out", ""))
+    End Sub
+
+    <Fact>
+    Public Sub SwitchSetsAndReadsARelay()
+        ConnectedDome()
+        Dim s As New Switch("ASCOM.SolraVex.DomeLS.Switch")
+        s.Connected = True
+        Dim fan As Short = CShort(Enumerable.Range(0, s.MaxSwitch).First(Function(i) s.GetSwitchName(CShort(i)) = "FanOnOff"))
+        s.SetSwitch(fan, True)
+        Assert.True(Soon(Function() s.GetSwitch(fan)))
+        s.SetSwitch(fan, False)
+        Assert.True(Soon(Function() Not s.GetSwitch(fan)))
+    End Sub
+
+    <Fact>
+    Public Sub SafetyMonitorAndObservingConditionsReadTheCard()
+        ConnectedDome()
+        Dim sm As Object = Chosen("SafetyMonitor")
+        Assert.True(sm.IsSafe)
+        Dim oc As Object = Chosen("ObservingConditions")
+        Assert.InRange(CDbl(oc.Humidity), 0.0, 100.0)
+        Assert.False(Double.IsNaN(oc.Temperature))
+    End Sub
+
+    ' 019: Connect fills the switch list; ticking an item sends the new state to that switch.
+    <Fact>
+    Public Sub BraleTroConnectsAndTicksASwitch()
+        Dim f As New Global.BraleTro.BraleTro()
+        f.Show()
+        CType(f.Controls.Find("Button_Connect", True)(0), Button).PerformClick()
+        Dim list = CType(f.Controls.Find("Switch_List", True)(0), CheckedListBox)
+        Dim ccd = list.Items.IndexOf("CCDOnOff")
+        For Each state In {True, False}
+            list.SetItemChecked(ccd, state)
+            Assert.True(Soon(Function() New ASCOM.SolraVex.Switch().GetSwitch(CShort(ccd)) = state))
+        Next
+        f.Close()
+    End Sub
+End Class
