@@ -24,8 +24,14 @@ gcc -shared -fPIC -o stubs/kernel32/libkernel32.so stubs/kernel32/kernel32.c
 gcc -shared -fPIC -o stubs/thermostat/libptyfix.so stubs/thermostat/ptyfix.c -ldl
 dotnet build ObservatorySuite.sln
 set +e
-dotnet test ObservatorySuite.sln --no-build 2>&1 | tee /tmp/observatory-tests.log
+# 005's main window is made once per process (as the program does), so each of its test classes
+# runs in a test process of its own; the rest of the solution's tests run together.
+dotnet test ObservatorySuite.sln --no-build --filter "FullyQualifiedName!~ASCOMSolraVex.Tests." 2>&1 | tee /tmp/observatory-tests.log
 rc=${PIPESTATUS[0]}
+for c in M1FinishTests M2Tests M3Tests M5Tests; do
+  dotnet test tests/005_ASCOMSolraVex/ASCOMSolraVex.Tests.vbproj --no-build --filter "FullyQualifiedName~ASCOMSolraVex.Tests.$c." 2>&1 | tee -a /tmp/observatory-tests.log
+  [ "${PIPESTATUS[0]}" = 0 ] || rc=1
+done
 set -e
 grep -E "^(Passed|Failed)!" /tmp/observatory-tests.log \
   | sed -E 's/.*Failed: *([0-9]+), Passed: *([0-9]+).*/\1 \2/' \

@@ -1829,6 +1829,7 @@ End_GoToAz_Cross_From_To_Limits_Error:
             ' Exists becomes True as soon as the file is found, whatever the file contains.
             Dome_Inertia_Table_Exists = True
             Dim inFile As String = My.Computer.FileSystem.ReadAllText(FileName)
+            If m_Weather Is Nothing Then m_Weather = New Weather ' its reader is used below; a stopped driver cleared it
             Dim i As Long = 0
 
             For i = 0 To Dome_Inertia_Table_MaxSteps - 1
