@@ -53,8 +53,9 @@ namespace ArduinoLibrary
                     res2 = Slave.execute(command);
 
                     // Both boards advance one step per poll. The roof board's reply loses its
-                    // "getStatus|OK|" prefix, and a fixed "#1:0:0:0" field is appended.
-                    return res1 + "#" + res2.Replace("getStatus|OK|", "") + "#1:0:0:0";
+                    // "getStatus|OK|" prefix, and the complex field "#1:0:0:c" is appended: slave
+                    // online, c = 1 while the master calibrates.
+                    return res1 + "#" + res2.Replace("getStatus|OK|", "") + "#1:0:0:" + (Master.Calibrating > 0 ? "1" : "0");
                 }
                 else
                 {

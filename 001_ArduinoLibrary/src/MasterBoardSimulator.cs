@@ -155,14 +155,22 @@ namespace ArduinoLibrary
                 Relays[1] = false;
                 Relays[0] = false;
             }
-            // Digital input 2 reads false only at exactly 32000, the position findHome drives to.
-            if (Enc == 32000)
+            // Digital input 2 (the home sensor) reads false at 32000, the position findHome drives
+            // to, and again each CalibratedRotation counts on, once per turn of the dome.
+            if ((Enc - 32000) % CalibratedRotation == 0)
             {
                 InpD[2] = false;
             }
             else
             {
                 InpD[2] = true;
+            }
+            // calibrate turns CCW to the home sensor, then one turn on to it again, and keeps the
+            // counts of that turn.
+            if (Calibrating > 0 && InpD[2] == false)
+            {
+                if (Calibrating == 1) { Calibrating = 2; calibrationStart = Enc; }
+                else if (Enc != calibrationStart) { CalibratedRotation = calibrationStart - Enc; directionDome = directions.stopped; }
             }
             // Leaving the range clamps the count to the limit and stops the dome. The default
             // range is 0..64000.
@@ -195,6 +203,7 @@ namespace ArduinoLibrary
             if (this.directionDome == directions.stopped) {
                 Relays[1] = false;
                 Relays[0] = false;
+                Calibrating = 0;
             }
             // The encoder moves after all the stop checks, one count per call, so reaching GoToEnc
             // is only noticed on the next getStatus. Relay 0 counts up and relay 1 counts down;
@@ -245,6 +254,12 @@ namespace ArduinoLibrary
         private int lastTimedMinute = -1;
 
         int loopCounter = 0;
+        // Kept like the board's stored settings: counts of one dome turn and the home angle.
+        private int CalibratedRotation = 3681;
+        private int HomeAngle = 0;
+        // 0 idle, 1 turning to the home sensor, 2 counting the turn; read by the complex status.
+        public int Calibrating = 0;
+        private int calibrationStart = 0;
         public string execute(string command)
         {
            
@@ -299,6 +314,31 @@ namespace ArduinoLibrary
                     directionDome = directions.CCW;
                 }
                 res = Arduino.Command_ToString(Arduino.Commands.findHome) + "|OK|";
+            }
+            if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.calibrate).ToLower())
+            {
+                Calibrating = 1;
+                directionDome = directions.CCW;
+                GoToEnc = Int32.MaxValue;
+                res = command + "|OK|";
+            }
+            if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.getCalibratedRotation).ToLower())
+            {
+                res = Arduino.Command_ToString(Arduino.Commands.getCalibratedRotation) + "|OK|" + CalibratedRotation.ToString();
+            }
+            if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.reset).ToLower())
+            {
+                // A reboot: the dome stands, the relays drop, the encoder and clock start again,
+                // the stored settings stay and the status reports the fresh start.
+                directionDome = directions.stopped;
+                Relays = new bool[9];
+                Enc = 32000;
+                GoToEnc = 0;
+                Calibrating = 0;
+                cardTimeSet = 0;
+                cardTimeSetAt = DateTime.UtcNow;
+                FreshFlag = true;
+                res = command + "|OK|";
             }
             if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.getCardTime).ToLower())
             {
@@ -428,6 +468,16 @@ namespace ArduinoLibrary
                 }
                 if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.setLogging).ToLower())
                 {
+                    res = command + "|OK|";
+                }
+                if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.setCalibratedRotation).ToLower())
+                {
+                    CalibratedRotation = Convert.ToInt32(command_Params[1]);
+                    res = command + "|OK|";
+                }
+                if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.setHomeAngle).ToLower())
+                {
+                    HomeAngle = Convert.ToInt32(command_Params[1]);
                     res = command + "|OK|";
                 }
                 if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.setCardTime).ToLower())

@@ -353,6 +353,17 @@ namespace ArduinoLibrary
                 response = Arduino.Command_ToString(Arduino.Commands.getStatus) + "|OK|" + getStatusLine();
             }
 
+            if (command_tmp.ToLower() == Arduino.Command_ToString(Arduino.Commands.reset).ToLower())
+            {
+                // A reboot: the shutters stand, the relays drop, the stored settings stay and the
+                // status reports the fresh start.
+                directionShutter1 = directions.stopped;
+                directionShutter2 = directions.unknown;
+                Relays = new bool[9];
+                FreshFlag = true;
+                response = command + "|OK|";
+            }
+
             //GETFIRMWAREVERSION
             if (command_tmp.ToLower() == Arduino.Command_ToString(Arduino.Commands.getFirmwareVersion).ToLower())
             {

@@ -37,7 +37,9 @@ Partial Module Dome_TopLevel_Command
     Private Sub BackGround_Dome_Command_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackGround_Dome_Command.DoWork
         Dim loop_Nr As Integer = 0
         If BackGround_Dome_Command.CancellationPending Then Exit Sub
-        Do While Not BackGround_Dome_Command Is Nothing And Not BackGround_Dome_Command.CancellationPending
+        ' Each loop watches its own worker, so a worker replaced by a reconnect ends instead of
+        ' running commands beside the new one.
+        Do While Not CType(sender, System.ComponentModel.BackgroundWorker).CancellationPending
             If Not MiveViaMainForm Is Nothing Then
                 ' Hold off while _lock is set, polling once per card read loop time.
                 While _lock = True
@@ -69,11 +71,14 @@ Partial Module Dome_TopLevel_Command
     Public Sub Stop_The_Driver()
         DomeAction = Action_Command.Dome_Do_Nothing
         DomeAction_List.Clear()
+        ' The card is closed and its workers stopped, as on a disconnect.
+        If Not card Is Nothing Then Dome_Card_Disconnect_Top(False)
         If Not MiveViaMainForm Is Nothing Then
             MiveViaMainForm.Close()
+            ' Takes back the slot the window's New released, so a later window can open again.
+            _semaphore.WaitOne()
         End If
 
-        ' With the form Nothing, the worker loop keeps running but does no work.
         MiveViaMainForm = Nothing
         th = Nothing
         m_Weather = Nothing

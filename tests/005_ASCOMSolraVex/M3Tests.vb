@@ -140,4 +140,58 @@ Public Class M3Tests
         End Using
     End Sub
 
+    ' The calibrations run in the window's command worker: on default settings (Dome card on the
+    ' DomeSimulator) with a dome of few counts a turn (the simulator moves 4 a second), the job
+    ' runs until done, answering OK to its questions. The window stays open for later tests.
+    Private Sub Calibrating(job As Action(Of Config), done As Func(Of Boolean))
+        Dim failure As Exception = Nothing
+        Dim t As New Threading.Thread(
+            Sub()
+                Try
+                    Prog.GetType("ASCOM.SolraVex.Dome_TopLevel_Command").GetMethod("RestoreMyDefaultsSettings").Invoke(Nothing, Nothing)
+                    Dim window As Form = New Dome().Form
+                    Settings.GetType().GetProperty("Item").SetValue(Settings, 40, {"Def_DomeAzCounterFor360"})
+                    Answering(Sub()
+                                  Using f As New Config
+                                      job(f)
+                                  End Using
+                                  Dim until As Date = Now.AddSeconds(50)
+                                  Do
+                                      Application.DoEvents()
+                                      Threading.Thread.Sleep(50)
+                                  Loop Until done() Or Now > until
+                              End Sub)
+                Catch ex As Exception
+                    failure = ex
+                End Try
+            End Sub)
+        t.SetApartmentState(Threading.ApartmentState.STA)
+        t.Start()
+        t.Join()
+        Assert.Null(failure)
+    End Sub
+
+    ' The card measures one turn from home to home; the program stores the counts it reports.
+    <Fact>
+    Public Sub EncoderCalibrationFinishesAndStoresTheCountsFor360()
+        Calibrating(Sub(f)
+                        f.Send_Settings_To_Card(Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13)
+                        Settings.GetType().GetProperty("Item").SetValue(Settings, 30, {"Def_DomeAzCounterFor360"})
+                        GetType(Config).GetMethod("ButtonCalibrate_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                    End Sub, Function() CInt(Setting("Def_DomeAzCounterFor360")) <> 30 And CInt(Modul("Mode")) = 0)
+        Assert.Equal(40, CInt(Setting("Def_DomeAzCounterFor360")))
+    End Sub
+
+    <Fact>
+    Public Sub InertiaCalibrationFinishesAndWritesTheTable()
+        Dim table As String = "", start As Date = Now
+        Calibrating(Sub(f)
+                        Settings.GetType().GetProperty("Item").SetValue(Settings, 3, {"Def_Dome_Inertia_Calibration_Steps"})
+                        table = CStr(Modul("card").GetType().GetField("Dome_Inertia_Table_FileName").GetValue(Modul("card"))).Replace("\", "/")
+                        GetType(Config).GetMethod("Button_Calibrate_Engine_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                    End Sub, Function() IO.File.Exists(table) AndAlso IO.File.GetLastWriteTime(table) > start AndAlso CInt(Setting("Def_DomeAzCounter_Max")) = 15000 AndAlso CInt(Modul("Mode")) = 0)
+        Assert.Equal({"0  ; 0         ; ", "1  ; 1         ; ", "2  ; 2         ; "}, IO.File.ReadAllLines(table))
+        Assert.Equal(15000, CInt(Setting("Def_DomeAzCounter_Max")))
+    End Sub
+
 End Class
