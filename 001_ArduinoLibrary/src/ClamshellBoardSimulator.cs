@@ -40,6 +40,9 @@ namespace ArduinoLibrary
         /// afterwards.
         /// </summary>
         private int Enc = 32000; // This should be off range
+        // The encoder range setEncoderARange stores, centred on 32000 like the other boards.
+        private int Enc_Min = 0;
+        private int Enc_Max = 64000;
         /// <summary>
         /// The 999.9 placeholders are overwritten by the thSimulator readings on the first status
         /// line. CalculateCardState runs before that first read, so the first cloud test compares
@@ -430,6 +433,12 @@ namespace ArduinoLibrary
                 response = Arduino.Command_ToString(Arduino.Commands.getFirmwareVersion) + "|OK|" + firmware_version;
             }
 
+            if (command_tmp.ToLower() == Arduino.Command_ToString(Arduino.Commands.clearEmergencys).ToLower())
+            {
+                Emergency = 0;
+                response = command + "|OK|";
+            }
+
             //GETMODE
             if (command_tmp.ToLower() == Arduino.Command_ToString(Arduino.Commands.getMode).ToLower())
             {
@@ -533,6 +542,12 @@ namespace ArduinoLibrary
                 {
                     // Parsed with the current culture's decimal separator.
                     cloudSensorIndex = Convert.ToDouble(param[1]);
+                    response = command + "|OK|";
+                }
+                if (command_tmp.ToLower() == Arduino.Command_ToString(Arduino.Commands.setEncoderARange).ToLower())
+                {
+                    Enc_Max = 32000 + Convert.ToInt32(param[1]);
+                    Enc_Min = 32000 - Convert.ToInt32(param[1]);
                     response = command + "|OK|";
                 }
                 //SETHOMESIGNALLOW
