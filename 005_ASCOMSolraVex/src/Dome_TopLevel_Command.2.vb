@@ -75,8 +75,6 @@ Partial Module Dome_TopLevel_Command
         If Not card Is Nothing Then Dome_Card_Disconnect_Top(False)
         If Not MiveViaMainForm Is Nothing Then
             MiveViaMainForm.Close()
-            ' Takes back the slot the window's New released, so a later window can open again.
-            _semaphore.WaitOne()
         End If
 
         MiveViaMainForm = Nothing
