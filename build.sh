@@ -25,8 +25,8 @@ gcc -shared -fPIC -o stubs/thermostat/libptyfix.so stubs/thermostat/ptyfix.c -ld
 dotnet build ObservatorySuite.sln
 set +e
 # 005's main window is made once per process (as the program does), so each of its test classes
-# runs in a test process of its own; the rest of the solution's tests run together.
-dotnet test ObservatorySuite.sln --no-build --filter "FullyQualifiedName!~ASCOMSolraVex.Tests." 2>&1 | tee /tmp/observatory-tests.log
+# runs in a test process of its own; the test projects run one at a time (the GUI tests time their devices).
+dotnet test ObservatorySuite.sln -m:1 --no-build --filter "FullyQualifiedName!~ASCOMSolraVex.Tests." 2>&1 | tee /tmp/observatory-tests.log
 rc=${PIPESTATUS[0]}
 for c in M1FinishTests M2Tests M3Tests M5Tests; do
   dotnet test tests/005_ASCOMSolraVex/ASCOMSolraVex.Tests.vbproj --no-build --filter "FullyQualifiedName~ASCOMSolraVex.Tests.$c." 2>&1 | tee -a /tmp/observatory-tests.log
