@@ -178,6 +178,8 @@ namespace CalmeVo
                 comboBox_Select_Thermostate_By_Name.Text = comboBox_Select_Thermostate_By_Name.Items[0].ToString();
                 checkBox_Read_Data.Checked = true;
             }
+            else
+                comboBox_Select_Thermostate_By_Name.Text = "No thermostat found";
 
         }
 
