@@ -232,7 +232,7 @@ Public Class Setup
             Lbl.Enabled = line.Done
             ' SetLabelsStep and the language handler find labels by this name.
             Lbl.Name = "Label" & iLine
-            Lbl.Size = New Size(350, 13)
+            Lbl.Size = New Size(350, 18)
             Lbl.Location = New Point(15, iLine * 18 + 10)
             Me.Controls.Add(Lbl)
             iLine = iLine + 1
