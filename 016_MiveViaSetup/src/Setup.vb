@@ -213,11 +213,11 @@ Public Class Setup
     End Sub
 
     Private Sub DriverUpgrade()
-        ' The batch file is looked up in the process's current working directory, not the
-        ' application folder GetUrl uses.
+        ' Does what _ASCOM_Local_Server_Register.bat does: runs the local server with /regserver.
+        ' It is looked up in the process's current working directory, not the application folder
+        ' GetUrl uses.
         Dim CurDirPath = CurDir()
-        Dim BatchFile = CurDirPath & "\_ASCOM_Local_Server_Register.bat"
-        System.Diagnostics.Process.Start(BatchFile)
+        System.Diagnostics.Process.Start(IO.Path.Combine(CurDirPath, "ASCOM.SolraVex.exe"), "/regserver")
     End Sub
 
     Private Sub Display_ConfigList()
