@@ -37,4 +37,21 @@ Public Class SetupTests
         Assert.Contains(log, Function(l) l.EndsWith("| FindHome"))
         f.Close()
     End Sub
+
+    ' Driver upgrade runs the local server with /regserver, which registers the drivers in the profile.
+    <Fact>
+    Public Sub DriverUpgradeRegistersTheDrivers()
+        Dim p As New ASCOM.Utilities.Profile() With {.DeviceType = "Dome"}
+        p.Unregister("ASCOM.SolraVex.DomeLS")
+        Dim f = RunStep(3)
+        For i = 1 To 300
+            Threading.Thread.Sleep(200)
+            Try
+                If p.IsRegistered("ASCOM.SolraVex.DomeLS") Then Exit For
+            Catch ex As Xml.XmlException ' the server is mid-write
+            End Try
+        Next
+        Assert.True(p.IsRegistered("ASCOM.SolraVex.DomeLS"))
+        f.Close()
+    End Sub
 End Class
