@@ -215,18 +215,13 @@ namespace ArduinoLibrary
             //Update the relays based on the shutter2 direction
             if (directionShutter2 == directions.Open)
             {
-                // For shutter 2, Relays[6] opens and Relays[8] closes. An unknown direction leaves
-                // both as they are.
+                // For shutter 2, Relays[6] opens and Relays[8] closes. A stopped or unknown direction
+                // leaves both as they are: relays 7 and 9 are also light and fan, switched by the card.
                 Relays[6] = true;
             }
             if (directionShutter2 == directions.Close)
             {
                 Relays[8] = true;
-            }
-            if (directionShutter2 == directions.stopped)
-            {
-                Relays[6] = false;
-                Relays[8] = false;
             }
             //Calculate the new shutter1 and 2 positions
             if (Relays[0] == true)

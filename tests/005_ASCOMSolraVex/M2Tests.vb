@@ -166,4 +166,21 @@ Public Class M2Tests
             End Sub)
     End Sub
 
+    ' On the roof, light and fan (relays 7 and 9, shared with shutter 2) still switch on after the roof was stopped.
+    <Fact>
+    Public Sub RoofLightAndFanSwitchOnAfterAStop()
+        Run("MiveVia Arduino RollOffRoof v10 f13", "RollOffRoofSimulator", "MiveVia RollOff Roof",
+            Sub()
+                Click("Button_Shutter_1_Open_Click")
+                Pump(3)
+                Click("Button_Shutter_1_Stop_Click")
+                Pump(3)
+                Click("Relay_Light_Click")
+                Click("Relay_FAN_Click")
+                Pump(6)
+                Assert.Equal(CheckState.Checked, CType(Card("LightOnOff"), CheckState))
+                Assert.Equal(CheckState.Checked, CType(Card("FanOnOff"), CheckState))
+            End Sub)
+    End Sub
+
 End Class
