@@ -107,6 +107,7 @@ namespace ArduinoLibrary
 
         // cloud sensor at
         private double cloudSensorIndex = -25.0;
+        private SimulatedThermostats thermostats = new SimulatedThermostats();
 
 
         //This function builds the status line from the simulated Arduino variables
@@ -396,6 +397,7 @@ namespace ArduinoLibrary
                 Clouds = true;
             }
             #endregion
+            thermostats.Apply(Themperatures, Relays);
         }
 
         //this function receives a command in the command line like format, then execute it
@@ -606,6 +608,7 @@ namespace ArduinoLibrary
                 }
             }
 
+            response = thermostats.Execute(command, tokens) ?? response;
             return response;
         }
     }

@@ -239,6 +239,7 @@ namespace ArduinoLibrary
                     if (RelayOffTime[i] == minute) Relays[i] = false;
                 }
             }
+            thermostats.Apply(Themperatures, Relays);
         }
 
         // The card clock: seconds since 1970-01-01 UTC, counting from 0 until setCardTime.
@@ -495,9 +496,10 @@ namespace ArduinoLibrary
                     res = command + "|OK|";
                 }
             }
-           
+            res = thermostats.Execute(command, stringr) ?? res;
             return res;
         }
         private double cloudSensorIndex = -25;
+        private SimulatedThermostats thermostats = new SimulatedThermostats();
     }
 }

@@ -92,6 +92,7 @@ namespace ArduinoLibrary
 
         // cloud sensor at
         double cloudSensorIndex = -25.0;
+        SimulatedThermostats thermostats = new SimulatedThermostats();
 
 
         //This function builds the status line from the simulated Arduino variables
@@ -321,6 +322,7 @@ namespace ArduinoLibrary
             double rainresult = th12.Th() / 255.75447570332477;
             InpA[0] = rainresult;
             #endregion
+            thermostats.Apply(Themperatures, Relays);
         }
 
         //this function receives a command in the command line like format, then execute it
@@ -542,6 +544,7 @@ namespace ArduinoLibrary
                 }
             }
 
+            response = thermostats.Execute(command, tokens) ?? response;
             return response;
         }
     }

@@ -1729,7 +1729,13 @@ End_GoToAz_Cross_From_To_Limits_Error:
 
         For i = 0 To Dome_Inertia_Table_MaxSteps - 1
 
-            If DomeAction = Action_Command.Dome_Do_Nothing Then Return
+            If DomeAction = Action_Command.Dome_Do_Nothing Then
+                DomePositionComparePrecision = DomePositionComparePrecisionTemp
+                My.Settings.Def_DomeAzCounter_Max = CounterMaxTemp
+                My.Settings.Def_DomeAzCounter_Min = CounterMinTemp
+                My.Settings.Save()
+                Return
+            End If
 
             DomeAction = Action_Command.Dome_Calibrate_Motor_Inertia
             Dim Step_Value = myDome_Calibrate_Dome_Inertia_Get_Counter(i, CardIo.TDomeState.DomeRotateCCW, Prev_Step_Value, ScriptName)
