@@ -182,6 +182,16 @@ Public Class M3Tests
         Assert.Equal(40, CInt(Setting("Def_DomeAzCounterFor360")))
     End Sub
 
+    ' A heating preset sent to the Dome card is answered OK and kept by the simulated master board.
+    <Fact>
+    Public Sub HeatingPresetIsKeptByTheSimulatedCard()
+        Dim sim As Object = GetType(ArduinoLibrary.Arduino).GetField("DomeBoardSimulator", Any).GetValue(Nothing)
+        Dim master As Object = sim.GetType().GetField("Master", Any).GetValue(sim)
+        Dim kept As ArduinoLibrary.SimulatedThermostats = master.GetType().GetField("thermostats", Any).GetValue(master)
+        Calibrating(Sub(f) f.Thermostates_Enable(Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13, 15), Function() kept.Thermostats.Count = 2)
+        Assert.Equal({"setThermostat", "1", "True", "HEATER", "15", "1", "3"}, kept.Thermostats(1))
+    End Sub
+
     <Fact>
     Public Sub InertiaCalibrationFinishesAndWritesTheTable()
         Dim table As String = "", start As Date = Now
