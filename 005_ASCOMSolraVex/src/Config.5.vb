@@ -58,7 +58,7 @@ Partial Public Class Config
 
     ''' <summary>
     ''' Restores one observatory's defaults. It saves the form, backs up the inertia table, swaps in
-    ''' the default table and resets the settings. It then loads the default ini for the dome type
+    ''' the default table and resets the settings. It then loads the default ini for the card type
     ''' and saves to the config file. The order matters: the reset must come before the load, or the
     ''' ini values would be wiped.
     ''' </summary>

@@ -7,7 +7,7 @@ Imports CardIo
 Public Class Quick_Setup
 
     ''' <summary>
-    ''' The card type stays Simulator until the constructor copies the type detected by the main
+    ''' The card type is the Dome card until the constructor copies the type detected by the main
     ''' form.
     ''' </summary>
     Dim Detected_Card_Type As Class_Card_Types.TCardTypes = Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13

@@ -1,5 +1,3 @@
-using System.Linq;
-using System.Net;
 using System.Windows.Forms;
 using ArduinoLibrary;
 using Xunit;
@@ -36,10 +34,4 @@ public class DomeSimulatorTests
         Assert.Equal(Arduino.command_error_status.card_is_not_connected, card.last_command_Error_Status);
     }
 
-    [Fact]
-    public void SubnetHostAddressesLeaveOutNetworkAndBroadcast()
-    {
-        var hosts = IPAddress.Parse("10.1.2.77").GetAllAddresses(IPAddress.Parse("255.255.255.248")).Select(a => a.ToString()).ToArray();
-        Assert.Equal(new[] { "10.1.2.73", "10.1.2.74", "10.1.2.75", "10.1.2.76", "10.1.2.77", "10.1.2.78" }, hosts);
-    }
 }

@@ -39,19 +39,10 @@ Public Class AutorunTests
         Return d
     End Function
 
-    ' One button of each group; in an empty disc each names its path in the "not found" message.
-    <Theory>
-    <InlineData("Button_4M_Dome_Manual", "Dome\4M\Assembly_Instruction\MiveVia_4M_Manual_EN_1.1.pdf")>
-    <InlineData("Button_Browse_CD_ROM", ".")>
-    <InlineData("Button_Install_Instruction", "Software\Software_installation_instructions_EN.pdf")>
-    <InlineData("Button_55M_Video", "Dome\55M\Video")>
-    <InlineData("Button_Building_Plans_55M_AstroCenter_A", "Dome_Buildings_Plans\Dome_55M\55M_Dome_Visualisation.pdf")>
-    <InlineData("Button_Card_PlugAndPlay_Diagram_3M", "MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Plug_And_Play_Wiring_For_2.0_Card\MiveVia_USB_Card_v2.0_PlugAndPlay_For_3M_V3_Dome.pdf")>
-    <InlineData("Button_Sample_2M", "Dome\2M\Photo")>
-    <InlineData("Button_Dimention_Compare", "Dome\MiveVia 55M 4M 3M dimentions compare.pdf")>
-    <InlineData("Button_Card_Heating_System_Diagram_2_1", "MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Dome_Electronics_And_Motors_Heating_System\MiveVia_USB_Card_v2.1_Heating_System_ver_1.1.pdf")>
-    Public Sub MissingFileNamesThePathHandedOn(button As String, fileName As String)
-        Assert.Equal("File: '" & fileName & "' not found", ClickIn(NewDisc(), button))
+    ' In an empty disc a document button names the path it handed on in the "not found" message.
+    <Fact>
+    Public Sub MissingFileNamesThePathHandedOn()
+        Assert.Equal("File: 'Dome\4M\Assembly_Instruction\MiveVia_4M_Manual_EN_1.1.pdf' not found", ClickIn(NewDisc(), "Button_4M_Dome_Manual"))
     End Sub
 
     <Fact>

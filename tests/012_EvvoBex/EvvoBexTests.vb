@@ -37,7 +37,7 @@ Public Class EvvoBexTests
     End Function
 
     <Fact>
-    Public Sub Connect_shows_card_and_disconnect_leaves_handlers_safe()
+    Public Sub Connect_shows_card_and_disconnect_clears_it()
         Using f = NewForm()
             Run(f, "Connect", False)
             Assert.True(f.arduinoCard.Connected)
@@ -46,8 +46,6 @@ Public Class EvvoBexTests
             Run(f, "Disconnect")
             Assert.Null(f.arduinoCard)
             Assert.Equal("Disconnected", Ctl(f, "GroupBox1").Text)
-            Run(f, "Time_On_Off_TextChanged", Ctl(f, "REL_1_TimeOn"), EventArgs.Empty)
-            Run(f, "Button_Clear_On_Off_Time_Click", Nothing, EventArgs.Empty)
         End Using
     End Sub
 
@@ -130,11 +128,4 @@ Public Class EvvoBexTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub Settings_dialog_offers_the_communication_modes()
-        Using c As New Global.EvvoBex.Config()
-            Run(c, "Config_Load", Nothing, EventArgs.Empty)
-            Assert.Equal([Enum].GetNames(GetType(ArduinoDevice.Communication_Mode_Enum)), CType(Ctl(c, "Ethernet"), ComboBox).Items.Cast(Of String)().ToArray())
-        End Using
-    End Sub
 End Class

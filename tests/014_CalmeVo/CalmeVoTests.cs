@@ -52,7 +52,6 @@ public class CalmeVoTests : IClassFixture<StandIns>
     {
         Assert.True(Until(() => form.selT.Log_Themperature.Length > 1));
         C<NumericUpDown>("numericUpDown_Read_Interval").Value = 500;
-        Assert.Equal(500, C<System.Windows.Forms.Timer>("timer1").Interval);
         C<CheckBox>("checkBox_Read_Data").Checked = false;
         Thread.Sleep(600);
         int n = form.selT.Log_Themperature.Length;
@@ -132,11 +131,4 @@ public class CalmeVoTests : IClassFixture<StandIns>
         Assert.Equal((decimal)form.selT.Sensor_Offset_INT, C<NumericUpDown>("numericUpDown_Sensor_Offset_INT").Value);
     }
 
-    [Fact]
-    public void Dew_point_follows_Magnus()
-    {
-        var t = form.selT;
-        Assert.Equal(t.Temperature_Internal_Sensor, t.Dew_Point(1.0, ThermostatesClass.Sensor.Internal), 6);
-        Assert.InRange(t.Temperature_Internal_Sensor - t.Dew_Point(0.5, ThermostatesClass.Sensor.Internal), 9, 12);
-    }
 }

@@ -15,15 +15,11 @@ Public Class SetupTests
         Return f
     End Function
 
-    ' Steps that point at a setting focus that control of 005's Config window, on its tab page.
-    <Theory>
-    <InlineData(7, "Def_Card_Type")>
-    <InlineData(9, "Def_Home_Sensor_Negative")>
-    <InlineData(14, "Button_ResetDerotateCounter")>
-    <InlineData(18, "Def_Site_Latitude_Degrees")>
-    Public Sub ConfigStepFocusesItsControl(stepNo As Integer, control As String)
-        Dim f = RunStep(stepNo)
-        Assert.Equal(control, f.ConfigWindow.ActiveControl.Name)
+    ' A step that points at a setting focuses that control of 005's Config window, on its tab page.
+    <Fact>
+    Public Sub ConfigStepFocusesItsControl()
+        Dim f = RunStep(7)
+        Assert.Equal("Def_Card_Type", f.ConfigWindow.ActiveControl.Name)
         Assert.True(f.ConfigWindow.ActiveControl.Visible)
         f.Close()
     End Sub

@@ -6,11 +6,11 @@ Imports ASCOM.SolraVex
 ' Telescope, dome slaving, weather, safety, sky statistics, scheduler and FTP export, run through 005's own
 ' module and classes with the card on the in-process DomeSimulator and the stand-ins of stubs/.
 <Collection("005")>
-Public Class M5Tests
+Public Class TelescopeAndWeatherTests
     Shared ReadOnly Asm As Assembly = GetType(Class_Telescope).Assembly
     Shared ReadOnly Md As Type = Asm.GetType("ASCOM.SolraVex.Dome_TopLevel_Command")
     Const Fl = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static
-    Shared ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "m5t" & Process.GetCurrentProcess().Id)
+    Shared ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "telescopeweather-" & Process.GetCurrentProcess().Id)
 
     Shared Function S() As ApplicationSettingsBase
         Return Asm.GetType("ASCOM.SolraVex.My.MySettings").GetProperty("Default").GetValue(Nothing)
@@ -49,7 +49,7 @@ Public Class M5Tests
     End Function
 
     <Fact>
-    Public Sub Telescope_Moves_Parks_And_Takes_The_Site_Of_The_Settings()
+    Public Sub TelescopeMovesParksAndTakesTheSiteOfTheSettings()
         Dim t = Scope()
         Assert.True(t.Connect)
         Assert.Equal(45, t.Alt, 0)
@@ -73,7 +73,7 @@ Public Class M5Tests
     End Sub
 
     <Fact>
-    Public Sub Dome_Follows_The_Telescope_By_Geometry_And_By_Map_Points()
+    Public Sub DomeFollowsTheTelescopeByGeometryAndByMapPoints()
         Dim lines As New List(Of String), n = 0
         For az = 0 To 360 Step 30
             For alt = 0 To 90 Step 15
@@ -101,7 +101,7 @@ Public Class M5Tests
     End Function
 
     <Fact>
-    Public Sub Weather_Stations_Are_Read_From_Files_And_Http()
+    Public Sub WeatherStationsAreReadFromFilesAndHttp()
         Dim dv = "2024 01 15 22 10 00 6.2 9.3 270 40 80 68.0 41.0 35.6 0 0 1013.2 0 0 0 0 0.0" & vbCrLf
         Dim w = Read("Davis Vantage Pro", F("davis.txt", dv & dv & dv))
         Assert.Equal(5, w.HW_OutdorTemperature, 1)
@@ -132,7 +132,7 @@ Public Class M5Tests
     End Sub
 
     <Fact>
-    Public Sub Bad_Weather_Counts_Down_Then_Refuses_Opening_And_Is_Unsafe()
+    Public Sub BadWeatherCountsDownThenRefusesOpeningAndIsUnsafe()
         Dim line = Now.ToString("yyyy-MM-dd HH:mm:ss") & " C K -30.1 5.0 10.2 10.0 80 1.8 0 0 0 0 00000 "
         S()("Def_Weather_StationType") = "None" : S()("Def_Use_Separators_For_CloudSensor") = False
         S()("Def_Weather_CloudSensor_Type") = "Boltwood Cloud Sensor (Single Line - New Format)"
@@ -157,7 +157,7 @@ Public Class M5Tests
     End Sub
 
     <Fact>
-    Public Sub Cloud_Statistic_Logs_A_Slot_Counts_It_And_Archives_The_Sky()
+    Public Sub CloudStatisticLogsASlotCountsItAndArchivesTheSky()
         S()("Def_Weather_CloudSensor_Type") = "SkyAlert"
         S()("Def_Weather_AllSky_Archive") = True : S()("Def_Weather_AllSky_Camera_Ip_Address") = Dir
         Dim st As New Cloud_Sensor_Statistic
@@ -173,13 +173,13 @@ Public Class M5Tests
     End Sub
 
     <Fact>
-    Public Sub Daily_Scheduler_Works_Out_The_Sun_And_Starts_Once()
+    Public Sub DailySchedulerWorksOutTheSunAndStartsOnce()
         S()("Def_Daily_Object_Selector") = "SUN"
         S()("Def_Daily_Start_On_Object_Rise") = True : S()("Def_Daily_Start_On_Object_Rise_Offset") = "-12:00"
         S()("Def_Daily_Start_Script_Was_Rised") = False : S()("Def_Daily_Activate_Daily_Scripts") = True
         ' The processor saves the settings; Mono saves an unchanged string setting as empty, so each is set first.
         For Each sp As SettingsProperty In S().Properties : S()(sp.Name) = S()(sp.Name) : Next
-        C("Daily_Operation_Processor", "M5")
+        C("Daily_Operation_Processor", "DailyScript")
         Dim p = G("Planet")
         Assert.Equal("Sun", p.Name)
         Assert.InRange(CDbl(p.Set_Time - p.Rise_Time), 4.0, 20.0)
@@ -188,12 +188,12 @@ Public Class M5Tests
     End Sub
 
     <Fact>
-    Public Sub Status_And_Html_Page_Are_Exported_To_An_Ftp_Server()
+    Public Sub StatusAndHtmlPageAreExportedToAnFtpServer()
         Dim root = Directory.CreateDirectory(Path.Combine(Dir, "ftp")).FullName
-        Dim ftpd = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m pyftpdlib -i 127.0.0.1 -p 21 -w -d {root} -u m5 -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim ftpd = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m pyftpdlib -i 127.0.0.1 -p 21 -w -d {root} -u observer -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
         Try
             Threading.Thread.Sleep(1500)
-            S()("Def_Ftp_Server_Address") = "ftp://127.0.0.1/" : S()("Def_Ftp_Server_UserName") = "m5" : S()("Def_Ftp_Server_Password") = "pw"
+            S()("Def_Ftp_Server_Address") = "ftp://127.0.0.1/" : S()("Def_Ftp_Server_UserName") = "observer" : S()("Def_Ftp_Server_Password") = "pw"
             S()("Def_Ftp_Server_HTML_Template_FileName") = F("Page.html", "<p>@@Date</p>")
             S()("Def_Ftp_Server_Current_Dome_Status_FileName") = Path.Combine(Dir, "Status.txt")
             C("FTP_Server_Upload_Dome_Status_File")

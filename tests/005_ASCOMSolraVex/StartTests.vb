@@ -1,13 +1,13 @@
 Imports System.Threading
 
 <Collection("005")>
-Public Class M1FinishTests
+Public Class StartTests
 
     ' The start as Sub Main makes it, on default settings (Dome card on the DomeSimulator): the
     ' command line "Dome_GoToAzPosition 2" moves the simulated dome to 2 degrees.
     <Fact>
     Public Sub CommandLineGoToMovesTheSimulatedDome()
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "m1f-" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "start-" & Guid.NewGuid().ToString("N"))
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", dir)
         Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", IO.Path.Combine(dir, "Profile.xml"))
         Dim az As Double = -1

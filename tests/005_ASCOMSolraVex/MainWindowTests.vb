@@ -4,7 +4,7 @@ Imports System.Threading
 
 ' The main window's jobs, run through its own handlers on the simulated cards, as Sub Main starts it.
 <Collection("005")>
-Public Class M2Tests
+Public Class MainWindowTests
 
     Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Static
     Private Shared ReadOnly Program As Assembly = GetType(Global.ASCOM.SolraVex.Dome).Assembly
@@ -17,7 +17,7 @@ Public Class M2Tests
 
     ' Starts the window on the given card and simulator, as Sub Main does, runs the job, and stops the driver.
     Private Sub Run(card As String, mode As String, domeType As String, job As Action)
-        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "m2-" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "mainwindow-" & Guid.NewGuid().ToString("N"))
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", dir)
         Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", IO.Path.Combine(dir, "Profile.xml"))
         Dim failure As Exception = Nothing
@@ -133,7 +133,7 @@ Public Class M2Tests
         Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
             Sub()
                 Dim editor = Ctl("ScriptRichTextBox")
-                Ctl("ScriptName").Text = "m2test_" & Guid.NewGuid().ToString("N")
+                Ctl("ScriptName").Text = "script_" & Guid.NewGuid().ToString("N")
                 Ctl("ComboBox_Script_Command").Text = "Relay_Light_On"
                 Click("Button_Add_Line_Click")
                 Click("ButtonScript_Save_Click")

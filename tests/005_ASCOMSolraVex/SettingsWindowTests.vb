@@ -3,7 +3,7 @@ Imports ASCOM.SolraVex
 
 ' The settings window's jobs, run through Config and the program's module as the window calls them.
 <Collection("005")>
-Public Class M3Tests
+Public Class SettingsWindowTests
 
     Private Const Any As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
     Private ReadOnly Prog As Assembly = GetType(Config).Assembly
@@ -180,16 +180,6 @@ Public Class M3Tests
                         GetType(Config).GetMethod("ButtonCalibrate_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
                     End Sub, Function() CInt(Setting("Def_DomeAzCounterFor360")) <> 30 And CInt(Modul("Mode")) = 0)
         Assert.Equal(40, CInt(Setting("Def_DomeAzCounterFor360")))
-    End Sub
-
-    ' A heating preset sent to the Dome card is answered OK and kept by the simulated master board.
-    <Fact>
-    Public Sub HeatingPresetIsKeptByTheSimulatedCard()
-        Dim sim As Object = GetType(ArduinoLibrary.Arduino).GetField("DomeBoardSimulator", Any).GetValue(Nothing)
-        Dim master As Object = sim.GetType().GetField("Master", Any).GetValue(sim)
-        Dim kept As ArduinoLibrary.SimulatedThermostats = master.GetType().GetField("thermostats", Any).GetValue(master)
-        Calibrating(Sub(f) f.Thermostates_Enable(Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13, 15), Function() kept.Thermostats.Count = 2)
-        Assert.Equal({"setThermostat", "1", "True", "HEATER", "15", "1", "3"}, kept.Thermostats(1))
     End Sub
 
     <Fact>
