@@ -498,7 +498,7 @@ Public Class Setup
         Try
             ' Any failure creating the telescope object or showing its dialog gives the same
             ' message, and the exception text is not shown.
-            Telescope = New ASCOM.SolraVex.Class_Telescope("ASCOM")
+            Telescope = New ASCOM.SolraVex.Class_Telescope("ASCOM CHOSER")
             Telescope.SetupDialog()
         Catch ex As Exception
             e = ex

@@ -24,6 +24,15 @@ Public Class SetupTests
         f.Close()
     End Sub
 
+    ' The telescope step opens the chooser of 005's ASCOM telescope and keeps the driver chosen.
+    <Fact>
+    Public Sub TelescopeStepChoosesTheTelescopeDriver()
+        Dim settings = GetType(ASCOM.SolraVex.Dome).Assembly.GetType("ASCOM.SolraVex.My.MySettings").GetProperty("Default").GetValue(Nothing)
+        settings("Def_Ascom_Choser_Telescope_Type") = "none"
+        RunStep(5).Close()
+        Assert.EndsWith(".Telescope", CStr(settings("Def_Ascom_Choser_Telescope_Type")))
+    End Sub
+
     ' A dome step reaches the driver by its ProgID and queues an existing dome command.
     <Fact>
     Public Sub DomeStepQueuesItsCommand()
