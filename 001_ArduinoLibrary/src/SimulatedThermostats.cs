@@ -9,14 +9,17 @@ namespace ArduinoLibrary
     /// "setThermostat=thermometer:enabled:HEATER|COOLER|NONE:temperature:hysteresis:relay[:compare]"
     /// (one per thermometer), "switchRelayWithInput=True:relay:input:True" (one per relay, input 0
     /// removes it), clearThermostats and clearRelayInputSwitches. Pins are 1-based indexes of the
-    /// status line's temperatures and relays.
+    /// status line's temperatures and relays. Also the display state ("display=LEDON|LEDOFF") and
+    /// the bootloader version.
     /// </summary>
     public class SimulatedThermostats
     {
         public Dictionary<int, string[]> Thermostats = new Dictionary<int, string[]>();
         public Dictionary<int, string[]> RelayInputSwitches = new Dictionary<int, string[]>();
+        public string Display = "LEDOFF";
+        private string bootloader_version = "1.0";
 
-        /// <summary>Answers one of the four commands; any other command gives null.</summary>
+        /// <summary>Answers one of the six commands; any other command gives null.</summary>
         public string Execute(string command, string[] tokens)
         {
             string cmd = tokens[0];
@@ -29,6 +32,9 @@ namespace ArduinoLibrary
                 if (tokens[3] == "0") RelayInputSwitches.Remove(Convert.ToInt32(tokens[2]));
                 else RelayInputSwitches[Convert.ToInt32(tokens[2])] = tokens;
             }
+            else if (Is(cmd, Arduino.Commands.display) && tokens.Length > 1) Display = tokens[1];
+            else if (Is(cmd, Arduino.Commands.getBootloaderVersion))
+                return Arduino.Command_ToString(Arduino.Commands.getBootloaderVersion) + "|OK|" + bootloader_version;
             else return null;
             return command + "|OK|";
         }

@@ -127,6 +127,23 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' The LCD button switches the card's display on, then off: the simulated board keeps it, the monitor shows no command error.
+    <Fact>
+    Public Sub LcdButtonSwitchesTheCardDisplay()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim field = Function(o As Object, n As String) o.GetType().GetField(n, Any).GetValue(o)
+                Dim board As ArduinoLibrary.SimulatedThermostats = field(field(GetType(ArduinoLibrary.Arduino).GetField("DomeBoardSimulator", Any).GetValue(Nothing), "Master"), "thermostats")
+                Click("Button_Clean_Command_List_Click")
+                For Each state In {"LEDON", "LEDOFF"}
+                    Click("Button_LCD_Click")
+                    Pump(1)
+                    Assert.Equal(state, board.Display)
+                Next
+                Assert.DoesNotContain(CType(Ctl("ListBox_Command_Monitor"), ListBox).Items.Cast(Of String)(), Function(l) l.Contains("Command Error"))
+            End Sub)
+    End Sub
+
     ' Save writes the editor under the script name (making the Scripts folder); two loads show it once.
     <Fact>
     Public Sub ScriptSavedThenLoadedComesBackOnce()

@@ -43,6 +43,7 @@ Public Class EvvoBexTests
             Assert.True(f.arduinoCard.Connected)
             Assert.Equal("Mode: MASTER", Ctl(f, "Label_Mode").Text)
             Assert.Equal("Firmware: 5.6", Ctl(f, "Label_Firmware_Ver").Text)
+            Assert.Equal("Bootloader: 1.0", Ctl(f, "Label_Bootloader_Version").Text)
             Run(f, "Disconnect")
             Assert.Null(f.arduinoCard)
             Assert.Equal("Disconnected", Ctl(f, "GroupBox1").Text)
