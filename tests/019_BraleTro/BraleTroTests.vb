@@ -81,4 +81,18 @@ Public Class BraleTroTests
         Next
         f.Close()
     End Sub
+
+    ' 019: a first run whose window closes on a box that does not parse (so its closing save is skipped)
+    ' still leaves the demo parameters it read on disk for the next start.
+    <Fact>
+    Public Sub BraleTroKeepsItsDemoParametersOverARun()
+        Dim s = CType(GetType(Global.BraleTro.BraleTro).Assembly.GetType("BraleTro.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        Dim f As New Global.BraleTro.BraleTro()
+        f.Show()
+        f.Controls.Find("Pause_TextBox", True)(0).Text = ""
+        f.Close()
+        s.Save() ' as on shutdown
+        s.Reload()
+        Assert.NotEqual("", CStr(s("Def_LoopTime")))
+    End Sub
 End Class
