@@ -1671,6 +1671,7 @@ out1:
                 Dim objResponse As HttpWebResponse = wrGETURL.GetResponse
                 Dim str As New IO.StreamReader(objResponse.GetResponseStream)
                 responseString = str.ReadToEnd
+                str.Close() : objResponse.Close()
             Catch ex As Exception
 
             End Try
@@ -2453,6 +2454,7 @@ out1:
                 Dim objResponse As HttpWebResponse = wrGETURL.GetResponse
                 Dim str As New IO.StreamReader(objResponse.GetResponseStream)
                 responseString = str.ReadToEnd
+                str.Close() : objResponse.Close()
             Catch ex As Exception
 
             End Try

@@ -149,7 +149,8 @@ namespace ASCOM.Utilities
                 f(d);
                 string dir = Path.GetDirectoryName(Path.GetFullPath(cachePath));
                 Directory.CreateDirectory(dir);
-                d.Save(cachePath);
+                d.Save(cachePath + ".tmp");
+                if (File.Exists(cachePath)) File.Replace(cachePath + ".tmp", cachePath, null); else File.Move(cachePath + ".tmp", cachePath);
                 cacheStamp = File.GetLastWriteTimeUtc(cachePath);
             }
         }

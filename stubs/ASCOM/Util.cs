@@ -36,7 +36,7 @@ namespace ASCOM.Utilities
 
         public double DMSToDegrees(string DMS) => Sexagesimal(DMS);
 
-        public string DegreesToDMS(double Degrees, string DegDelim = ":", string MinDelim = ":", string SecDelim = "", short SecDecimalDigits = 0)
+        public string DegreesToDMS(double Degrees, string DegDelim = "\u00b0", string MinDelim = "'", string SecDelim = "\"", short SecDecimalDigits = 0)
         {
             string sign = Degrees < 0 ? "-" : "";
             double scale = Math.Pow(10, SecDecimalDigits);

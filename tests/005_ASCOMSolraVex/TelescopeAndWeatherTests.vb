@@ -72,6 +72,36 @@ Public Class TelescopeAndWeatherTests
         S().Reload()
     End Sub
 
+    ' Config's Get: the POTH telescope's site fills the settings window's site boxes.
+    <Fact>
+    Public Sub GetSiteFromTheTelescopeFillsTheSiteBoxes()
+        Dim drv As New ASCOM.DriverAccess.Telescope("POTH.Telescope") With {.SiteLatitude = -33.5, .SiteLongitude = 20.25}
+        S()("Def_Telescope_Type") = "ASCOM POTH"
+        Md.GetField("Global_Telescope", Fl).SetValue(Nothing, Nothing)
+        Dim t As New Timer With {.Interval = 500, .Enabled = True}
+        AddHandler t.Tick, Sub() Application.OpenForms.OfType(Of My_Message_Form)().ToList().ForEach(Sub(m) m.Close())
+        Using f As New Config
+            GetType(Config).GetMethod("Button_Get_Site_Info_From_Scope_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+            Dim boxes = {"Latitude_Direction", "Latitude_Degrees", "Latitude_Minutes", "Longitude_Direction", "Longitude_Degrees", "Longitude_Minutes"}
+            Assert.Equal({"S", "33", "30", "E", "20", "15"}, boxes.Select(Function(b) f.Controls.Find("Def_Site_" & b, True)(0).Text))
+        End Using
+        t.Dispose()
+        S().Reload()
+    End Sub
+
+    ' A profile write cut short (by a character XML cannot hold) leaves the old profile file whole.
+    <Fact>
+    Public Sub AProfileWriteCutShortLeavesTheOldFileWhole()
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", Path.Combine(Dir, "Profile.xml"))
+        C("Set_Dome_Profile")
+        Dim save = Sub(v As String) C("RWConfigLine", G("DomeProfile"), G("csDriverID"), G("csDriverDescription"), 1, "Def_Weather_StationType", v)
+        save("None")
+        Dim whole = File.ReadAllText(Path.Combine(Dir, "Profile.xml"))
+        save("None" & Chr(1))
+        Assert.Equal(whole, File.ReadAllText(Path.Combine(Dir, "Profile.xml")))
+        save("None")
+    End Sub
+
     <Fact>
     Public Sub DomeFollowsTheTelescopeByGeometryAndByMapPoints()
         Dim lines As New List(Of String), n = 0
@@ -115,10 +145,16 @@ Public Class TelescopeAndWeatherTests
         Dim l As New Net.HttpListener
         l.Prefixes.Add("http://127.0.0.1:18765/") : l.Start()
         Dim srv = Threading.Tasks.Task.Run(Sub()
-                                               Dim ctx = l.GetContext(), b = Text.Encoding.ASCII.GetBytes(cu)
-                                               ctx.Response.OutputStream.Write(b, 0, b.Length) : ctx.Response.Close()
+                                               For i = 1 To 3
+                                                   Dim ctx = l.GetContext(), b = Text.Encoding.ASCII.GetBytes(cu)
+                                                   ctx.Response.ContentLength64 = b.Length : ctx.Response.OutputStream.Write(b, 0, b.Length) : ctx.Response.Close()
+                                               Next
                                            End Sub)
-        w = Read("MeteoBridge (RealTime.txt)", "http://127.0.0.1:18765/realtime.txt")
+        ' Read three times in a row: each read frees its connection, so none waits for one.
+        Dim reads = Threading.Tasks.Task.Run(Sub()
+                                                 For i = 1 To 3 : w = Read("MeteoBridge (RealTime.txt)", "http://127.0.0.1:18765/realtime.txt") : Next
+                                             End Sub)
+        Assert.True(reads.Wait(20000))
         l.Stop()
         Assert.Equal(1013.2, w.HW_PressureAbsolute, 1)
         Assert.Equal(14, w.HW_WindSpeed_Gust, 1)
