@@ -384,7 +384,7 @@ Partial Public Class Config
             End If
 
             Dim Temp As Object = Global_Telescope.Site_Lat_Long_Elevation(My.Settings.Def_Telescope_Type)
-            ' DegreesToDMS gives a dd:mm:ss string, which is split again into degrees, minutes,
+            ' DegreesToDMS gives a dd° mm' ss" string, which is split again into degrees, minutes,
             ' seconds and sign.
             Dim LatDD As String = ASCOMUtilitiesUtil.DegreesToDMS(Global_Telescope.Site_Latitude)               'In Degree Minute Second string dd:mm:ss
             Dim LongDD As String = ASCOMUtilitiesUtil.DegreesToDMS(Global_Telescope.Site_Longitude)             'In Degree Minute Second string dd:mm:ss
