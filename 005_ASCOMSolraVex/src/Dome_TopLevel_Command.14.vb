@@ -25,12 +25,12 @@ Partial Module Dome_TopLevel_Command
 
     Private Sub BackGround_Dome_State_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackGround_Dome_State.DoWork
         Dim worker As BackgroundWorker = CType(sender, BackgroundWorker)
+        Dim check As Task = Nothing
         Do While Not worker.CancellationPending
             If Not MiveViaMainForm Is Nothing And Not card Is Nothing Then
-                Try
-                    CheckDome_Movments("Dome_State")
-                Catch ex As Exception
-                End Try
+                ' The checks run beside this loop: one that waits inside a command (a shutter close on
+                ' bad weather waits for a running GoTo) does not hold up the window's dome state.
+                If check Is Nothing OrElse check.IsCompleted Then check = Task.Run(Sub() CheckDome_Movments("Dome_State"))
                 worker.ReportProgress(0)
             End If
             Pause_Soft(3 * My.Settings.Def_Card_Read_Loop_Time_in_Miliseconds)

@@ -83,6 +83,30 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' Under Mono only a process's first window thread receives the workers' progress reports, so this runs in a process of its own.
+    <Collection("005")>
+    Public Class DomeStateTests
+        ' A bad-weather close (5006, as the weather check raises it) waits for the running GoTo; the window's azimuth keeps moving.
+        <Fact>
+        Public Sub DomeStateKeepsShowingWhileABadWeatherCloseWaitsForTheGoTo()
+            Dim w As New MainWindowTests()
+            w.Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+                Sub()
+                    w.Click("Button_Shutter_1_Open_Click")
+                    Pump(10, Function() Card("Shutter_State", CByte(1)).ToString() = "ShutterIsOpening")
+                    w.Click("Button_Shutter_1_Stop_Click")
+                    w.Ctl("CurrentDomeGoToPosition").Text = "12"
+                    w.Click("ButtonGoTo_Click")
+                    Pump(10, Function() Card("DomeState").ToString() = "DomeRotateCW")
+                    Top("DriverError").ErrorNum = 5006
+                    Pump(4)
+                    Dim shown As String = w.Ctl("LabelCurrentDomePosition").Text
+                    Pump(4)
+                    Assert.NotEqual(shown, w.Ctl("LabelCurrentDomePosition").Text)
+                End Sub)
+        End Sub
+    End Class
+
     <Fact>
     Public Sub ClamshellOpensAllThreeShuttersInTurn()
         Run("MiveVia Arduino Clamshell v10 f13", "ClamshellSimulator", "MiveVia Clamshell 3M",
