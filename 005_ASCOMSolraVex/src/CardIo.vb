@@ -618,6 +618,8 @@ Public Class CardIo
 
     Sub setPark(ScriptName As String)
         My.Settings.Def_DomeParkPosition = setposition("Park")
+        ' Kept in the driver profile too: the driver loads its settings from there at start.
+        DomeProfile.WriteValue(csDriverID, "Def_DomeParkPosition", My.Settings.Def_DomeParkPosition)
         My.Settings.Save()
         My.Settings.Reload()
     End Sub

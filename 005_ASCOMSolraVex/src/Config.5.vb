@@ -167,6 +167,7 @@ Partial Public Class Config
 
     Private Sub ButtonSetParkPosition_Click(sender As Object, e As EventArgs) Handles ButtonSetParkPosition.Click
         If card IsNot Nothing Then card.setPark(m_ScriptName)
+        Def_DomeParkPosition.Text = CStr(My.Settings.Def_DomeParkPosition)
     End Sub
 
     Private Sub Button_Set_HomeSensor_Position_Click(sender As Object, e As EventArgs) Handles Button_Set_HomeSensor_Position.Click

@@ -797,7 +797,7 @@ Public Class Dome
         ' Names starting with th_ read a thermometer instead of queueing a command; they match
         ' the th_ entries published by SupportedActions_Set.
         If Command.StartsWith("th_") Then
-            Dim name As String = Command.Replace("th_", "")
+            Dim name As String = Command.Substring(3)
             DomeAction_List_Log_Add(Command, "", "")
             ret = th.Get_Thermometer_Value_by_Name(name)
         Else

@@ -74,8 +74,11 @@ Namespace LocalServer.ASCOM.SolraVex
             End Get
         End Property
 
+        ' A client's first served object starts the window and card as Sub Main does (a Dome, when connected).
         Public Sub New()
-            Threading.Interlocked.Increment(s_objectCount)
+            If Threading.Interlocked.Increment(s_objectCount) = 1 AndAlso Not TypeOf Me Is Dome Then
+                Dim window As Form = New Dome().Form
+            End If
         End Sub
 
         Protected Overrides Sub Finalize()

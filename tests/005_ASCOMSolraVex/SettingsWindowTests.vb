@@ -182,6 +182,26 @@ Public Class SettingsWindowTests
         Assert.Equal(40, CInt(Setting("Def_DomeAzCounterFor360")))
     End Sub
 
+    ' Set park puts the dome's azimuth in place of an old park (123): in the profile, which the next
+    ' start loads, and in the box, which the next Save writes.
+    <Fact>
+    Public Sub SetParkIsKeptByTheNextStartAndSave()
+        Dim az, started As Double
+        Calibrating(Sub(f)
+                        f.LoadSettings()
+                        Ctl(f, "Def_DomeParkPosition").Text = "123"
+                        f.SaveSettings()
+                        az = CDbl(Modul("DomeAz"))
+                        GetType(Config).GetMethod("ButtonSetParkPosition_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+                        Dim start As New Dome()
+                        started = CDbl(Setting("Def_DomeParkPosition"))
+                        f.SaveSettings()
+                    End Sub, Function() True)
+        Dim restart As New Dome()
+        Assert.Equal(az, started, 6)
+        Assert.Equal(az, CDbl(Setting("Def_DomeParkPosition")), 6)
+    End Sub
+
     <Fact>
     Public Sub InertiaCalibrationFinishesAndWritesTheTable()
         Dim table As String = "", start As Date = Now
