@@ -55,6 +55,7 @@ Public Class TelescopeAndWeatherTests
         Assert.Equal(45, t.Alt, 0)
         Assert.Equal(10, t.Az, 0)
         S()("Def_Site_Latitude_Degrees") = 12.0 : S()("Def_Site_Longitude_Degrees") = 34.0 : S()("Def_Site_Elevation") = 150.0
+        S()("Def_Site_Latitude_Direction") = "N" : S()("Def_Site_Latitude_Minutes") = 26.0 : S()("Def_Site_Latitude_Seconds") = 56.0
         t.Site_Lat_Long_Elevation("ASCOM HUB") = 0
         t.Connect = False
         Assert.False(t.Connect)
@@ -213,6 +214,7 @@ Public Class TelescopeAndWeatherTests
         S()("Def_Daily_Object_Selector") = "SUN"
         S()("Def_Daily_Start_On_Object_Rise") = True : S()("Def_Daily_Start_On_Object_Rise_Offset") = "-12:00"
         S()("Def_Daily_Start_Script_Was_Rised") = False : S()("Def_Daily_Activate_Daily_Scripts") = True
+        S()("Def_Daily_Day_" & Now.DayOfWeek.ToString()) = True
         ' The processor saves the settings; Mono saves an unchanged string setting as empty, so each is set first.
         For Each sp As SettingsProperty In S().Properties : S()(sp.Name) = S()(sp.Name) : Next
         C("Daily_Operation_Processor", "DailyScript")
