@@ -387,8 +387,8 @@ Partial Public Class Config
             Dim Temp As Object = Global_Telescope.Site_Lat_Long_Elevation(My.Settings.Def_Telescope_Type)
             ' DegreesToDMS gives a dd° mm' ss" string, which is split again into degrees, minutes,
             ' seconds and sign.
-            Dim LatDD As String = ASCOMUtilitiesUtil.DegreesToDMS(Global_Telescope.Site_Latitude)               'In Degree Minute Second string dd:mm:ss
-            Dim LongDD As String = ASCOMUtilitiesUtil.DegreesToDMS(Global_Telescope.Site_Longitude)             'In Degree Minute Second string dd:mm:ss
+            Dim LatDD As String = ASCOMUtilitiesUtil.DegreesToDMS(Global_Telescope.Site_Latitude)               'In Degree Minute Second string dd° mm' ss"
+            Dim LongDD As String = ASCOMUtilitiesUtil.DegreesToDMS(Global_Telescope.Site_Longitude)             'In Degree Minute Second string dd° mm' ss"
 
             Def_Site_Elevation.Text = CStr(Global_Telescope.Site_Elevation).Trim
 
