@@ -15,6 +15,13 @@ Public Class TelescopeAndWeatherTests
     Shared Function S() As ApplicationSettingsBase
         Return Asm.GetType("ASCOM.SolraVex.My.MySettings").GetProperty("Default").GetValue(Nothing)
     End Function
+    ' Mono's settings setter takes no lock and re-reads the file after a Reload, while the window's threads read:
+    ' reload and read back under the settings' own lock, so the tests' later writes find the values loaded.
+    Shared Sub Reload()
+        SyncLock S()
+            S().Reload() : S()("Def_Telescope_Type").ToString()
+        End SyncLock
+    End Sub
     Shared Function G(n As String) As Object
         Return Md.GetField(n, Fl).GetValue(Nothing)
     End Function
@@ -23,7 +30,7 @@ Public Class TelescopeAndWeatherTests
     End Function
 
     Shared Sub New()
-        Directory.CreateDirectory(Dir)
+        Directory.CreateDirectory(Dir) : Reload()
         Try : G("_semaphore").Release(1) : Catch : End Try
         Dim cd = G("card"), t = Class_Card_Types.TCardTypes.MiveVia_Arduino_Dome_v10_f13
         If Not cd.CardExists Then cd.Card_Select(t) : cd.CardOpen(t)
@@ -70,7 +77,7 @@ Public Class TelescopeAndWeatherTests
             Threading.Thread.Sleep(500)
         Next
         Assert.True(t.AtPark)
-        S().Reload()
+        Reload()
     End Sub
 
     ' Config's Get: the POTH telescope's site fills the settings window's site boxes.
@@ -87,7 +94,7 @@ Public Class TelescopeAndWeatherTests
             Assert.Equal({"S", "33", "30", "E", "20", "15"}, boxes.Select(Function(b) f.Controls.Find("Def_Site_" & b, True)(0).Text))
         End Using
         t.Dispose()
-        S().Reload()
+        Reload()
     End Sub
 
     ' A profile write cut short (by a character XML cannot hold) leaves the old profile file whole.
@@ -165,7 +172,7 @@ Public Class TelescopeAndWeatherTests
         S()("Def_Weather_SQM_Type") = "SQM Reader 2" : S()("Def_Weather_SQM_Status_FileName") = F("sqm.txt", "2024-01-15 22:10:00 20.10" & vbCrLf)
         w.Read_SqmStatus()
         Assert.Equal(20.1, w.HW_SQM_Val, 2)
-        S().Reload()
+        Reload()
     End Sub
 
     <Fact>
@@ -190,7 +197,7 @@ Public Class TelescopeAndWeatherTests
         Assert.False(C("ASCOM_isSafe"))
         cd.WeatherProtect = CheckState.Unchecked
         Assert.True(w.AllowOpenShutter)
-        S().Reload()
+        Reload()
     End Sub
 
     <Fact>
@@ -206,7 +213,7 @@ Public Class TelescopeAndWeatherTests
         Assert.StartsWith(Now.ToString("yyyy-MM-dd") & ";", File.ReadAllText(st.FileName))
         Dim sky = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(Asm.Location)), "AllSky", st.Current_Day)
         Assert.NotEmpty(Directory.GetFiles(sky, "*.jpg"))
-        S().Reload()
+        Reload()
     End Sub
 
     <Fact>
@@ -240,7 +247,7 @@ Public Class TelescopeAndWeatherTests
             Assert.True(File.Exists(Path.Combine(root, "_CurrentStatus_Page.html")))
         Finally
             ftpd.Kill()
-            S().Reload()
+            Reload()
         End Try
     End Sub
 End Class
