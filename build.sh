@@ -13,7 +13,7 @@ if [ -n "$need" ]; then
 fi
 if [ -z "${DISPLAY:-}" ]; then
   export DISPLAY=:99
-  pgrep -f "^Xvfb :99 " >/dev/null || (Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &)
+  pgrep -f "^Xvfb :99 " >/dev/null || (Xvfb :99 -screen 0 1280x1024x24 -noreset >/dev/null 2>&1 &)
   sleep 1
 fi
 export MONO_IOMAP=all

@@ -453,7 +453,7 @@ namespace Thermostates
                     {
                         Relay_State = true;
                         PID_Wait(run, on);
-                        Relay_State = false;
+                        if (run == pid_Run) Relay_State = false; // a newer run owns the relay now
                     }
                     PID_Wait(run, cycle - on);
 
