@@ -33,6 +33,14 @@ Public Class SettingsWindowTests
         End Try
     End Sub
 
+    ' The settings and the ASCOM profile start from a first start's in a folder of this run's own, so what
+    ' an earlier run saved in them does not change the card the calibrations connect.
+    Shared Sub New()
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "settingswindow-" & Guid.NewGuid().ToString("N"))
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", dir)
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", IO.Path.Combine(dir, "Profile.xml"))
+    End Sub
+
     Public Sub New()
         ' The INI reader stand-in is found beside the program when no library path names it.
         Dim so As String = IO.Path.GetFullPath(IO.Path.Combine(AppContext.BaseDirectory, "../../../../../stubs/kernel32/libkernel32.so"))
@@ -49,6 +57,7 @@ Public Class SettingsWindowTests
     <Fact>
     Public Sub SaveAndLoadCopyEachControlToItsSettingAndBack()
         Using f As New Config
+            f.LoadSettings()
             Ctl(f, "Def_DomeRadius").Text = "1777"
             CType(Ctl(f, "Def_TelescopeWakeUpPause"), TextBox).Text = "7"
             f.SaveSettings()
