@@ -92,6 +92,12 @@ Public Class SettingsWindowTests
             Ctl(f, "Def_Dome_Type").Text = "MiveVia 4M"
             Answering(Sub() f.RestoreDefaultsSettings(Class_Card_Types.TCardTypes.MiveVia_Arduino_Clamshell_v10_f13))
         End Using
+        ' The thermometers restore theirs in their own worker, which builds their list anew: the
+        ' test ends when that is done, so no later job reads the list while it is built.
+        Dim th As Class_Thermometers = CType(Modul("th"), Class_Thermometers), until As Date = Now.AddSeconds(60)
+        Do While th IsNot Nothing AndAlso th.Command_List.Contains(Class_Thermometers.st_Command.restore_default_settings) And Now < until
+            Threading.Thread.Sleep(100)
+        Loop
         Assert.Equal("MiveVia Arduino Clamshell v10 f13", Setting("Def_Card_Type"))
         Assert.Equal("MiveVia Clamshell 3M", Setting("Def_Dome_Type"))
         Assert.True(CBool(Setting("Def_Card_Disable_Calibration_Request")))
