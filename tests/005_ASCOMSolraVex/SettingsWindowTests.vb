@@ -170,7 +170,7 @@ Public Class SettingsWindowTests
                                   Using f As New Config
                                       job(f)
                                   End Using
-                                  Dim until As Date = Now.AddSeconds(50)
+                                  Dim until As Date = Now.AddSeconds(120)
                                   Do
                                       Application.DoEvents()
                                       Threading.Thread.Sleep(50)
