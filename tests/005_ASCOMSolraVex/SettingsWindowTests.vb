@@ -33,8 +33,8 @@ Public Class SettingsWindowTests
         End Try
     End Sub
 
-    ' The settings and the ASCOM profile start from a first start's in a folder of this run's own, so what
-    ' an earlier run saved in them does not change the card the calibrations connect.
+    ' The settings and the ASCOM profile live in a folder of this run's own, so what an earlier run saved
+    ' in them does not change the card the calibrations connect.
     Shared Sub New()
         Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "settingswindow-" & Guid.NewGuid().ToString("N"))
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", dir)
