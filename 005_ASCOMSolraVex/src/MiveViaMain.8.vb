@@ -372,11 +372,11 @@ Partial Public Class MiveViaMain
     End Sub
 
     Private Sub HomeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HomeToolStripMenuItem.Click
-        myDome_GoTo_Home_Top(m_ScriptName)
+        DomeAction_List_Add_Command(Action_Command.Dome_GoToHomePosition, "", "", m_ScriptName)
     End Sub
 
     Private Sub ParkToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ParkToolStripMenuItem.Click
-        myDome_Park_Top(m_ScriptName)
+        DomeAction_List_Add_Command(Action_Command.Dome_GoToParkPosition, "", "", m_ScriptName)
     End Sub
 
     Private Sub DomeStopToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DomeStopToolStripMenuItem.Click
@@ -384,11 +384,11 @@ Partial Public Class MiveViaMain
     End Sub
 
     Private Sub ShutterOnToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShutterOnToolStripMenuItem.Click
-        myDomeShutter_Open_Top(1, m_ScriptName)
+        DomeAction_List_Add_Command(Action_Command.Shutter_1_Open, "", "", m_ScriptName)
     End Sub
 
     Private Sub ShutterOffToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShutterOffToolStripMenuItem.Click
-        myDomeShutter_Close_Top(1, m_ScriptName)
+        DomeAction_List_Add_Command(Action_Command.Shutter_1_Close, "", "", m_ScriptName)
     End Sub
 
     Private Sub ShutterStopToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ShutterStopToolStripMenuItem.Click

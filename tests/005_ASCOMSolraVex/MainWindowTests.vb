@@ -151,6 +151,23 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' The Action menu's Park and Shutter On, clicked as the menu does, run to their end through the command queue.
+    <Fact>
+    Public Sub ActionMenuParksTheDomeAndOpensTheShutter()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim item = Function(n As String) CType(window.GetType().GetProperty(n, Any).GetValue(window), ToolStripMenuItem)
+                Dim park As Double = (CDbl(Top("DomeAz")) + 10) Mod 360
+                Settings()("Def_DomeParkPosition") = park
+                item("ParkToolStripMenuItem").PerformClick()
+                Pump(90, Function() Math.Abs(CDbl(Top("DomeAz")) - park) < 1.5 And Card("DomeState").ToString() = "DomeStop")
+                Assert.InRange(CDbl(Top("DomeAz")), park - 1.5, park + 1.5)
+                item("ShutterOnToolStripMenuItem").PerformClick()
+                Pump(120, Function() Card("Shutter_State", CByte(1)).ToString() = "ShutterIsOpen")
+                Assert.Equal("ShutterIsOpen", Card("Shutter_State", CByte(1)).ToString())
+            End Sub)
+    End Sub
+
     ' The LCD button switches the card's display on, then off: the simulated board keeps it, the monitor shows no command error.
     <Fact>
     Public Sub LcdButtonSwitchesTheCardDisplay()

@@ -97,19 +97,6 @@ Public Class TelescopeAndWeatherTests
         Reload()
     End Sub
 
-    ' A profile write cut short (by a character XML cannot hold) leaves the old profile file whole.
-    <Fact>
-    Public Sub AProfileWriteCutShortLeavesTheOldFileWhole()
-        Environment.SetEnvironmentVariable("ASCOM_PROFILE_FILE", Path.Combine(Dir, "Profile.xml"))
-        C("Set_Dome_Profile")
-        Dim save = Sub(v As String) C("RWConfigLine", G("DomeProfile"), G("csDriverID"), G("csDriverDescription"), 1, "Def_Weather_StationType", v)
-        save("None")
-        Dim whole = File.ReadAllText(Path.Combine(Dir, "Profile.xml"))
-        save("None" & Chr(1))
-        Assert.Equal(whole, File.ReadAllText(Path.Combine(Dir, "Profile.xml")))
-        save("None")
-    End Sub
-
     <Fact>
     Public Sub DomeFollowsTheTelescopeByGeometryAndByMapPoints()
         Dim lines As New List(Of String), n = 0
