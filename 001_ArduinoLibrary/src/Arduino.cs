@@ -1228,7 +1228,7 @@ namespace ArduinoLibrary
                 webRequest.ReadWriteTimeout = (int)9000;
 
                 //* Create a new CredentialCache object and fill it with the network credentials required to access the server.
-                if (cache == null)
+                if (cache == null || cache.GetCredential(uri, "Basic") == null || cache.GetCredential(uri, "Basic").Password != password)
                 {
                     cache = new CredentialCache();
                     cache.Add(uri, "Basic", new NetworkCredential("mivevia", password));
@@ -1360,7 +1360,7 @@ namespace ArduinoLibrary
                 {
                     // The port is closed first and a 1 s pause lets the OS release it before the
                     // port is reopened.
-                    if (comPort.IsOpen)
+                    if (comPort != null && comPort.IsOpen)
                     {
                         comPort.Close();
                         Connected = false;
@@ -1721,10 +1721,11 @@ namespace ArduinoLibrary
                Status_Complex.IS_COMPLEX_COMMAND_MOVE_SHUTTER_ON_HOME = CCheckState(Helper.Get_Card_Status_Value(local_proper_status, Boards.complex, Sections.inputs_Digital, Pins.inpD_DomeAtHome));
             }
 
-            // Only IP and board-reported errors count toward the disconnect threshold. The counter
-            // is capped at 3, and three failures in a row mark the boards as disconnected. COM
-            // errors fall into the success branch and reset the counter.
-            if (last_command_Error_Status == command_error_status.IP_command_error || last_command_Error_Status == command_error_status.adruino_command_error)
+            // IP, COM and board-reported errors count toward the disconnect threshold. The counter
+            // is capped at 3, and three failures in a row mark the boards as disconnected. Other
+            // statuses fall into the success branch and reset the counter.
+            if (last_command_Error_Status == command_error_status.IP_command_error || last_command_Error_Status == command_error_status.adruino_command_error
+                || last_command_Error_Status == command_error_status.no_responce_from_COM_port || last_command_Error_Status == command_error_status.unknown_error_on_COM_port)
             {
                 error_counter++;
 
