@@ -140,8 +140,8 @@ namespace ArduinoLibrary
         private void CalculateCardState()
         {
              
-            if (this.directionDome == directions.CCW) { Relays[1] = true;}
-            if (this.directionDome == directions.CW) Relays[0]=true;
+            if (this.directionDome == directions.CCW) { Relays[1] = true; Relays[0] = false; }
+            if (this.directionDome == directions.CW) { Relays[0] = true; Relays[1] = false; }
             if (this.directionDome == directions.stopped)
             {
                 Relays[0] = false;
