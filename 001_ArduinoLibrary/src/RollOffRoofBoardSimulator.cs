@@ -200,13 +200,15 @@ namespace ArduinoLibrary
             //Update the relays based on the shutter1 direction
             if (directionShutter1 == directions.Open)
             {
-                // Relays are only switched on here, never off, while a direction holds. The stop
-                // case below is what clears them.
+                // Each direction switches its own relay on and the opposite one off. The stop
+                // case below clears both.
                 Relays[0] = true;
+                Relays[1] = false;
             }
             if (directionShutter1 == directions.Close)
             {
                 Relays[1] = true;
+                Relays[0] = false;
             }
             if (directionShutter1 == directions.stopped)
             {
