@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 
 namespace ArduinoLibrary
 {
@@ -237,15 +238,15 @@ namespace ArduinoLibrary
         {
             string command = "";
 
-            // Convert.ToString on a double follows the current culture, so the decimal separator
-            // may be a comma. Helper.MyCstr exists to turn it into a dot.
+            // Doubles are formatted with the invariant culture, so the decimal separator is always
+            // a dot.
             command = Arduino.Command_ToString(
                 Arduino.Commands.setThermostat,
                 Convert.ToString((int)thermostate.Thermometer),
                 Convert.ToString((int)thermostate.Enabled),
                 thermostate.Mode.ToString().ToUpper(),
-                Convert.ToString(thermostate.Temperature),
-                Convert.ToString(thermostate.Histeresis),
+                Convert.ToString(thermostate.Temperature, CultureInfo.InvariantCulture),
+                Convert.ToString(thermostate.Histeresis, CultureInfo.InvariantCulture),
                 Convert.ToString((int)thermostate.Relay));
 
             // The comparison thermometer is only appended when one is set, so the command then
@@ -257,8 +258,8 @@ namespace ArduinoLibrary
                 Convert.ToString((int)thermostate.Thermometer),
                 Convert.ToString((int)thermostate.Enabled),
                 thermostate.Mode.ToString().ToUpper(),
-                Convert.ToString(thermostate.Temperature),
-                Convert.ToString(thermostate.Histeresis),
+                Convert.ToString(thermostate.Temperature, CultureInfo.InvariantCulture),
+                Convert.ToString(thermostate.Histeresis, CultureInfo.InvariantCulture),
                 Convert.ToString((int)thermostate.Relay),
                 Convert.ToString((int)thermostate.Thermometer_Compare));
             }
