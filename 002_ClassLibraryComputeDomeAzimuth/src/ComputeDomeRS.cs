@@ -106,13 +106,13 @@ namespace ClassLibrary_ComputeDomeAzimuth
                 if (hourAngleWithRange >= 0.0 & hourAngleWithRange <= 90.0)
                 {
                     observationState = 'N';
-                    spinScopeOrigin = -hourAngleWithRange;
+                    spinScopeOrigin = 90.0 - hourAngleWithRange;
                 }
                 if (hourAngleWithRange > 270.0 & hourAngleWithRange <= 360.0)
                 {
                     observationState = 'N';
                     // 450 - HA keeps the spin between 90 and 180 for HA in (270, 360], continuing
-                    // the 0..-90 range used just after meridian.
+                    // into the 90..0 range used just after meridian.
                     spinScopeOrigin = 450.0 - hourAngleWithRange;
                 }
                 if (hourAngleWithRange > 90.0 & hourAngleWithRange < 270.0)
