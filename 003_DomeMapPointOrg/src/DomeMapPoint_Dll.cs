@@ -336,8 +336,8 @@ namespace DomeMapPoint_Org
             Point[] points;
             // points refers to the stored array itself, so the distances written below and the
             // sort reorder the stored calibration points in place.
-            if (isOpositeMode) { n = n_oposite; points = new Point[n_oposite]; points = points_original_oposite; }
-            else { n = n_normal; points = new Point[n_normal]; points = points_original_normal; }
+            if (isOpositeMode) { n = c_oposite.val; points = new Point[n_oposite]; points = points_original_oposite; }
+            else { n = c_normal.val; points = new Point[n_normal]; points = points_original_normal; }
 
             //Pokud je pole prázdné - všechny body vynulovány.
             if (n == 0) { T.D_az = -1; T.D_alt = -1; return T; }
@@ -355,7 +355,7 @@ namespace DomeMapPoint_Org
                     // Snaps to a calibration point within accuracy and returns its dome position
                     // without interpolation. All three cached vertices become that point.
                     T = points[pduh];
-                    T.D_az = points[pduh].D_az;
+                    T.D_az = ((points[pduh].D_az % 360) + 360) % 360;
                     T.D_alt = points[pduh].D_alt;
                     counter3 = pduh; counter2 = pduh; counter = pduh;
                     T1 = points[counter]; T2 = points[counter2]; T3 = points[counter3];
@@ -370,7 +370,7 @@ namespace DomeMapPoint_Org
             mean_distance /= n;
 
             //Seřazení od nejbližších po nejdélších vzdálenosti.
-            System.Array.Sort(points, new PointComparer());
+            System.Array.Sort(points, 0, n, new PointComparer());
 
             //A priori domněnky
             counter = 0; counter2 = 1; counter3 = 2;
