@@ -15,15 +15,15 @@ namespace update_act
                 StreamWriter portw;
                 Console.Write("DCM device found.");
                 Console.WriteLine("Entring update mode");
-                // Any first argument other than "rotary" skips both update calls yet still goes on
-                // to write the port file.
+                // Any first argument other than "rotary", or "rotary" alone, skips both update
+                // calls yet still goes on to write the port file.
                 if(args.Length != 0)
                 {
-                    if (args[0] == "rotary")
+                    if (args[0] == "rotary" && args.Length > 1)
                     {
-                        // With args[0] "rotary", args[1] is read unchecked, so a missing second
-                        // argument throws here; any value other than "serial" or "rf" calls
-                        // neither method and leaves uError at 0, so it reports success.
+                        // With args[0] "rotary" and a second argument, any value other than
+                        // "serial" or "rf" calls neither method and leaves uError at 0, so it
+                        // reports success.
                         if (args[1] == "serial")
                             dcm.UpdateRotaryFirmwareSerial(ref uError);
                         if (args[1] == "rf")
