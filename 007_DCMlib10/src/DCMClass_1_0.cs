@@ -931,7 +931,7 @@ namespace DCMlib_1_0
         }
         if (Channel == 2)
         {
-          Error = Write((UInt32)FTHandle, ReadAllAnalogCommand, 0, 0);
+          Error = Write((UInt32)FTHandle, OutputAnalogChannel2Command, Data1, Data2);
         }
         i--;
       }
