@@ -508,9 +508,9 @@ namespace DCMlib_v2_0
                 do
                 {
                     i++;
-                    // If Write fails, Error keeps the value from the previous attempt, which is
-                    // NO_ERROR on the first pass.
-                    if (Write(Command) == (uint)e.NO_ERROR)
+                    // If Write fails, Error holds the status that Write returned.
+                    Error = Write(Command);
+                    if (Error == (uint)e.NO_ERROR)
                     {
                         Error = Read(ref Res);
                         if ((Error == (uint)e.NO_ERROR) && (Res == (byte)c.ACK_c))
@@ -553,7 +553,8 @@ namespace DCMlib_v2_0
                 do
                 {
                     i++;
-                    if (Write(Command) == (uint)e.NO_ERROR)
+                    Error = Write(Command);
+                    if (Error == (uint)e.NO_ERROR)
                     {
                         // Buff is filled even on a failed attempt, so after an error the caller
                         // reads whatever the last reply held, or zeros.
@@ -601,7 +602,8 @@ namespace DCMlib_v2_0
                     i++;
                     // The request payload and the reply buffer are separate. The reply length is
                     // fixed by Buff_read.Length.
-                    if (Write(Command, Buff_write) == (uint)e.NO_ERROR)
+                    Error = Write(Command, Buff_write);
+                    if (Error == (uint)e.NO_ERROR)
                     {
                         Error = Read(ref Res, ref Buff_read);
 
@@ -1000,9 +1002,9 @@ namespace DCMlib_v2_0
             byte[] Buff = new byte[5];
             Error = ReadCommand((byte)c.GetAllDigitalExt, ref Buff);
             
-            // Five bytes are requested, and the reply must be five long. Only the first four form
-            // the returned value.
-            return BitConverter.ToUInt32(Buff, 0);
+            // Five bytes are requested, and the reply must be five long. All five form the
+            // returned value, little-endian.
+            return BitConverter.ToUInt32(Buff, 0) | ((UInt64)Buff[4] << 32);
         }
 
         /// <summary>
