@@ -434,7 +434,7 @@ namespace USBthermostate
                     // match for the write to count.
                     for (int i = 0; i < StrTemp.Length; i++)
                     {
-                        if (StrTemp[i] != (char)RxArr[i])
+                        if (i >= RxArr.Length || StrTemp[i] != (char)RxArr[i])
                             return false;
                     }
                     return true;
