@@ -154,8 +154,8 @@ namespace CalmeVo
         }
 
         /// <summary>
-        /// Clearing the items sets SelectedIndex to -1, which raises the SelectedIndexChanged
-        /// handlers while the list is being rebuilt.
+        /// Clearing the items sets SelectedIndex to -1 while the list is being rebuilt; should a
+        /// change handler pass that on, SelectThermostate ignores it.
         /// </summary>
         private void Search_Termostate()
         {
@@ -190,12 +190,13 @@ namespace CalmeVo
         /// </summary>
         private void SelectThermostate(int ThermostateIndex)
         {
+            // The index comes straight from a combo box, where -1 means no item is selected.
+            if (ThermostateIndex < 0)
+                return;
             timer1.Enabled = false;
             SelectedTermostat = ThermostateIndex;
-            // The index comes straight from a combo box; SelectedIndex of -1, for example after
-            // Items.Clear, makes this indexer throw.
             selT = t.ThermostatsList[SelectedTermostat];
-            comboBox_Select_Thermostate_By_Name.Text = selT.Thermostate_Name;
+            comboBox_Select_Thermostate_By_Name.SelectedIndex = SelectedTermostat;
 
             textBox_Name.Text = selT.Thermostate_Name;
 
