@@ -582,11 +582,10 @@ namespace USBtermostate
                 if (Command(data, ref ret) == true)
                 {
                     // Success requires the reply to echo the sent text byte for byte. A reply
-                    // shorter than the text throws IndexOutOfRangeException here, which is not
-                    // caught.
+                    // shorter than the text counts as a mismatch.
                     for (int i = 0; i < strTemp.Length; i++)
                     {
-                        if (strTemp[i] != ret[i])
+                        if (i >= ret.Length || strTemp[i] != ret[i])
                         {
                             return false;
                         }
@@ -638,12 +637,12 @@ namespace USBtermostate
                     }
                     data[len++] = 0x03;
                     data[len] = xor(data, data.Length - 1);
-                    // Stale bytes are discarded so that leftovers from an earlier or failed
-                    // exchange are not read as this reply.
-                    Port.DiscardInBuffer();
-                    Port.DiscardOutBuffer();
                     try
                     {
+                        // Stale bytes are discarded so that leftovers from an earlier or failed
+                        // exchange are not read as this reply.
+                        Port.DiscardInBuffer();
+                        Port.DiscardOutBuffer();
                         Port.Write(data, 0, data.Length);
                         len = 0;
                         retry = 0;
