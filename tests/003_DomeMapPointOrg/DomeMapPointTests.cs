@@ -38,4 +38,21 @@ public class DomeMapPointTests
         Assert.Equal(-1, p.D_alt);
         Assert.Equal(-1, new DomeMapPoint_Dll().calculate(true, 25, 30, 0.1, 100).D_az);
     }
+
+    [Fact]
+    public void APartlyFilledMapUsesOnlyItsOwnPointsAndSnapsWithin0To360()
+    {
+        // Room for five points, four added; each dome azimuth lies 15 degrees past the telescope
+        // azimuth, and (350, 10) is stored with dome azimuth 365.
+        var map = new DomeMapPoint_Dll();
+        map.init(5, 0);
+        map.addPoint(false, 340, 0, 355, 0);
+        map.addPoint(false, 20, 0, 35, 0);
+        map.addPoint(false, 0, 20, 15, 20);
+        map.addPoint(false, 350, 10, 5, 10);
+        Point p = map.calculate(false, 1, 5, 0.1, 100);
+        Assert.Equal(16, p.D_az, 6);
+        Assert.Equal(5, p.D_alt, 6);
+        Assert.Equal(5, map.calculate(false, 350, 10, 0.1, 100).D_az, 6);
+    }
 }
