@@ -8,12 +8,12 @@ using Thermostates;
 using ThermostatStandIn;
 using Xunit;
 
-/// <summary>Two stand-in thermostats for the tests, their links removed afterwards.</summary>
+/// <summary>Three stand-in thermostats for the tests, their links removed afterwards.</summary>
 public class StandIns : IDisposable
 {
-    public readonly StandInThermostat A = Start("/dev/ttyUSB80"), B = Start("/dev/ttyUSB81");
+    public readonly StandInThermostat A = Start("/dev/ttyUSB80"), B = Start("/dev/ttyUSB81"), C = Start("/dev/ttyUSB82");
     static StandInThermostat Start(string link) { var t = new StandInThermostat(link); t.Start(); return t; }
-    public void Dispose() { A.Stop(); B.Stop(); }
+    public void Dispose() { A.Stop(); B.Stop(); C.Stop(); }
 }
 
 public class CalmeVoTests : IClassFixture<StandIns>
@@ -45,6 +45,18 @@ public class CalmeVoTests : IClassFixture<StandIns>
         Assert.Equal(" Thermostat: " + B.Id, form.Text);
         C<ComboBox>("comboBox_Select_Thermostate_By_Name").SelectedIndex = ports.Items.IndexOf(A.Link);
         Assert.Equal(A.Link, form.selT.Com_Port_Name);
+    }
+
+    [Fact]
+    public void Selecting_by_port_keeps_a_thermostat_that_shares_another_ones_name()
+    {
+        var ports = C<ComboBox>("comboBox_termostats");
+        var list = C<ThermostatesClass>("t").ThermostatsList;
+        ports.SelectedIndex = 2;
+        C<TextBox>("textBox_Name").Text = list[1].Thermostate_Name;
+        Do("button1_Click");
+        ports.SelectedIndex = 2;
+        Assert.Same(list[2], form.selT);
     }
 
     [Fact]
