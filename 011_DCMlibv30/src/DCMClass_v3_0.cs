@@ -788,7 +788,8 @@ namespace DCMlib_v3_0
                     }
                     else if (Error == (UInt32)e.FT_IO_ERROR || Error == (UInt32)e.FT_INVALID_HANDLE || Error == (UInt32)e.FT_DEVICE_NOT_OPENED)
                     {
-                        ReOpenDevice(ref Error);
+                        if (ReOpenDevice(ref Error))
+                            Error = (UInt32)e.CARD_REOPEN;
                         WriteToLogWarning(((DCMClass_v3_0.c)Command).ToString("F"), (UInt32)DCMClass_v3_0.e.CARD_REOPEN);
                     }
                     WriteToLogWarning(((DCMClass_v3_0.c)Command).ToString("F"), Error);
@@ -892,7 +893,8 @@ namespace DCMlib_v3_0
                     }
                     else if (Error == (UInt32)e.FT_IO_ERROR || Error == (UInt32)e.FT_INVALID_HANDLE || Error == (UInt32)e.FT_DEVICE_NOT_OPENED)
                     {
-                        ReOpenDevice(ref Error);
+                        if (ReOpenDevice(ref Error))
+                            Error = (UInt32)e.CARD_REOPEN;
                         WriteToLogWarning(((DCMClass_v3_0.c)Command).ToString("F"), (UInt32)DCMClass_v3_0.e.CARD_REOPEN);
                     }
                     WriteToLogWarning(((DCMClass_v3_0.c)Command).ToString("F"), Error);
