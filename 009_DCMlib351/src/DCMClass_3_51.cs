@@ -482,7 +482,8 @@ namespace DCMlib_3_51
                     }
                     else if ((Error == (uint)e.FT_IO_ERROR) || (Error == (uint)e.FT_INVALID_HANDLE) || (Error == (uint)e.FT_DEVICE_NOT_OPENED))
                     {
-                        ReOpenDevice(ref Error);
+                        if (ReOpenDevice(ref Error))
+                            Error = (uint)e.CARD_REOPEN;
                         WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                     }
 
@@ -537,7 +538,8 @@ namespace DCMlib_3_51
                     }
                     else if ((Error == (uint)e.FT_IO_ERROR) || (Error == (uint)e.FT_INVALID_HANDLE) || (Error == (uint)e.FT_DEVICE_NOT_OPENED))
                     {
-                        ReOpenDevice(ref Error);
+                        if (ReOpenDevice(ref Error))
+                            Error = (uint)e.CARD_REOPEN;
                         WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                     }
 
@@ -590,7 +592,8 @@ namespace DCMlib_3_51
                     }
                     else if ((Error == (uint)e.FT_IO_ERROR) || (Error == (uint)e.FT_INVALID_HANDLE) || (Error == (uint)e.FT_DEVICE_NOT_OPENED))
                     {
-                        ReOpenDevice(ref Error);
+                        if (ReOpenDevice(ref Error))
+                            Error = (uint)e.CARD_REOPEN;
                         WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                     }
 
@@ -643,7 +646,8 @@ namespace DCMlib_3_51
                     }
                     else if ((Error == (uint)e.FT_IO_ERROR) || (Error == (uint)e.FT_INVALID_HANDLE) || (Error == (uint)e.FT_DEVICE_NOT_OPENED))
                     {
-                        ReOpenDevice(ref Error);
+                        if (ReOpenDevice(ref Error))
+                            Error = (uint)e.CARD_REOPEN;
                         WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                     }
 
