@@ -486,12 +486,12 @@ namespace USBthermostate
                 // checksum slot itself. For the example above this is 2 ^ 0x57 ^ 3 = 0x56.
                 TxBuf[i] = xor(TxBuf, (TxBuf.Length - 1));
 
-                // Stale bytes from an earlier timed-out exchange are dropped so they cannot be
-                // taken as the start of this reply.
-                Port.DiscardInBuffer();
-                Port.DiscardOutBuffer();
                 try
                 {
+                    // Stale bytes from an earlier timed-out exchange are dropped so they cannot be
+                    // taken as the start of this reply.
+                    Port.DiscardInBuffer();
+                    Port.DiscardOutBuffer();
                     Port.Write(TxBuf, 0, TxBuf.Length);
                     int RxCount = 0;//for incomin bytes
                     int MarkerEndOfData = 0;
