@@ -60,6 +60,15 @@ public class CalmeVoTests : IClassFixture<StandIns>
     }
 
     [Fact]
+    public void A_thermostat_whose_port_is_not_open_answers_false()
+    {
+        var unplugged = new USBtermostate.USBtermostateClass.TermostatClass();
+        Assert.False(unplugged.Connect("/dev/ttyUSB89"));
+        double temp = 0;
+        Assert.False(unplugged.GetTempIn(ref temp));
+    }
+
+    [Fact]
     public void Display_shows_readings_until_reading_is_stopped()
     {
         Assert.True(Until(() => form.selT.Log_Themperature.Length > 1));
