@@ -330,7 +330,7 @@ namespace DomeMapPoint_Org
             // The proportion counters must be zeroed per call because the h and v arrays hold only
             // two entries each.
             int n = 0; ph_counter = 0; pv_counter = 0;
-            int pduh = 0;
+            int i = 0;
             double mean_distance = 0.0d;
             int counter = 0; int counter2 = 1; int counter3 = 2;
             Point[] points;
@@ -343,27 +343,27 @@ namespace DomeMapPoint_Org
             if (n == 0) { T.D_az = -1; T.D_alt = -1; return T; }
 
             //Výpočet meritorní vzdálenosti každého bodu qvůli filtrace.
-            for (pduh = 0; pduh < n; pduh++)
+            for (i = 0; i < n; i++)
             {
                 // Plain Euclidean distance in degrees of azimuth and altitude. The ±360 copies get
                 // their own distances, so the nearest copy wins.
-                points[pduh].distance = System.Math.Sqrt((points[pduh].T_az - az) * (points[pduh].T_az - az) + (points[pduh].T_alt - alt) * (points[pduh].T_alt - alt));
+                points[i].distance = System.Math.Sqrt((points[i].T_az - az) * (points[i].T_az - az) + (points[i].T_alt - alt) * (points[i].T_alt - alt));
 
                 //Pokud je vzdálenost detekovaného bodu menší než akuraximitní vzdálenost, vezme se tento bod.
-                if (points[pduh].distance <= accuracy)
+                if (points[i].distance <= accuracy)
                 {
                     // Snaps to a calibration point within accuracy and returns its dome position
                     // without interpolation. All three cached vertices become that point.
-                    T = points[pduh];
-                    T.D_az = ((points[pduh].D_az % 360) + 360) % 360;
-                    T.D_alt = points[pduh].D_alt;
-                    counter3 = pduh; counter2 = pduh; counter = pduh;
+                    T = points[i];
+                    T.D_az = ((points[i].D_az % 360) + 360) % 360;
+                    T.D_alt = points[i].D_alt;
+                    counter3 = i; counter2 = i; counter = i;
                     T1 = points[counter]; T2 = points[counter2]; T3 = points[counter3];
                     return T;
                 }
 
                 //Součet vzdáleností.
-                mean_distance += points[pduh].distance;
+                mean_distance += points[i].distance;
             }
 
             //Mean procedura
