@@ -336,8 +336,8 @@ namespace DomeMapPoint_Org
             Point[] points;
             // points refers to the stored array itself, so the distances written below and the
             // sort reorder the stored calibration points in place.
-            if (isOpositeMode) { n = c_oposite.val; points = new Point[n_oposite]; points = points_original_oposite; }
-            else { n = c_normal.val; points = new Point[n_normal]; points = points_original_normal; }
+            if (isOpositeMode) { n = c_oposite.val; points = points_original_oposite; }
+            else { n = c_normal.val; points = points_original_normal; }
 
             //Pokud je pole prázdné - všechny body vynulovány.
             if (n == 0) { T.D_az = -1; T.D_alt = -1; return T; }
@@ -376,7 +376,6 @@ namespace DomeMapPoint_Org
             counter = 0; counter2 = 1; counter3 = 2;
             // counter stays 0 throughout, so the nearest point is always one vertex of the
             // triangle.
-            int counter4 = 0;
             int kon1 = 0, kon2 = 0;
 
             //Běh procedurami contains s omezením radiusem.
@@ -476,7 +475,7 @@ namespace DomeMapPoint_Org
                 //Pokud je něco divně, tak navraci base bod.
                 T.D_az = points[0].D_az; T.D_alt = points[0].D_alt;
                 // All cached vertices fall back to the nearest point.
-                counter4 = 0; counter3 = counter4; counter2 = counter4; counter = counter4;
+                counter3 = 0; counter2 = 0; counter = 0;
             }
 
             //Vyplní globální proměnné polohou pro optimalizaci času.
