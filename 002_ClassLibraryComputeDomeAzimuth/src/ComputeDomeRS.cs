@@ -41,8 +41,8 @@ namespace ClassLibrary_ComputeDomeAzimuth
             Double t, z_dome, y_dome, x_dome;
 
             //compute hour angle
-            Double alphx1 = LST * 15.0;
-            hourAngle = (alphx1 - scopeRADegrees);
+            Double lstDegrees = LST * 15.0;
+            hourAngle = (lstDegrees - scopeRADegrees);
 
             //compute scope pointing direction
             double gamma1 = Math.Cos(hourAngle * 0.017453292519943295) * Math.Cos(scopeDEC * 0.017453292519943295);
