@@ -36,7 +36,7 @@ namespace ClassLibrary_ComputeDomeAzimuth
             double forDomeAltitude=0;
             Double hourAngle;
             Double scopeAngle;
-            double alpha, beta, gamma, clambda_norm;
+            double alpha, beta, gamma;
             Double x0, y0, z0;
             Double t, z_dome, y_dome, x_dome;
 
@@ -59,9 +59,6 @@ namespace ClassLibrary_ComputeDomeAzimuth
             cLambda[2] = alpha;
             //normalize scope pointing direction vector:
             cLambda.Normalize(2);
-            clambda_norm = cLambda[2];
-            var cLambda_1 = cLambda[1];
-            var cLambda_0 = cLambda[0];
 
 
             //compute Telescope Azimuth
@@ -125,17 +122,10 @@ namespace ClassLibrary_ComputeDomeAzimuth
             // Unit offset from the mount head to the scope origin, turned by spinScopeOrigin about
             // the polar axis and tilted by latitude. It is scaled by rScopeOrigin below.
             var cLambdaOrigin = new DenseVector(new double[] { Math.Sin(spinScopeOrigin * 0.017453292519943295), -Math.Sin(siteLatitude * 0.017453292519943295) * Math.Cos(spinScopeOrigin * 0.017453292519943295), Math.Cos(siteLatitude * 0.017453292519943295) * Math.Cos(spinScopeOrigin * 0.017453292519943295) });
-            var cLambdaOrigin_0 = cLambdaOrigin[0];
-            var cLambdaOrigin_1 = cLambdaOrigin[1];
-            var cLambdaOrigin_2 = cLambdaOrigin[2];
 
-            var cLambdaOrigin_0_rScope = cLambdaOrigin_0 * rScopeOrigin;
-            var cLambdaOrigin_1_rScope = cLambdaOrigin_1 * rScopeOrigin;
-            var cLambdaOrigin_2_rScope = cLambdaOrigin_2 * rScopeOrigin;
-
-            x0 = xHead + cLambdaOrigin_0_rScope;
-            y0 = yHead + cLambdaOrigin_1_rScope;
-            z0 = zHead + cLambdaOrigin_2_rScope;
+            x0 = xHead + cLambdaOrigin[0] * rScopeOrigin;
+            y0 = yHead + cLambdaOrigin[1] * rScopeOrigin;
+            z0 = zHead + cLambdaOrigin[2] * rScopeOrigin;
 
             var cP_1 = new DenseVector(new double[] { x0, y0, z0 });
             var cP_0 = new DenseVector(3);
@@ -146,22 +136,13 @@ namespace ClassLibrary_ComputeDomeAzimuth
             // 2*y*t + (|cP|^2 - R^2) = 0, so x is the discriminant. Inside the dome x is positive.
             var x = y * y - cP_diff.Norm(2) * cP_diff.Norm(2) + RDome * RDome;
 
-            var xAsDouble = x;
             // The + root is the forward hit along the pointing direction. If x is negative (origin
             // outside the dome), Math.Sqrt gives NaN, and NaN carries through to forDomeAzimuth.
-            var temp = -y + Math.Sqrt(xAsDouble);
+            t = -y + Math.Sqrt(x);
 
-            t = Double.NaN;
-            if (!Double.IsNaN(temp))
-                t = temp;
-
-            var cLambda_0_t = cLambda_0 * t;
-            var cLambda_1_t = cLambda_1 * t;
-            var clambda_norm_t = clambda_norm * t;
-
-            x_dome = cP_0[0] + cP_1[0] + cLambda_0_t;
-            y_dome = cP_0[1] + cP_1[1] + cLambda_1_t;
-            z_dome = cP_0[2] + cP_1[2] + clambda_norm_t;
+            x_dome = cP_0[0] + cP_1[0] + cLambda[0] * t;
+            y_dome = cP_0[1] + cP_1[1] + cLambda[1] * t;
+            z_dome = cP_0[2] + cP_1[2] + cLambda[2] * t;
 
             // The negated arguments plus 180 give the same (0, 360] azimuth convention for the
             // dome hit point.
