@@ -115,11 +115,7 @@ Public Class Autorun
         Call OpenFile("MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Photo")
     End Sub
 
-    ''' <summary>
-    ''' The handler name lacks "_Photo". The Handles clause, not the name, binds it to
-    ''' Button_Card_PlugAndPlay_Photo.
-    ''' </summary>
-    Private Sub Button_Card_PlugAndPlay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Card_PlugAndPlay_Photo.Click
+    Private Sub Button_Card_PlugAndPlay_Photo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Card_PlugAndPlay_Photo.Click
         Call OpenFile("MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Plug_And_Play_Wiring_For_2.0_Card")
     End Sub
 
@@ -152,11 +148,7 @@ Public Class Autorun
         Call OpenFile(FN)
     End Sub
 
-    ''' <summary>
-    ''' The handler name lacks "_A". The Handles clause binds it to
-    ''' Button_Building_Plans_55M_AstroCenter_A, whose tooltip reads "Visualisation".
-    ''' </summary>
-    Private Sub Button_Building_Plans_55M_AstroCenter_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Building_Plans_55M_AstroCenter_A.Click
+    Private Sub Button_Building_Plans_55M_AstroCenter_A_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Building_Plans_55M_AstroCenter_A.Click
         Dim FN As String = "Dome_Buildings_Plans\Dome_55M\55M_Dome_Visualisation.pdf"
         Call OpenFile(FN)
     End Sub
@@ -219,11 +211,7 @@ Public Class Autorun
         Call OpenFile("MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Dome_Electronics_And_Motors_Heating_System")
     End Sub
 
-    ''' <summary>
-    ''' The Handles clause binds this to Button_Card_Heating_System_Diagram_2_1. The 2.0 diagram has
-    ''' its own handler further down.
-    ''' </summary>
-    Private Sub Button_Card_Heating_System_Diagram_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Card_Heating_System_Diagram_2_1.Click
+    Private Sub Button_Card_Heating_System_Diagram_2_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Card_Heating_System_Diagram_2_1.Click
         Dim FN As String = "MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Dome_Electronics_And_Motors_Heating_System\MiveVia_USB_Card_v2.1_Heating_System_ver_1.1.pdf"
         Call OpenFile(FN)
     End Sub
