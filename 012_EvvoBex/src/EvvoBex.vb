@@ -430,7 +430,7 @@ Public Class EvvoBex
         ' forced to its opposite. The skip checks below therefore never drop a command for this
         ' relay. The display side inverts button 1, which RelayNum_To_Card_Relay_Number maps to
         ' Power_Reset (8).
-        If relayNumber = 8 And My.Settings.def_REL_8_NC Then
+        If relayNumber = Arduino.pins_Relays.Power_Reset And My.Settings.def_REL_8_NC Then
             If state = "ON" Then
                 state = "OFF"
                 current_state = True
