@@ -52,8 +52,8 @@ Partial Class Config
         Me.Def_All_ON_OFF_Pause_In_Seconds = New System.Windows.Forms.TextBox()
         Me.def_Reset_Time_In_Seconds = New System.Windows.Forms.TextBox()
         Me.CheckBox_ConnectOnStart = New System.Windows.Forms.CheckBox()
-        Me.COM4 = New System.Windows.Forms.ComboBox()
-        Me.Ethernet = New System.Windows.Forms.ComboBox()
+        Me.Def_COM_Port = New System.Windows.Forms.ComboBox()
+        Me.Def_Communication_Mode = New System.Windows.Forms.ComboBox()
         Me.Def_Password = New System.Windows.Forms.TextBox()
         Me.Def_IP_Address = New System.Windows.Forms.TextBox()
         Me.Def_Rel_8_NC = New System.Windows.Forms.CheckBox()
@@ -269,8 +269,8 @@ Partial Class Config
         'GroupBox2
         '
         Me.GroupBox2.Controls.Add(Me.CheckBox_ConnectOnStart)
-        Me.GroupBox2.Controls.Add(Me.COM4)
-        Me.GroupBox2.Controls.Add(Me.Ethernet)
+        Me.GroupBox2.Controls.Add(Me.Def_COM_Port)
+        Me.GroupBox2.Controls.Add(Me.Def_Communication_Mode)
         Me.GroupBox2.Controls.Add(Me.Def_Password)
         Me.GroupBox2.Controls.Add(Me.Def_IP_Address)
         Me.GroupBox2.Controls.Add(Me.Label12)
@@ -391,27 +391,27 @@ Partial Class Config
         Me.CheckBox_ConnectOnStart.Text = "ConnectOnStart"
         Me.CheckBox_ConnectOnStart.UseVisualStyleBackColor = True
         '
-        'COM4
+        'Def_COM_Port
         '
-        Me.COM4.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "def_COM_Port", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
-        Me.COM4.FormattingEnabled = True
-        Me.COM4.Items.AddRange(New Object() {"none"})
-        Me.COM4.Location = New System.Drawing.Point(89, 62)
-        Me.COM4.Name = "COM4"
-        Me.COM4.Size = New System.Drawing.Size(100, 21)
-        Me.COM4.TabIndex = 98
-        Me.COM4.Text = My.MySettings.Default.def_COM_Port
+        Me.Def_COM_Port.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "def_COM_Port", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.Def_COM_Port.FormattingEnabled = True
+        Me.Def_COM_Port.Items.AddRange(New Object() {"none"})
+        Me.Def_COM_Port.Location = New System.Drawing.Point(89, 62)
+        Me.Def_COM_Port.Name = "Def_COM_Port"
+        Me.Def_COM_Port.Size = New System.Drawing.Size(100, 21)
+        Me.Def_COM_Port.TabIndex = 98
+        Me.Def_COM_Port.Text = My.MySettings.Default.def_COM_Port
         '
-        'Ethernet
+        'Def_Communication_Mode
         '
-        Me.Ethernet.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "def_Communication_Mode", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
-        Me.Ethernet.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
-        Me.Ethernet.FormattingEnabled = True
-        Me.Ethernet.Location = New System.Drawing.Point(25, 108)
-        Me.Ethernet.Name = "Ethernet"
-        Me.Ethernet.Size = New System.Drawing.Size(164, 21)
-        Me.Ethernet.TabIndex = 97
-        Me.Ethernet.Text = My.MySettings.Default.def_Communication_Mode
+        Me.Def_Communication_Mode.DataBindings.Add(New System.Windows.Forms.Binding("Text", My.MySettings.Default, "def_Communication_Mode", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
+        Me.Def_Communication_Mode.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(238, Byte))
+        Me.Def_Communication_Mode.FormattingEnabled = True
+        Me.Def_Communication_Mode.Location = New System.Drawing.Point(25, 108)
+        Me.Def_Communication_Mode.Name = "Def_Communication_Mode"
+        Me.Def_Communication_Mode.Size = New System.Drawing.Size(164, 21)
+        Me.Def_Communication_Mode.TabIndex = 97
+        Me.Def_Communication_Mode.Text = My.MySettings.Default.def_Communication_Mode
         '
         'Def_Password
         '
@@ -603,8 +603,8 @@ Partial Class Config
     Friend WithEvents Label13 As System.Windows.Forms.Label
     Friend WithEvents Def_IP_Address As System.Windows.Forms.TextBox
     Friend WithEvents Def_Password As System.Windows.Forms.TextBox
-    Friend WithEvents Ethernet As System.Windows.Forms.ComboBox
-    Friend WithEvents COM4 As System.Windows.Forms.ComboBox
+    Friend WithEvents Def_Communication_Mode As System.Windows.Forms.ComboBox
+    Friend WithEvents Def_COM_Port As System.Windows.Forms.ComboBox
     Friend WithEvents Def_Rel_8_NC As System.Windows.Forms.CheckBox
     Friend WithEvents Label14 As Label
     Friend WithEvents def_Reset_Time_In_Seconds As TextBox

@@ -5,12 +5,12 @@ Public Class Config
     Private Sub Config_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Location = My.Forms.EvvoBex.Location
 
-        Ethernet.Items.Clear()
+        Def_Communication_Mode.Items.Clear()
         For Each communicationName As String In [Enum].GetNames(GetType(ArduinoDevice.Communication_Mode_Enum))
-            Ethernet.Items.Add(communicationName)
+            Def_Communication_Mode.Items.Add(communicationName)
         Next
         ' Ports are appended after the designer's "none" entry.
-        COM4.Items.AddRange(ArduinoDevice.comPort_List_Get)
+        Def_COM_Port.Items.AddRange(ArduinoDevice.comPort_List_Get)
     End Sub
 
     ''' <summary>
