@@ -127,7 +127,7 @@ Public Class EvvoBex
     ''' start position is captured only when ConnectOnStart is set. Command-line arguments are
     ''' handled last.
     ''' </summary>
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub EvvoBex_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Location = My.Settings.windows_point
         Text = "Power: " & My.Settings.Def_Device_Name
         If My.Settings.ConnectOnStart Then
@@ -157,7 +157,7 @@ Public Class EvvoBex
     ''' Disconnect sets arduinoCard to Nothing, which Timer_Status and SetRelay check before
     ''' touching the card.
     ''' </summary>
-    Private Sub Form1_Close(sender As Object, e As EventArgs) Handles Me.Closing
+    Private Sub EvvoBex_Close(sender As Object, e As EventArgs) Handles Me.Closing
         My.Settings.windows_point = Location
         Disconnect()
     End Sub
@@ -238,14 +238,14 @@ Public Class EvvoBex
     ''' pings can take seconds; otherwise further ticks could re-enter. The handler returns at once
     ''' after Disconnect, so the ping watchdog and sleep time act only while a card object exists.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer_Status.Tick
+    Private Sub Timer_Status_Tick(sender As Object, e As EventArgs) Handles Timer_Status.Tick
         If arduinoCard Is Nothing Then Exit Sub
         Timer_Status.Enabled = False
         Reset_Relay_if_Ping_NotWork(My_Cdbl(My.Settings.Def_Ping_Rel_To_Reset), My.Settings.Def_Ping_IP)
         Get_Relays_State()
         ShutDown_PC()
         ' Heartbeat: the counter runs 0–9 and the label moves 6 px per tick, then snaps back to
-        ' the position stored in Form1_Load.
+        ' the position stored in EvvoBex_Load.
         Time_Thick += 1
         Label_Time_Thick.Text = Time_Thick
         Label_Time_Thick.Location = New Point(Label_Time_Thick.Location.X + 6, Label_Time_Thick.Location.Y)
