@@ -167,7 +167,7 @@ Public Class EvvoBex
         Try
             If arduinoCard.Connected Then
                 Dim cmd As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getStatus)
-                Dim ss As String = arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, cmd)
+                arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, cmd)
                 Display_On_Off_Buttons_State()
             End If
         Catch ex As Exception
@@ -454,8 +454,8 @@ Public Class EvvoBex
                     cmd = Arduino.Command_ToString(Arduino.Commands.switchOffRelay)
             End Select
             cmd = cmd & "=" & relayNumber
-            Dim cs = arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, cmd)
-            ' Each command sent costs a 500 ms pause; the reply in cs is not read.
+            arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, cmd)
+            ' Each command sent costs a 500 ms pause; the reply is not read.
             Pause_Soft(500)
             Relay_State(scope_relay_no) = (state = "ON")
         End If
@@ -747,7 +747,7 @@ Public Class EvvoBex
         REL_9_TimeOff.Text = ""
 
         If arduinoCard Is Nothing Then Exit Sub
-        Dim a As String = arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, ArduinoLibrary.Arduino.Commands.clear_on_off_time.ToString)
+        arduinoCard.execute(arduinoCard.arduinodevice, arduinoCard.DetectedBoardMode, ArduinoLibrary.Arduino.Commands.clear_on_off_time.ToString)
 
     End Sub
 
