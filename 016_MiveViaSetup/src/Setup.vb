@@ -182,7 +182,7 @@ Public Class Setup
         End Select
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Setup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Must run before Display_ConfigList, which builds one label per list entry.
         Define_ConfigList(ComboBox_Language.Text)
         Display_ConfigList()
@@ -387,7 +387,7 @@ Public Class Setup
             ConfigWindow.Show()
             Dim p As Point
             p = New Point
-            ' Placed 800 px right of this form's left edge. Form1_Load puts this form at the
+            ' Placed 800 px right of this form's left edge. Setup_Load puts this form at the
             ' screen's top-left corner.
             p.X = Me.Location.X + 800
             p.Y = Me.Location.Y
