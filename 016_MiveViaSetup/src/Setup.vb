@@ -246,7 +246,6 @@ Public Class Setup
 
 
     Private Sub SetLabelsStep(ByVal i)
-        Dim Ctrls As Control() = Controls.Find("Label" & i, True)
         ' Every Label placed directly on the form is disabled, so only the current step's label
         ' ends up enabled.
         For Each ctrlLabel In Me.Controls
@@ -494,14 +493,13 @@ Public Class Setup
     End Sub
 
     Private Sub SelectTelescope()
-        Dim Telescope As ASCOM.SolraVex.Class_Telescope, e As Exception
+        Dim Telescope As ASCOM.SolraVex.Class_Telescope
         Try
             ' Any failure creating the telescope object or showing its dialog gives the same
             ' message, and the exception text is not shown.
             Telescope = New ASCOM.SolraVex.Class_Telescope("ASCOM CHOSER")
             Telescope.SetupDialog()
         Catch ex As Exception
-            e = ex
             MsgBox("Probably you have some problem with ASCOM Platform")
         End Try
     End Sub
