@@ -396,11 +396,11 @@ Public Class Setup
 
     Private Sub SelectControlInConfigWindow(ByVal TabPageIdx As Integer, ByVal ControlName As String)
         OpenConfigWindow()
-        Dim _TabControl As New TabControl
+        Dim _TabControl As TabControl
         ' The Config form must contain "ConfigTabs" and a control named ControlName, or First
         ' throws InvalidOperationException. TabPageIdx is zero-based.
         _TabControl = Me.ConfigWindow.Controls.Find("ConfigTabs", True).First()
-        Dim TabPage As New TabPage
+        Dim TabPage As TabPage
         TabPage = _TabControl.TabPages.Item(TabPageIdx)
         ' The tab is selected first so the target control is on the visible page when it gets
         ' focus.
