@@ -42,7 +42,7 @@ Public Class BraleTro
     End Sub
 
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub BraleTro_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         SetUseAscom()
         Pause_TextBox.Text = My.Settings.Def_Pause
@@ -198,7 +198,7 @@ Public Class BraleTro
     ''' <summary>
     ''' DomeConnect rebuilds the objects itself, so the object created here is replaced.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button_Connect.Click
+    Private Sub Button_Connect_Click(sender As Object, e As EventArgs) Handles Button_Connect.Click
         If (Dome Is Nothing) Then CreateDomeObject()
 
         If DomeIsConnected Then
@@ -211,12 +211,12 @@ Public Class BraleTro
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button_Config.Click
+    Private Sub Button_Config_Click(sender As Object, e As EventArgs) Handles Button_Config.Click
         If (Dome Is Nothing) Then CreateDomeObject()
         Dome.SetupDialog()
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button_Exit.Click
+    Private Sub Button_Exit_Click(sender As Object, e As EventArgs) Handles Button_Exit.Click
         Me.Close()
     End Sub
 
@@ -224,55 +224,55 @@ Public Class BraleTro
     ''' <summary>
     ''' The relay buttons send a fixed command string and do nothing while DomeIsConnected is False.
     ''' </summary>
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles Button_Fan_On.Click
+    Private Sub Button_Fan_On_Click(sender As Object, e As EventArgs) Handles Button_Fan_On.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_Fan_On")
         End If
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As EventArgs) Handles ButtonFan_Off.Click
+    Private Sub ButtonFan_Off_Click(sender As Object, e As EventArgs) Handles ButtonFan_Off.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_Fan_Off")
         End If
     End Sub
 
-    Private Sub Button8_Click(sender As Object, e As EventArgs) Handles Button_Light_ON.Click
+    Private Sub Button_Light_ON_Click(sender As Object, e As EventArgs) Handles Button_Light_ON.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_Light_On")
         End If
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button_Light_OFF.Click
+    Private Sub Button_Light_OFF_Click(sender As Object, e As EventArgs) Handles Button_Light_OFF.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_Light_Off")
         End If
     End Sub
 
-    Private Sub Button10_Click(sender As Object, e As EventArgs) Handles Button_CCD_ON.Click
+    Private Sub Button_CCD_ON_Click(sender As Object, e As EventArgs) Handles Button_CCD_ON.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_CCD_On")
         End If
     End Sub
 
-    Private Sub Button9_Click(sender As Object, e As EventArgs) Handles Button_CCD_OFF.Click
+    Private Sub Button_CCD_OFF_Click(sender As Object, e As EventArgs) Handles Button_CCD_OFF.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_CCD_Off")
         End If
     End Sub
 
-    Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button_Scope_ON.Click
+    Private Sub Button_Scope_ON_Click(sender As Object, e As EventArgs) Handles Button_Scope_ON.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_Telescope_On")
         End If
     End Sub
 
-    Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button_Scope_Off.Click
+    Private Sub Button_Scope_Off_Click(sender As Object, e As EventArgs) Handles Button_Scope_Off.Click
         If (DomeIsConnected = True) Then
             Dome.CommandString("Relay_Telescope_Off")
         End If
     End Sub
 
-    Private Sub Button15_Click(sender As Object, e As EventArgs) Handles Button_ChoseDome.Click
+    Private Sub Button_ChoseDome_Click(sender As Object, e As EventArgs) Handles Button_ChoseDome.Click
         Dim ASCOM = CreateObject("DriverHelper.Chooser")
         ASCOM.DeviceType = "Dome"
         ASCOM.Choose()
