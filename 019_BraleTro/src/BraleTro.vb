@@ -365,7 +365,7 @@ Public Class BraleTro
     ''' connected and is not slewing, so a tick during a slew is skipped and Cycle_Counter does not
     ''' advance.
     ''' </summary>
-    Private Sub Timer1_Tick()
+    Private Sub Demo_Test_Step()
 
         Dim Limits_From As String
 
@@ -535,7 +535,7 @@ Public Class BraleTro
         Else
             While (BackgroundWorker1 IsNot Nothing And BackgroundWorker1.CancellationPending = False)
 
-                Timer1_Tick()
+                Demo_Test_Step()
                 Thread.Sleep(CDbl(TextBox_CycleTime.Text) * 1000)
                 i += 1
                 If (i > 999) Then i = 0
