@@ -273,9 +273,9 @@ Public Class BraleTro
     End Sub
 
     Private Sub Button_ChoseDome_Click(sender As Object, e As EventArgs) Handles Button_ChoseDome.Click
-        Dim ASCOM = CreateObject("DriverHelper.Chooser")
-        ASCOM.DeviceType = "Dome"
-        ASCOM.Choose()
+        Dim Chooser = CreateObject("DriverHelper.Chooser")
+        Chooser.DeviceType = "Dome"
+        Chooser.Choose()
     End Sub
 
 
