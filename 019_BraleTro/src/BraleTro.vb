@@ -88,7 +88,6 @@ Public Class BraleTro
         If s = "Not Set" Then s = "0"
         If s = "NotSet" Then s = "0"
 
-        s.ToString()
         s = s.Replace("degrees", "")
         ' Group separators are removed before commas and dots are mapped. For a culture with "."
         ' as decimal and "," as group, "1,234.5" gives 1234.5.
@@ -184,8 +183,6 @@ Public Class BraleTro
             DomeIsConnected = True
             Switch.Connected = True
             OCH.Connected = True
-
-            Dim RelayNames As New List(Of String)
 
             For i = 0 To Switch.MaxSwitch - 1
                 Switch_List.Items.Add(Switch.GetSwitchName(i))
