@@ -1,5 +1,0 @@
-Partial Public Class MiveViaMain
-
-    Inherits System.Windows.Forms.Form
-
-End Class
