@@ -1,5 +1,5 @@
 // Replacement for edtFTPnet (EnterpriseDT.Net.Ftp.FTPConnection, FTPTransferType) with the members 005's
-// Dome_TopLevel_Command.10.vb calls; each call hands on to FluentFTP's FtpClient. Failures throw, as the callers expect.
+// Dome_TopLevel_Command.FtpAndDaily.vb calls; each call hands on to FluentFTP's FtpClient. Failures throw, as the callers expect.
 using System.IO;
 using FluentFTP;
 
