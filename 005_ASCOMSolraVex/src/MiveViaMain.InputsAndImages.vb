@@ -155,8 +155,7 @@ Partial Public Class MiveViaMain
     Private Sub MinMaxInterface()
 
         Dim sizeOfForm As Size : sizeOfForm = New Size()
-        ' Used as the form width in the interface-only and small layouts.
-        Dim height_Interface As Integer = 260
+        Dim width_Interface As Integer = 260
         Dim height_Interface_Small As Integer = 192 + 5
         Dim height_max As Integer = formMaxHeight
         Dim width_max As Integer = formMaxWidth
@@ -166,8 +165,8 @@ Partial Public Class MiveViaMain
         Select Case FormSizeState
             Case FormSizeDefault.Show_All : sizeOfForm.Height = height_max : sizeOfForm.Width = width_max : DomeModeLabelSmallSize.Visible = False : ButtonMinMaxInterface.BackgroundImage = My.Resources.ArrowLeft : Me.Size = sizeOfForm
 
-            Case FormSizeDefault.Show_Interface : sizeOfForm.Height = height_max : sizeOfForm.Width = height_Interface : DomeModeLabelSmallSize.Visible = False : ButtonMinMaxInterface.BackgroundImage = My.Resources.ArrowLeft
-            Case FormSizeDefault.Small_Size : sizeOfForm.Height = height_Interface_Small : sizeOfForm.Width = height_Interface : DomeModeLabelSmallSize.Visible = True : ButtonMinMaxInterface.BackgroundImage = My.Resources.ArrowRight
+            Case FormSizeDefault.Show_Interface : sizeOfForm.Height = height_max : sizeOfForm.Width = width_Interface : DomeModeLabelSmallSize.Visible = False : ButtonMinMaxInterface.BackgroundImage = My.Resources.ArrowLeft
+            Case FormSizeDefault.Small_Size : sizeOfForm.Height = height_Interface_Small : sizeOfForm.Width = width_Interface : DomeModeLabelSmallSize.Visible = True : ButtonMinMaxInterface.BackgroundImage = My.Resources.ArrowRight
 
             Case Else : sizeOfForm.Height = height_max : sizeOfForm.Width = width_max : DomeModeLabelSmallSize.Visible = False : ButtonMinMaxInterface.BackgroundImage = My.Resources.ArrowLeft : Me.Size = sizeOfForm
         End Select
