@@ -183,7 +183,7 @@ Partial Public Class MiveViaMain
         ' Cycles the state 1, 2, 3 and back to 1. A stored value that matches none of the named
         ' cases in MinMaxInterface falls to Case Else and gets the full size.
         FormSizeState += 1
-        If FormSizeState > 3 Then FormSizeState = 1
+        If FormSizeState > FormSizeDefault.Small_Size Then FormSizeState = FormSizeDefault.Show_All
 
         MinMaxInterface()
     End Sub
