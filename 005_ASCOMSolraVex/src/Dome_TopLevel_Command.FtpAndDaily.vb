@@ -417,6 +417,3 @@ Partial Module Dome_TopLevel_Command
         End Try
     End Sub
 End Module
-
-Partial Module Dome_TopLevel_Command
-End Module
