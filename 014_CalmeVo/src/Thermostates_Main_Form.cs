@@ -446,14 +446,14 @@ namespace CalmeVo
             // started.
             if (selT.PID_DeltaT_On_Seconds_Heating == 0)
             {
-                DialogResult dr = MessageBox.Show("Please do Calibrate at first from PID Settings", "PID", System.Windows.Forms.MessageBoxButtons.OK,
-                                                   System.Windows.Forms.MessageBoxIcon.Hand);
+                MessageBox.Show("Please do Calibrate at first from PID Settings", "PID", System.Windows.Forms.MessageBoxButtons.OK,
+                                System.Windows.Forms.MessageBoxIcon.Hand);
             }
             else
             {
                 // The ON button always forces PID_Heater work mode, even when the work mode combo
                 // shows something else.
-                selT.Sensor_Work_Mode = (ThermostatesClass.WorkMode)ThermostatesClass.WorkMode.PID_Heater;
+                selT.Sensor_Work_Mode = ThermostatesClass.WorkMode.PID_Heater;
                 selT.PID_State_ON_OFF = 1;
                 selT.PID_Main_PID_Heater();
             }
@@ -561,8 +561,8 @@ namespace CalmeVo
             foreach (ThermostatesClass.ThemperatureItem ti in selT.Log_Themperature)
             {
                 // X values are OLE automation dates because the X axis is of type Date.
-                list_Temperature_Int.Add(ti.data.ToOADate(), (double)ti.Temperature_Int);
-                list_Temperature_Ext.Add(ti.data.ToOADate(), (double)ti.Temperature_Ext);
+                list_Temperature_Int.Add(ti.data.ToOADate(), ti.Temperature_Int);
+                list_Temperature_Ext.Add(ti.data.ToOADate(), ti.Temperature_Ext);
             }
 
             foreach (ThermostatesClass.RelayItem ri in selT.Log_Relay)
