@@ -476,7 +476,7 @@ namespace CalmeVo
             this.checkBox_Read_Data.TabIndex = 27;
             this.checkBox_Read_Data.Text = "Read Data";
             this.checkBox_Read_Data.UseVisualStyleBackColor = true;
-            this.checkBox_Read_Data.CheckedChanged += new System.EventHandler(this.checkBox2_CheckedChanged);
+            this.checkBox_Read_Data.CheckedChanged += new System.EventHandler(this.checkBox_Read_Data_CheckedChanged);
             // 
             // comboBox_termostats
             // 

@@ -300,7 +300,7 @@ namespace CalmeVo
             selT.PC_Off_Value = (double)numericUpDown_temp_off.Value;
         }
 
-        private void checkBox2_CheckedChanged(object sender, EventArgs e)
+        private void checkBox_Read_Data_CheckedChanged(object sender, EventArgs e)
         {
             selT.Thermostate_Timer_Enabled = checkBox_Read_Data.Checked;
         }
