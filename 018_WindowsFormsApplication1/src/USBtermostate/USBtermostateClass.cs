@@ -194,9 +194,9 @@ namespace USBtermostate
                 {
                     // The reply is compared as a whole UTF-8 string against the mode names. Any
                     // other text, including a numeric answer, counts as failure.
-                    string iWorkMode = System.Text.Encoding.UTF8.GetString(ret);
+                    string strWorkMode = System.Text.Encoding.UTF8.GetString(ret);
 
-                    switch (iWorkMode)
+                    switch (strWorkMode)
                     {
                         case "Automatic":
                             wm = WorkMode.Automatic;
@@ -331,9 +331,9 @@ namespace USBtermostate
                 data[0] = 0x35;              
                 if (Command(data,ref ret) == true)
                 {
-                    string iRel = System.Text.Encoding.UTF8.GetString(ret);
+                    string strRel = System.Text.Encoding.UTF8.GetString(ret);
 
-                    switch (iRel)
+                    switch (strRel)
                     {
                         case "Relay ON":
                             rel = true;
@@ -475,20 +475,20 @@ namespace USBtermostate
                 // The ID is cut to 32 characters before encoding. Non-ASCII characters can still
                 // take more than one byte each in UTF-8.
                 id = id.Substring(0, Math.Min(id.Length, 32));
-                byte[] RuRU = Encoding.UTF8.GetBytes(id);
+                byte[] idBytes = Encoding.UTF8.GetBytes(id);
                 // The frame is the command byte, the byte length as two ASCII digits, then the
                 // UTF-8 bytes. For example, "Room1" becomes 0x4D '0' '5' followed by 5 bytes.
-                byte[] data = new byte[RuRU.Length + 1 + 2];
+                byte[] data = new byte[idBytes.Length + 1 + 2];
                 byte[] ret = new byte[1];
                 data[0] = 0x4D;
 
-                string LenAsString = RuRU.Length.ToString("d2");
+                string LenAsString = idBytes.Length.ToString("d2");
                 data[1] = (byte)LenAsString[0];
                 data[2] = (byte)LenAsString[1];
 
-                for (int i = 0; i < RuRU.Length; i++)
+                for (int i = 0; i < idBytes.Length; i++)
                 {
-                    data[3 + i] = RuRU[i];
+                    data[3 + i] = idBytes[i];
                 }
 
                 if (Command(data, ref ret) == true)
