@@ -229,12 +229,12 @@ namespace USBthermostate
             // «адать температуру включени€ в режиме управлени€ по COM порту 
             public bool SetTempOn(double temp)
             {
-                return WriteTemp(56, temp); ;
+                return WriteTemp(56, temp);
             }
             // «адать температуру выключени€ в режиме управлени€ по COM порту
             public bool SetTempOff(double temp)
             {
-                return WriteTemp(57, temp); ;
+                return WriteTemp(57, temp);
             }
             // ѕрочитать температуру включени€ в режиме управлени€ по COM порту 
             public bool GetTempOn_PC_Controll(ref double temp)
