@@ -1136,7 +1136,7 @@ namespace DCMlib_v3_0
             {
                 // 40 input bits: bytes 0 to 3 form the low 32 bits and byte 4 supplies bits 32 to
                 // 39. Example: bytes 01 00 00 00 02 give 0x0200000001.
-                AllDigitalExtLast = (UInt32)System.BitConverter.ToUInt32(Buff, 0);
+                AllDigitalExtLast = System.BitConverter.ToUInt32(Buff, 0);
                 AllDigitalExtLast += Convert.ToUInt64(Buff[4]) << 32;
             }
             return AllDigitalExtLast;
