@@ -63,14 +63,14 @@ namespace update_act
 				Console.WriteLine("Reading COM port number.");
 				
 				// retval is reused here; zero means the port string is valid.
-				string strtmp = dcm_class.GetPortCom(ref retval);
+				string port = dcm_class.GetPortCom(ref retval);
 
 				if (retval == 0x00000000) 	/*!! OK !!*/
 				{
 					// Overwrites portcom.txt in the working directory with the port string for the
 					// flashing step.
 					StreamWriter sw = new StreamWriter("portcom.txt", false);
-					sw.Write(strtmp);
+					sw.Write(port);
 					sw.Flush();
 					sw.Close();
 				}
