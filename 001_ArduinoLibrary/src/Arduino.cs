@@ -1531,10 +1531,10 @@ namespace ArduinoLibrary
             // Commands are built with the current culture's decimal separator (for example "1,5"
             // under a comma culture), so it is swapped for "." before sending; the board only
             // accepts a dot. This also rewrites any comma used elsewhere in the command text.
-            String sstartup_path_mydoc = Application.CurrentCulture.NumberFormat.NumberDecimalSeparator;
-            if (command.Contains(sstartup_path_mydoc))
+            String decimalSeparator = Application.CurrentCulture.NumberFormat.NumberDecimalSeparator;
+            if (command.Contains(decimalSeparator))
             {
-                command = command.Replace(sstartup_path_mydoc,".");
+                command = command.Replace(decimalSeparator,".");
             }
 
             // This is a busy-flag wait and not a real lock: it polls once a second for at most 10
