@@ -466,9 +466,7 @@ namespace ArduinoLibrary
 
         public string Board_ToString(Boards board)
         {
-            String KQ = "";
-            KQ = Enum.GetName(typeof(Boards), board);
-            return KQ;
+            return Enum.GetName(typeof(Boards), board);
         }
 
         /// <summary>
@@ -477,18 +475,12 @@ namespace ArduinoLibrary
         /// </summary>
         private static string Cmd_ToString(Commands command)
         {
-            string KQ = "";
-
-            KQ = Enum.GetName(typeof(Commands), command);
-
-            return KQ;
+            return Enum.GetName(typeof(Commands), command);
         }
 
         public static string Command_ToString(Commands command)
         {
-            string KQ = "";
-            KQ = Cmd_ToString(command);
-            return KQ;
+            return Cmd_ToString(command);
         }
 
         /// <summary>
@@ -894,7 +886,6 @@ namespace ArduinoLibrary
             {
                 Arduino.command_error_status error_Status = Arduino.command_error_status.no_Error;
                 String command = "getRelays";
-                String local_answer_relays = command + "|OK|" + "\r\n";
 
                 String answer_from_ethernet = execute_via_Ethernet(ia.ToString(), command, password, ref error_Status);
 
@@ -968,7 +959,6 @@ namespace ArduinoLibrary
                 try
                 {
                     String command = "getRelays";
-                    String local_answer_relays = command + "|OK|" + "\r\n";
 
                     String answer_from_ethernet = execute_via_Ethernet(ia.ToString(), command, password, ref error_Status);
 
@@ -1225,7 +1215,7 @@ namespace ArduinoLibrary
                 HttpWebRequest webRequest = (HttpWebRequest)WebRequest.Create(uri);
 
                 webRequest.Timeout = 9000;
-                webRequest.ReadWriteTimeout = (int)9000;
+                webRequest.ReadWriteTimeout = 9000;
 
                 //* Create a new CredentialCache object and fill it with the network credentials required to access the server.
                 if (cache == null || cache.GetCredential(uri, "Basic") == null || cache.GetCredential(uri, "Basic").Password != password)
@@ -1235,13 +1225,13 @@ namespace ArduinoLibrary
                 }
 
                 webRequest.Credentials = cache;
-                WebResponse webResponse = (HttpWebResponse)webRequest.GetResponse();
+                HttpWebResponse webResponse = (HttpWebResponse)webRequest.GetResponse();
 
                 // Any status text other than exactly "OK" is treated as a failure. Non-2xx replies
                 // already throw from GetResponse.
-                if (((HttpWebResponse)webResponse).StatusDescription != "OK")
+                if (webResponse.StatusDescription != "OK")
                 {
-                    Console.WriteLine(((HttpWebResponse)webResponse).StatusDescription);
+                    Console.WriteLine(webResponse.StatusDescription);
                     throw (new Exception("HTTP response"));
                 }
 
