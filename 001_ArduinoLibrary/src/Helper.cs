@@ -241,17 +241,17 @@ namespace ArduinoLibrary
         /// </summary>
         public static bool CheckLocalStatusFormat(string status, Arduino.Boards board)
         {
-            string[] localStatu4sSections = status.Split(new string[] { ";" }, StringSplitOptions.None);
+            string[] localStatusSections = status.Split(new string[] { ";" }, StringSplitOptions.None);
 
             bool Result = false;
             
 
-            Result = localStatu4sSections.Count() == 12;
+            Result = localStatusSections.Count() == 12;
 
             if (Result == false)
             {
                 WriteToLog(Log_FileName_Error, DateTime.Now.ToString() + " | Bad status format board: "
-                    + board.ToString() + " wrong sections count: "+localStatu4sSections.Count().ToString());
+                    + board.ToString() + " wrong sections count: "+localStatusSections.Count().ToString());
             }
 
             
@@ -271,11 +271,11 @@ namespace ArduinoLibrary
             bool Relays = CheckSection(status, board, Arduino.Sections.relays, 9);
             bool Emergencys = CheckSection(status, board, Arduino.Sections.emergency, 1);
             bool LoopTime = CheckSection(status, board, Arduino.Sections.loop_Time, 1);
-            bool MoveArduinoReceived = CheckSection(status, board, Arduino.Sections.fresh_flag, 1);
+            bool FreshFlag = CheckSection(status, board, Arduino.Sections.fresh_flag, 1);
 
 
             return (Inputs_Digital && Inputs_Analog && Inputs_Encoder && Inputs_Thermometers && Inputs_Thermometers2 && Clouds &&
-                VCC && Buttons && Relays && Emergencys && LoopTime && MoveArduinoReceived);
+                VCC && Buttons && Relays && Emergencys && LoopTime && FreshFlag);
 
 
          
@@ -290,13 +290,13 @@ namespace ArduinoLibrary
         /// </summary>
         public static bool CheckStatusFormat(Arduino.Boards board, String status)
         {
-            string[] status4s = status.Split(new string[] { "#" }, StringSplitOptions.None);
+            string[] boardStatuses = status.Split(new string[] { "#" }, StringSplitOptions.None);
            
 
 
 
 
-            bool Result = status4s.Count() >= 3;
+            bool Result = boardStatuses.Count() >= 3;
 
             if (!Result)
             {
@@ -321,7 +321,7 @@ namespace ArduinoLibrary
                 switch (board)
                 {
                     case Arduino.Boards.master:
-                        return CheckLocalStatusFormat(status4s[0], Arduino.Boards.master);
+                        return CheckLocalStatusFormat(boardStatuses[0], Arduino.Boards.master);
                     case Arduino.Boards.slave:
                         if (!Has_Slave)
                         {
@@ -330,11 +330,11 @@ namespace ArduinoLibrary
                         }
                         else
                         {
-                            return CheckLocalStatusFormat(status4s[1], Arduino.Boards.slave);
+                            return CheckLocalStatusFormat(boardStatuses[1], Arduino.Boards.slave);
                         }
 
                     case Arduino.Boards.clamshell:
-                      return CheckLocalStatusFormat(status4s[4], Arduino.Boards.clamshell);
+                      return CheckLocalStatusFormat(boardStatuses[4], Arduino.Boards.clamshell);
 
         
 
@@ -373,10 +373,10 @@ namespace ArduinoLibrary
         /// </summary>
         public static string MyCstr(double value)
         {
-            string z = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator;
+            string decimalSeparator = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator;
             string s1 = Convert.ToString(value);
 
-            s1 = s1.Replace(z, ".");
+            s1 = s1.Replace(decimalSeparator, ".");
 
             return s1;
         }
