@@ -19,11 +19,11 @@ namespace ArduinoLibrary
             string res1="";
             string res2 = "";
             char[] del = new char[2]; del[0] = '='; del[1] = ',';
-            string[] stringr = command.Split(del);
-            string cmd = stringr[0];
+            string[] tokens = command.Split(del);
+            string cmd = tokens[0];
             string[] command_Params = new string[10];
             int cnt = 0;
-            foreach (var s in stringr)
+            foreach (var s in tokens)
             {
                 command_Params[cnt] = s;
                 cnt++;

@@ -215,8 +215,8 @@ namespace ArduinoLibrary
             // example, -5 and 20 give -25, which is not below the default -25, so Clouds is true.
             if (diff < this.cloudSensorIndex) Clouds = false; else Clouds = true;
 
-            double caa = th11.Th();
-            if (caa > 1)
+            double lightresult = th11.Th();
+            if (lightresult > 1)
             {
                 this.InpD[0] = true;
             }
@@ -224,8 +224,8 @@ namespace ArduinoLibrary
             {
                 this.InpD[0] = false;
             }
-            double res = th12.Th() / 255.75447570332477;
-            InpA[0] = res;
+            double rainresult = th12.Th() / 255.75447570332477;
+            InpA[0] = rainresult;
 
             // On the first poll in a minute of the card day that a relay's on or off time names,
             // that relay is switched.
@@ -267,14 +267,14 @@ namespace ArduinoLibrary
             // Unknown commands, and parameter commands sent without a parameter, answer "ERR".
             string res = "ERR";
             char[] del = new char[3]; del[0] = '='; del[1] = ','; del[2] = ':';
-            string[] stringr = command.Split(del);
-            string cmd = stringr[0];
+            string[] tokens = command.Split(del);
+            string cmd = tokens[0];
             // This holds at most 10 parts, and a longer command throws IndexOutOfRangeException.
             // Slots left unfilled stay null, which moveDome uses to tell whether a step count was
             // given.
             string[] command_Params = new string[10];
             int cnt = 0;
-            foreach (var s in stringr)
+            foreach (var s in tokens)
             {
                 command_Params[cnt] = s;
                 cnt++;
@@ -358,7 +358,7 @@ namespace ArduinoLibrary
             }
           
             // The commands below need at least one '=', ',' or ':' after the name.
-            if (stringr.Length > 1)
+            if (tokens.Length > 1)
             {
                 if (cmd.ToLower() == Arduino.Command_ToString(Arduino.Commands.switchOnRelay).ToLower())
                 {
@@ -496,7 +496,7 @@ namespace ArduinoLibrary
                     res = command + "|OK|";
                 }
             }
-            res = thermostats.Execute(command, stringr) ?? res;
+            res = thermostats.Execute(command, tokens) ?? res;
             return res;
         }
         private double cloudSensorIndex = -25;
