@@ -67,11 +67,7 @@ namespace ArduinoLibrary
         {
             get
             {
-                List<String> sl = new List<string>();
-
-                sl = SerialPort.GetPortNames().ToList();
-
-                return sl.ToArray();
+                return SerialPort.GetPortNames();
             }
         }
 

@@ -45,12 +45,8 @@ namespace ArduinoLibrary
         /// </summary>
         public string Get_Command(Thermometer th)
         {
-            string command = "";
-
-            command = Arduino.Command_ToString(Arduino.Commands.setThermometerToggle, Convert.ToString((int)th.Thermometer_Id),
+            return Arduino.Command_ToString(Arduino.Commands.setThermometerToggle, Convert.ToString((int)th.Thermometer_Id),
                 Convert.ToString((int)th.Enabled));
-
-            return command;
         }
 
 
