@@ -30,8 +30,9 @@ Public Class UpdateServer
         l.Start()
         Dim port As Integer = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
-        servers.Add(Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Format(args, port)) With {.UseShellExecute = False, .RedirectStandardError = True}))
-        servers(servers.Count - 1).BeginErrorReadLine()
+        ' The server's log goes to /dev/null: a reader of its output would be called back when the
+        ' server ends, which may be after the test domain is unloaded.
+        servers.Add(Process.Start(New ProcessStartInfo("/bin/sh", "-c ""exec /usr/bin/python3 " & String.Format(args, port) & " 2>/dev/null""") With {.UseShellExecute = False}))
         For i As Integer = 1 To 100
             Try
                 Using c As New TcpClient("127.0.0.1", port)
@@ -47,6 +48,7 @@ Public Class UpdateServer
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each p As Process In servers
             p.Kill()
+            p.WaitForExit()
         Next
     End Sub
 End Class
