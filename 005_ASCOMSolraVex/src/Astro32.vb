@@ -146,7 +146,7 @@ Sub aa_AltAz_To_RaDec(SiteLatitude As Double, SiteLongitude As Double, SiteEleva
         End If
 
         TelescopeDecInRadians = degrad(TransformTelescopeDec)
-        TelescopeRaInRadians = degrad(TransformTelescopeRa)
+        TelescopeRaInRadians = hrrad(TransformTelescopeRa)
 
     Catch ex As Exception
         My_Message_Window("Problem with Alt/Az to Ra/Dec conversion" & vbCrLf & "Alt:" & El & "| Az:" & Az, vbRetryCancel, "Astro32 Error")
@@ -160,7 +160,7 @@ Sub aa_RaDec_To_AltAz(SiteLatitude As Double, SiteLongitude As Double, SiteEleva
     transform.SiteLongitude = raddeg(SiteLongitude)
     transform.SiteLatitude = raddeg(SiteLatitude)
     transform.SiteElevation = SiteElevation
-    transform.SetTopocentric(raddeg(TelescopeRa), raddeg(TelescopeDec))
+    transform.SetTopocentric(radhr(TelescopeRa), raddeg(TelescopeDec))
     TelescopeAzimuth = degrad(transform.AzimuthTopocentric)
     TelescopeAltitude = degrad(transform.ElevationTopocentric)
 End Sub
