@@ -68,7 +68,8 @@ Public Class Class_Dome_Types
 
         Dim Folder As String = My.Computer.FileSystem.GetParentPath(My.Application.Info.DirectoryPath) & "\"
         Dim Old_Name As String = Dome_TopLevel_Command.card.Dome_Inertia_Table_FileName
-        Dim New_Name As String = Format(Now(), "yyyy_MM_dd") & "_" & Dome_TopLevel_Command.card.Dome_Inertia_Table_FileName
+        Dim New_Name As String = Format(Now(), "yyyy_MM_dd") & "_" & My.Computer.FileSystem.GetName(Old_Name)
+        If F_name = "" Then Exit Sub
         F_name = Folder & F_name
 
         Try
@@ -78,16 +79,17 @@ Public Class Class_Dome_Types
                 My.Computer.FileSystem.DeleteFile(Folder & New_Name)
             End If
 
-            If My.Computer.FileSystem.FileExists(Folder & Old_Name) Then
+            If My.Computer.FileSystem.FileExists(Old_Name) Then
                 ' RenameFile takes a bare new name, not a path.
-                My.Computer.FileSystem.RenameFile(Folder & Old_Name, New_Name)
+                My.Computer.FileSystem.RenameFile(Old_Name, New_Name)
             End If
             My.Computer.FileSystem.CopyFile(F_name, Old_Name)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
 
-        ' The reload runs even when the copy above failed.
+        ' The reload runs only when the copy above succeeded.
         Dim temp_table(My.Settings.Def_Dome_Inertia_Calibration_Steps - 1) As Int64
         Dome_TopLevel_Command.card.Dome_Inertia_Table = temp_table
         Dome_TopLevel_Command.card.DomeInertia_Table_Load(Dome_TopLevel_Command.card.Dome_Inertia_Table_FileName)
