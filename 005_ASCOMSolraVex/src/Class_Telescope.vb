@@ -136,10 +136,10 @@ Public Class Class_Telescope
                 ' The hour angle is derived back from the Alt/Az set just above, not from the RA.
                 ' This line must stay after the Alt/Az assignment.
                 Local_HourAngle = HourAngle_Calculate
-                ' This runs before the sky part is refreshed on the next line. So a computed or
-                ' diagram side of pier reads the part stored by the previous call.
-                Local_SideOfPier = SideOfPier_Calculate
+                ' The sky part is refreshed first, so a computed or diagram side of pier reads
+                ' the part stored by this call.
                 Local_PartOfTheSky = PartOfTheSky_Calculate
+                Local_SideOfPier = SideOfPier_Calculate
                 If My.Settings.Def_Telescope_Calculate_Sleving Then
                     ' ComparePosition is True when RA or Dec changed at the third decimal, and
                     ' that counts as slewing. Because old_Ra and old_Dec start at 0, the first
@@ -214,7 +214,7 @@ Public Class Class_Telescope
                     If O_Telescope.Connect = True Then
                         Try
                             Local_can_Get_PierSide = True
-                            Dim Test_SideOfPier As PierSide = SideOfPier
+                            Dim Test_SideOfPier As PierSide = O_Telescope.SideOfPier
                         Catch ex As Exception
                             Local_can_Get_PierSide = False
                         End Try
@@ -871,7 +871,7 @@ Public Class Class_Telescope
         If TelescopeHourAngleInRadians > Math.PI Then TelescopeHourAngleInRadians -= 2 * Math.PI
 
         TelescopeDecInRadians = degrad(TelescopeDecInDegrees)
-        TelescopeRaInRadians = degrad(TelescopeRaInHours)
+        TelescopeRaInRadians = degrad(hrdeg(TelescopeRaInHours))
     End Sub
 
     Public Sub RaDec_To_AltAz(ByVal SiteLatitude As Double, ByVal SiteLongitude As Double, ByVal SiteElevation As Double, ByRef TelescopeAltitude As Double, ByRef TelescopeAzimuth As Double, ByVal TelescopeRa As Double, ByVal TelescopeDec As Double)
