@@ -171,7 +171,7 @@ Public Class Class_Thermometers
                     ' trigger band.
                     Value_DevControl = Value2 - Value3
 
-                    If Value_DevControl <= (Triger_Themperature + 0.5 * Histeresis) Then
+                    If Value_DevControl <= (Triger_Themperature - 0.5 * Histeresis) Then
                         'Exequte Skrypt 
                         If Script_Name.ToLower <> "none" Then Exequte_Script()
 
@@ -179,7 +179,7 @@ Public Class Class_Thermometers
                         Relay_Set_State(Relay_2, CheckState.Checked, DescriptionStart)
                     End If
 
-                    If Value_DevControl > (Triger_Themperature - 0.5 * Histeresis) Then
+                    If Value_DevControl >= (Triger_Themperature + 0.5 * Histeresis) Then
                         'Exequte Skrypt 
                         If Script_Name.ToLower <> "none" Then Exequte_Script()
 
@@ -546,7 +546,11 @@ Public Class Class_Thermometers
                     ' One queued command runs per pass, taken from the head and removed only after
                     ' it has run. Commands queued meanwhile, such as the save from
                     ' Restore_Default_Settings, are handled on later passes.
-                    If Command_List.Count > 0 Then
+                    Dim queued As Boolean
+                    SyncLock Command_List
+                        queued = Command_List.Count > 0
+                    End SyncLock
+                    If queued Then
                         Select Case Command
                             Case st_Command.restore_default_settings
                                 Restore_Default_Settings()
@@ -558,7 +562,9 @@ Public Class Class_Thermometers
                             Case st_Command.clear_all_values
                                 Clear_All_Values()
                         End Select
-                        Command_List.RemoveAt(0)
+                        SyncLock Command_List
+                            Command_List.RemoveAt(0)
+                        End SyncLock
                     End If
 
 
@@ -603,14 +609,18 @@ Public Class Class_Thermometers
     ''' </summary>
     Public Property Command() As st_Command
         Get
-            If Command_List.Count > 0 Then
-                Return Command_List.Item(0)
-            Else
-                Return st_Command.do_nothing
-            End If
+            SyncLock Command_List
+                If Command_List.Count > 0 Then
+                    Return Command_List.Item(0)
+                Else
+                    Return st_Command.do_nothing
+                End If
+            End SyncLock
         End Get
         Set(ByVal value As st_Command)
-            Command_List.Add(value)
+            SyncLock Command_List
+                Command_List.Add(value)
+            End SyncLock
         End Set
     End Property
 
@@ -901,6 +911,7 @@ Public Class Class_Thermometers
         Thermometer_Item.Thermostate_Mode = Thermostate_Mode
         Thermometer_Item.Thermostate_Controlled_By_Card_Hardware = Thermostate_Controlled_By_Card_Hardware
         Thermometer_Item.Triger_Themperature = Themperature
+        Thermometer_Item.Histeresis = Histeresis
         Thermometer_Item.Relay_1 = Relay_1
         Thermometer_Item.Relay_2 = Relay_2
         Thermometer_Item.Enabled = Enabled
