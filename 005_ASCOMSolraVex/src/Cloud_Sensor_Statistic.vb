@@ -95,9 +95,9 @@ Public Class Cloud_Sensor_Statistic
     Public ReadOnly Property Current_Minute As Integer
         Get
             Dim interval As Integer = 15
-            ' Rounds to the nearest quarter hour rather than down. Minute 7 gives 0, minute 8
-            ' gives 15, and minutes 53 to 59 give 60 within the same hour.
-            Return CInt(Math.Round(Now.Minute / interval, 0) * interval)
+            ' Rounds down to the quarter hour. Minutes 0 to 14 give 0, and minutes 45 to 59
+            ' give 45.
+            Return CInt(Math.Floor(Now.Minute / interval) * interval)
         End Get
     End Property
     Public ReadOnly Property Current_DayNight As Weather.TDayNightSensorStatus
