@@ -37,8 +37,7 @@ Partial Public Class Config
         Dim DomeStopPause As Integer
 
         ' The main form's card connection is closed so this method can open its own. It is
-        ' reopened only at the end of the With block, and the Exit Sub on a failed connect returns
-        ' before that step.
+        ' reopened at the end of the With block, or before the Exit Sub on a failed connect.
         If MiveViaMainForm IsNot Nothing Then Dome_Card_Disconnect_Top(False)
 
         With Arduino
@@ -58,6 +57,7 @@ Partial Public Class Config
             ' A non-zero status after Connect stops here, before any setting is sent.
             If .last_command_Error_Status <> 0 Then
                 My_Msg_Box("Can not connect to the card: " & vbNewLine & .last_command_Error_Status.ToString(), MsgBoxStyle.Information, "")
+                If MiveViaMainForm IsNot Nothing Then Dome_Card_Connect_Top(False, Get_Card_Type_From_Settings_Top) 'Run the application if "False"
                 ' Nothing has been sent yet, so the card keeps its previous settings.
                 Exit Sub
 
@@ -256,9 +256,9 @@ Partial Public Class Config
                 trigger_action_threshold_low_or_high = My.Settings.Def_CloseShutter_Automatically_Low_Battery_Treshold_CMax
                 Dim conv_factor As Double = 237.7952756 '=255/1.072 ; max out of the 10 bit analog input (Arduino Board) / max input voltage ; (Vcc-Chassis = 12V-2V-2V)*18K/(82K+18K) = 1,072 Volts
                 ' Departure is the shutter voltage divided by conv_factor and negated, kept to
-                ' four decimals: 12 V gives -12 / 237.7952756 = -0.0505. Format follows the
-                ' current culture, so the decimal separator sent to the card can be a comma.
-                trigger_action_departure = Format((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup")) / conv_factor, "0.0000") 'Volts Battery (Under Voltaguze) - Lock-On
+                ' four decimals: 12 V gives -12 / 237.7952756 = -0.0505. The invariant culture
+                ' keeps a point as the decimal separator sent to the card.
+                trigger_action_departure = ((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup")) / conv_factor).ToString("0.0000", System.Globalization.CultureInfo.InvariantCulture) 'Volts Battery (Under Voltaguze) - Lock-On
                 ' A voltage of zero sends no battery action at all, even with the check box
                 ' ticked.
                 If My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup") <> 0.0 Then
@@ -473,7 +473,7 @@ Partial Public Class Config
                         Dim name As String = c.Name
                         Dim value_ctrl As String = ""
 
-                        If R Or Rc Or Rm Or Rb Then
+                        If R Or Rc Or Rm Or Rb Or Rp Then
                             value_ctrl = m_Weather.ReadINI("SC", name, FileName)
                             ' "None" is taken as the missing-key result and leaves the control
                             ' unchanged. An empty value still overwrites it.
