@@ -45,6 +45,7 @@ Partial Public Class Config
         th_Triger_Temperature.Text = th(thermometer_id).Triger_Themperature
         th_Dev_Control_Compare_Thermometer.SelectedIndex = th(thermometer_id).Dev_Control_Compare_Thermometer
         th_unit.Text = th(thermometer_id).Unit
+        th_On_Graph.Checked = th(thermometer_id).Graph
     End Sub
 
 
