@@ -72,15 +72,13 @@ Public Class Dome
 
         Get
             log.AddToASCOMLog("GET", "Connected", mDomeConnected.ToString)
-            ' Every read replaces the stored flag with whether the card is present, so the
-            ' value written by the setter lasts only until the next read.
-            mDomeConnected = MiveViaUSB_cardExists_Top(card)
-            Return mDomeConnected
+            ' Reports the flag written by the setter, and only while the card is present.
+            Return mDomeConnected AndAlso MiveViaUSB_cardExists_Top(card)
         End Get
         Set(value As Boolean)
             log.AddToASCOMLog("SET", "Connected", value.ToString)
-            ' Reading Connected here probes the card; if it is present and True is requested,
-            ' nothing else runs.
+            ' Reading Connected here checks the stored flag and the card; if both hold and True
+            ' is requested, nothing else runs.
             If Connected And value Then
                 Return
             End If
@@ -480,11 +478,11 @@ Public Class Dome
         End Get
         Set(value As Boolean)
             log.AddToASCOMLog("SET", "Slaved", value.ToString)
-            m_slaved = value
 
             If My.Settings.Def_ASCOM_Disable_SlewTo_Azimuth Then
                 Throw New ASCOM.PropertyNotImplementedException("Slaved is disabled by Dome Config")
             End If
+            m_slaved = value
 
             ' With slaving enabled, Mode switches to Sync_With_Scope after the on command is
             ' queued.
