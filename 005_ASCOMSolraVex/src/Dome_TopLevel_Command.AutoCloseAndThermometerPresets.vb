@@ -161,8 +161,7 @@ Partial Module Dome_TopLevel_Command
 
                 If Card_Input_Enabled Then
                     If Check_Timer(Timer_Bad_Weather, Time_Interval_In_Seconds) Then
-                        m_Weather.GetWeatherCondition = Weather.TWeatherCondition.stBad
-                        If m_Weather.GetWeatherCondition = Weather.TWeatherCondition.stBad Then
+                        If Not (m_Weather Is Nothing) AndAlso m_Weather.GetWeatherCondition = Weather.TWeatherCondition.stBad Then
                             Card_Input_State = True
                         Else
                             Card_Input_State = False
