@@ -199,13 +199,13 @@ Partial Module Dome_TopLevel_Command
 
 
     Public Sub myDome_Calibrate_Top(ByVal ScriptName As String)
+        If Not MiveViaUSB_cardExists_Top(card) Then Exit Sub
+
         Mode = Action_Mode.Calibrate_Encoder 'ver 1.1.15
 
         Dim DomeAzCounterFor360 As Long = card.DomeAzCounterFor360
         Dim cachPositionCompPrecision As Object = DomePositionComparePrecision
         DomePositionComparePrecision = 50
-
-        If Not MiveViaUSB_cardExists_Top(card) Then Exit Sub
 
         Disable_Sync_Modes_Top()
         waitForHomeSensor = 0
@@ -629,11 +629,13 @@ Partial Module Dome_TopLevel_Command
     Private Sub FTP_Server_Upload_AllSky_Photo()
         Try
             log.CurrentStatus_Write_To_File(CInt(DomeAction))
-            Dim FtpServer_Addres As Uri = Ftp_Get_Server_Addres(My.Settings.Def_Ftp_Server_Address, log.GetCurrentStatusLogFileName)
+            ' The photo is the CurrentSky.jpg the main window fetches into the parent of the current directory.
+            Dim AllSkyPhoto As String = IO.Path.Combine(My.Computer.FileSystem.GetParentPath(My.Computer.FileSystem.CurrentDirectory), "CurrentSky.jpg")
+            Dim FtpServer_Addres As Uri = Ftp_Get_Server_Addres(My.Settings.Def_Ftp_Server_Address, AllSkyPhoto)
             Dim FtpUser_Name As String = My.Settings.Def_Ftp_Server_UserName
             Dim FtpUser_Password As String = My.Settings.Def_Ftp_Server_Password
 
-            Ftp_Write_JPG_File_OnServer(FtpServer_Addres, FtpUser_Name, FtpUser_Password, "C:\_Doc\MiveVia_Driver\CurrentSky.jpg")
+            Ftp_Write_JPG_File_OnServer(FtpServer_Addres, FtpUser_Name, FtpUser_Password, AllSkyPhoto)
 
         Catch ex As Exception
 
