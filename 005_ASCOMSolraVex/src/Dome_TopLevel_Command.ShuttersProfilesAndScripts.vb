@@ -235,6 +235,7 @@ Public Sub myDomeShutter_GoTo_Angle_Top(ByVal Shutter_Selector As Byte, ByVal Go
         ' skips the final stop call and wait.
         Do While x0 < GoTo_ShutterAngle
             x0 = GetCurrentShutterAngle(Shutter_Selector)
+            If Get_Shutter_State(Shutter_Selector) = CardIo.TShutterState.ShutterIsOpen Then Exit Do
 
             If Get_Shutter_State(Shutter_Selector) = CardIo.TShutterState.ShutterStop Then
                 st_Ascom_Shutter_SlewToAlt_InProgress = False
@@ -418,6 +419,7 @@ Public Function My_Msg_Box(ByVal Text As String, Optional ByVal Style As MsgBoxS
     If Style = MsgBoxStyle.Information Then myForm.Button_Cancel.Visible = False
 
     xx = myForm.ShowDialog()
+    myForm.Dispose()
 
     ' The DialogResult values OK, Cancel, Abort, Retry, Ignore, Yes and No share their numbers
     ' with MsgBoxResult, so the cast keeps the button meaning.
@@ -646,9 +648,10 @@ Public Sub ExecuteScript(ByVal ScriptName As String)
 
         log.AddToLog(Action_Command.Execute_Script, DomeAzCounter, ScriptName & " - Start")
         DomeAction_List_Log_Add("Script Start: " & ScriptName, "", "")
-        If MiveViaUSB_cardExists_Top(card) = False Then Exit Sub
+        If MiveViaUSB_cardExists_Top(card) = True Then
 
-        myScript.RunScript(myScript)
+            myScript.RunScript(myScript)
+        End If
         log.AddToLog(Action_Command.Execute_Script, DomeAzCounter, ScriptName & " - End")
 
         DomeAction_List_Log_Add("Script Finish: " & ScriptName, "", "")
@@ -715,6 +718,8 @@ Public Sub ExecuteBatch(ByVal Batch_File_Name As String, Optional ByVal param2 A
         End If
     Catch ex As Exception
         My_Message_Window("There is a problem with Bat file ! | " & Batch_File_Name & " |", CStr(2), "Script processor")
+    Finally
+        If myapp IsNot Nothing Then myapp.Dispose()
     End Try
 
     log.AddToLog(Action_Command.Execute_Batch, DomeAzCounter, Batch_File_Name & " - End")
