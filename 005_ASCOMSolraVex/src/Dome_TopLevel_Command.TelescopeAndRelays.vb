@@ -105,6 +105,7 @@ Partial Module Dome_TopLevel_Command
         ' here.
         If Global_Telescope Is Nothing Then
             Global_Telescope_Init()
+            If Global_Telescope Is Nothing Then Exit Sub
             Global_Telescope.Connect = True
             ' Waits at most 30 seconds for Connect to report True.
             Global_Telescope_Wait_For_Connect(30)
