@@ -254,8 +254,8 @@ Partial Module Dome_TopLevel_Command
     Public Function GetDomeRotateAngle(RotateCounter As Integer) As Double
         Dim HomePosition As Integer = CInt(My.Settings.Def_DomeHomePosition)
         ' The integer part of the home position cancels, leaving only its fraction. With home 90,
-        ' 1000 counts and DomeRotateCounter 750, the result is -360 + 90 = -270.
-        Return -HomePosition - 360 + My.Settings.Def_DomeHomePosition + 360 / My.Settings.Def_DomeAzCounterFor360 * (My.Settings.Def_DomeAzCounterFor360 - DomeRotateCounter)
+        ' 1000 counts and RotateCounter 750, the result is -360 + 90 = -270.
+        Return -HomePosition - 360 + My.Settings.Def_DomeHomePosition + 360 / My.Settings.Def_DomeAzCounterFor360 * (My.Settings.Def_DomeAzCounterFor360 - RotateCounter)
     End Function
 
     Public Function Mod360(az) As Double
@@ -381,18 +381,22 @@ Partial Module Dome_TopLevel_Command
     Public Function CheckForNewDriverVersion() As Boolean
 
         Try
-            Dim w As New System.Net.WebClient()
-            Dim sr As New System.IO.StreamReader(w.OpenRead(http_version_Info))
-            Dim vText As String = sr.ReadLine
+            Dim vText As String
+            Using w As New System.Net.WebClient()
+                Using sr As New System.IO.StreamReader(w.OpenRead(http_version_Info))
+                    vText = sr.ReadLine
 
-            What_New = sr.ReadToEnd
-            sr.Close()
+                    What_New = sr.ReadToEnd
+                    sr.Close()
+                End Using
+            End Using
             If Not vText = "" Then
                 NewVersionFromWeb = vText
                 ' The first line of the file is the version and the rest is shown as What_New. An
                 ' empty first line skips both returns, so the function returns its default False.
                 ' Network or read errors also return False.
-                If vText > getVersionNumber() Then
+                Dim vOnline As Version = Nothing
+                If If(Version.TryParse(vText, vOnline), vOnline > Version.Parse(getVersionNumber()), vText > getVersionNumber()) Then
                     Return True
                 End If
                 Return False
@@ -420,11 +424,12 @@ Partial Module Dome_TopLevel_Command
         Dim result As Boolean = False
         a1 = Mod360(a1)
         a2 = Mod360(a2)
-        ' Precision is counted in encoder clicks, not degrees. The difference is taken straight
-        ' rather than around the circle, so 359.9 and 0.1 differ by almost a full turn of clicks.
+        ' Precision is counted in encoder clicks, not degrees. The difference is taken around
+        ' the circle, so 359.9 and 0.1 differ by only a few clicks.
         Dim Clicks1 As Long = Angle_To_Encoder_Clicks(a1)
         Dim Clicks2 As Long = Angle_To_Encoder_Clicks(a2)
         Dim Delta As Long = Abs(Clicks1 - Clicks2)
+        Delta = Min(Delta, Abs(Angle_To_Encoder_Clicks(360) - Delta))
         If Not Delta > precision Then
             result = True
         Else
