@@ -111,7 +111,9 @@ Partial Module Dome_TopLevel_Command
             ' A response other than OK returns False at once with no ping fallback. Only an
             ' exception (timeout, name failure, or an error status raised by GetResponse) falls
             ' through to the ping.
-            If loWebResponse.StatusCode = HttpStatusCode.OK Then Return True
+            Dim lbIsOk As Boolean = (loWebResponse.StatusCode = HttpStatusCode.OK)
+            loWebResponse.Close()
+            If lbIsOk Then Return True
             Return False
         Catch
 
@@ -123,6 +125,8 @@ Partial Module Dome_TopLevel_Command
             Dim Url_String_Ping_Check As String
 
             Url_String_Ping_Check = Url_String.ToUpper.Replace("HTTP://", "")
+            Dim loPingUri As Uri = Nothing
+            If Uri.TryCreate(Url_String, UriKind.Absolute, loPingUri) AndAlso loPingUri.Host <> "" Then Url_String_Ping_Check = loPingUri.Host
 
             Dim MyPing As New Ping
             Dim MyReply As PingReply
@@ -685,8 +689,8 @@ Partial Module Dome_TopLevel_Command
         Dim elapsed As Integer = 0
 
         Do Until elapsed >= miliseconds
-            elapsed = CInt(DateAndTime.Now.Subtract(t).TotalMilliseconds)
             System.Threading.Thread.Sleep(Int(miliseconds / 1))
+            elapsed = CInt(DateAndTime.Now.Subtract(t).TotalMilliseconds)
         Loop
     End Sub
 
