@@ -80,13 +80,15 @@ Public Class Dome_Types
         Try
             ' Clearing today's backup first lets the rename succeed, so a second restore on the
             ' same day replaces that day's backup.
-            If My.Computer.FileSystem.FileExists(Ins & New_Name) Then My.Computer.FileSystem.DeleteFile(Ins & New_Name)
-            If My.Computer.FileSystem.FileExists(CStr(Last)) Then My.Computer.FileSystem.RenameFile(CStr(Last), New_Name)
-            ' The copy runs after the rename so the target name is free; any failure skips the
-            ' remaining steps, yet the table is still reloaded below.
-            My.Computer.FileSystem.CopyFile(Ref, CStr(Last))
+            If Ref <> Ins Then
+                If My.Computer.FileSystem.FileExists(Ins & New_Name) Then My.Computer.FileSystem.DeleteFile(Ins & New_Name)
+                If My.Computer.FileSystem.FileExists(CStr(Last)) Then My.Computer.FileSystem.RenameFile(CStr(Last), New_Name)
+                ' The copy runs after the rename so the target name is free; any failure skips the
+                ' remaining steps, yet the table is still reloaded below.
+                My.Computer.FileSystem.CopyFile(Ref, CStr(Last))
+            End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
         ' Upper bound N - 1 gives exactly N calibration slots.
         Dome_TopLevel_Command.Dome_Inertia_Table = New Long(My.Settings.Def_Dome_Inertia_Calibration_Steps - 1) {}
