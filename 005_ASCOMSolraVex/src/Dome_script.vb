@@ -42,6 +42,12 @@ Public Class Class_DomeMapPoints
         Dim point As DomeMapPoint_Org.Point
         point = MapPoints.Item(index)
 
+        If point.PierFlip = True Then
+            m_NumberOfPoints_Oposite -= 1
+        Else
+            m_NumberOfPoints_Normal -= 1
+        End If
+
         MapPoints.Remove(point)
         MapPointsChanged = True
     End Sub
@@ -155,6 +161,7 @@ Public Class Class_DomeMapPoints
         m_NumberOfPoints_Oposite = 0
 
         sr = My.Computer.FileSystem.OpenTextFileReader(MapPointsFileName)
+        Try
 
         Do While Not sr.EndOfStream
             S = sr.ReadLine
@@ -188,7 +195,9 @@ Public Class Class_DomeMapPoints
             point = Nothing
         Loop
 
-        sr.Dispose()
+        Finally
+            sr.Dispose()
+        End Try
 
         ' The order matters: release the DLL, initialise it with the new normal and opposite
         ' counts, then push every point into it.
@@ -288,6 +297,9 @@ Public Class Class_DomeMapPoints
         Dim CumulusAlt As Double
 
         MapPoints.Clear()
+
+        m_NumberOfPoints_Normal = 0
+        m_NumberOfPoints_Oposite = 0
 
         ' GridAz and GridAlt must be positive, because a step of zero never ends the loop.
         ' Both ends are included, e.g. 30 and 10 give 13 × 10 = 130 points. Azimuths above 180
