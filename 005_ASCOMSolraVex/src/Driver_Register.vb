@@ -77,8 +77,7 @@ Public Class Driver_Register
         'Email is mandatory
         If Me.Def_Reg_Email.Text.Contains("e.g.") Or Me.Def_Reg_Email.Text = "" Or Not Me.Def_Reg_Email.Text.Contains("@") Then ' Check email if it's not empty, doesn't contain @ char
             MsgBox("Enter valid email address", MsgBoxStyle.Information, "Bad Email Address")
-            ' Closing runs the FormClosing save, so whatever was typed is kept for the next open.
-            Me.Close()
+            ' The form stays open so the email can be corrected.
             Exit Sub
         End If
 
@@ -148,14 +147,14 @@ Public Class Driver_Register
 
     Private Sub SendEMail(ByVal name As Object, ByVal email As Object, ByVal text As Object)
 
+        Dim Emailer As New Net.Mail.SmtpClient
+        Dim mailMsg As New Net.Mail.MailMessage
         Try
-            Dim Emailer As New Net.Mail.SmtpClient
-            Dim mailMsg As New Net.Mail.MailMessage
 
             Emailer.Credentials = New Net.NetworkCredential("register@vendor.example", "<SMTP_PASSWORD>")
             Emailer.Port = 587
+            Emailer.EnableSsl = True
             Emailer.Host = "mail.vendor.example"
-            mailMsg = New System.Net.Mail.MailMessage
             ' The sender is built as "name<email>". An email that MailAddress cannot parse throws
             ' here and ends up in the catch below.
             mailMsg.From = New System.Net.Mail.MailAddress(name + "<" + email + ">")
@@ -166,6 +165,9 @@ Public Class Driver_Register
         Catch ex As System.Exception
             MsgBox(ex.ToString)
 
+        Finally
+            mailMsg.Dispose()
+            Emailer.Dispose()
         End Try
 
     End Sub
