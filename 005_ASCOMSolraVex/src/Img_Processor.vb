@@ -26,6 +26,7 @@ Module Img_Processor
         Dim m_fst As FileStream = Nothing
         Dim iHeight, iWidth, thHeight, thWidth As Integer
 
+        Try
         If Filename <> "" Then
             Dim FileInfo As FileInfo = New FileInfo(Filename)
             ' Throws IOException if the file is missing or locked; the stream stays open until the
@@ -114,17 +115,23 @@ Module Img_Processor
             Dim aFont As New Font("Tahoma", 8, FontStyle.Bold)
             Dim aBrush As New SolidBrush(Color.Gray)
             g.DrawString(thCaption, aFont, aBrush, 0, 0)
+            aFont.Dispose()
+            aBrush.Dispose()
 
         End If
 
+        g.Dispose()
         OutPicture.Image = bitm
+        If m_fst IsNot Nothing Then imgLoad.Dispose()
 
+        Finally
         ' Only a stream opened here is closed; a passed-in imgIn is left to the caller.
         If m_fst Is Nothing Then
         Else
             m_fst.Close() ' relax and relase!!
 
         End If
+        End Try
 
     End Sub
 
@@ -210,9 +217,12 @@ Module Img_Processor
             Dim aBrush As New SolidBrush(Color.Gray)
             ' This caption sits at (10,10), not at (0,0) as in Img_Show.
             g.DrawString(thCaption, aFont, aBrush, 10, 10)
+            aFont.Dispose()
+            aBrush.Dispose()
 
         End If
 
+        g.Dispose()
         ' The caller owns the returned bitmap.
         Img_Scale = bitm
 
@@ -251,6 +261,7 @@ Module Img_Processor
         '
         ' copy the scaled image to srcImage
         g.DrawImage(img, 0, 0, img.Width, img.Height)
+        g.Dispose()
 
         '
         ' create an encoderparameters collection
@@ -288,6 +299,8 @@ Module Img_Processor
             srcImage.Save(FileName, jEncoder, encParams)
 
         End If
+        srcImage.Dispose()
+        img.Dispose()
 
     End Sub
 
