@@ -59,6 +59,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
     Dim last_Get_Status_Time As Object = Now
     Dim m_cardcounts As Integer = 0
     Dim lock_Arduino_Command_In_Progress As Boolean = False
+    Dim m_Command_Lock As New Object
     Dim m_power_state As CheckState = CheckState.Checked
     Dim m_shutter_1_counter As Long = My.Settings.Def_Shutter_1_Counter
     Dim m_shutter_1_Counter_MaxValue As Long = My.Settings.Def_Shutter_1_Counter_MaxValue
@@ -337,6 +338,14 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         Return boardName
     End Function
 
+    Private Function Arduino_Command_Try_Take_Lock(force As Boolean) As Boolean
+        SyncLock m_Command_Lock
+            If lock_Arduino_Command_In_Progress And Not force Then Return False
+            lock_Arduino_Command_In_Progress = True
+            Return True
+        End SyncLock
+    End Function
+
     Public Function Arduino_Command(board As CardIo.TBoardRole, command As ArduinoLibrary.Arduino.Commands, Optional param1 As String = "", Optional param2 As String = "", Optional param3 As String = "", Optional param4 As String = "", Optional param5 As String = "", Optional param6 As String = "", Optional param7 As String = "") As String
         If arduino Is Nothing Then
             Return ""
@@ -344,7 +353,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             Dim waitCount As Integer = 0
             ' Waits in 100 ms steps while another call has lock_Arduino_Command_In_Progress set.
             ' Every return path below clears the flag again, including the error and Catch paths.
-            While lock_Arduino_Command_In_Progress Or waitCount > 50
+            While Not Arduino_Command_Try_Take_Lock(waitCount >= 50)
                 Dome_TopLevel_Command.Pause_Soft(100)
                 waitCount = waitCount + 1
                 If waitCount > 100 Then waitCount = 0
@@ -443,7 +452,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         ' CInt(True) is -1 in Visual Basic, so a connected rotary board gives -1 * -1 * 100 = 100
         ' and a disconnected one gives 0.
         m_shutter_link = -1 * CInt(Card_Rotary_Connected) * 100
-        If arduino.last_command_Error_Status = 0 Then Card_Main_Connected = True
+        Card_Main_Connected = arduino.last_command_Error_Status = 0
         ' Cached values change only when the command succeeded and the main status passed its
         ' format check. Otherwise the previous values stay.
         If Card_Main_Connected And commandOk And mainFormatOk Then
@@ -1865,12 +1874,13 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             End Try
         End If
         Try
-            ' The combined sensors are 1 when either board reports Checked. Status_Slave may still
-            ' hold old values when the rotary board is offline.
+            ' The combined sensors are -1 (CInt of True) when either board reports Checked, the value
+            ' the rain icon looks for. Status_Slave may still hold old values when the rotary board
+            ' is offline.
             Dome_TopLevel_Command.th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Cloud_Sensor_Main_Or_Slave) = CInt(Status_Main.Cloud = CheckState.Checked Or Status_Slave.Cloud = CheckState.Checked)
             Dome_TopLevel_Command.th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Rain_Sensor_Main_Or_Slave) = CInt(Status_Main.Rain = CheckState.Checked Or Status_Slave.Rain = CheckState.Checked)
             Dome_TopLevel_Command.th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Cloudy_Sensor_Main_Or_Slave) = CInt(Status_Main.Cloudy = CheckState.Checked Or Status_Slave.Cloudy = CheckState.Checked)
-            ' Only the main board's 230 V input is used. The value is 1 whenever the main board
+            ' Only the main board's 230 V input is used. The value is -1 whenever the main board
             ' does not report 230 V as Checked.
             Dome_TopLevel_Command.th.Thermometer_Value(Class_Thermometers.Thermometer_Id.Power_Failure_Sensor_Main_Or_Slave) = CInt(Not (Status_Main.Detect230V = CheckState.Checked))
         Catch ex As Exception
