@@ -237,6 +237,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         End Set
     End Property
     Private lock_Arduino_Command_In_Progress As Boolean = False
+    Private ReadOnly lock_Arduino_Command_Sync As New Object
 
     Private m_power_state As CheckState = CheckState.Checked
 
@@ -461,7 +462,13 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         ' caller therefore waits in 100 ms steps while lock_Arduino_Command_In_Progress is
         ' set.
         Dim wait_count As Integer = 0
-        Do While lock_Arduino_Command_In_Progress Or wait_count > 50
+        Do
+            SyncLock lock_Arduino_Command_Sync
+                If Not lock_Arduino_Command_In_Progress Or wait_count > 50 Then
+                    lock_Arduino_Command_In_Progress = True
+                    Exit Do
+                End If
+            End SyncLock
             Pause_Soft(100)
             wait_count += 1
             If wait_count > 100 Then wait_count = 0
