@@ -1696,6 +1696,7 @@ End Function
 
             End If
 
+            Return CInt(TestINS)
         End Get
 
         Set(ByVal value As Integer)
