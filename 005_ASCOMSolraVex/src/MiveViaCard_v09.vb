@@ -699,7 +699,7 @@ keepgoing1:
     ''' <remarks></remarks>
     Private ReadOnly Property Out13() As CheckState
         Get
-            Out13 = CheckState.Unchecked
+            Out13 = Out(TOutRole.Shutter_2_Open)
         End Get
     End Property
 
@@ -709,7 +709,7 @@ keepgoing1:
     ''' <remarks></remarks>
     Private ReadOnly Property Out14() As CheckState
         Get
-            Out14 = CheckState.Unchecked
+            Out14 = Out(TOutRole.Shutter_2_Close)
         End Get
     End Property
 
@@ -1294,6 +1294,7 @@ keepgoing1:
                 CardClearDigitalChannel(TOutRole.RotateCCW)
             End If
             If DomeRotateCCW Then
+                CardClearDigitalChannel(TOutRole.RotateCCW)
                 CardClearDigitalChannel(TOutRole.RotateCW)
             End If
             Shutter_1_Stop = CheckState.Checked
@@ -1416,7 +1417,7 @@ keepgoing1:
         Get
             If GetOutput(TOutRole.Shutter_1_Open) = CheckState.Checked And
                   GetOutput(TOutRole.Shutter_1_Close) = CheckState.Checked Then m_Shutter_1_State = TShutterState.ShutterIsOpening
-            Return CType(m_Shutter_1_State, CheckState)
+            Return If(m_Shutter_1_State = TShutterState.ShutterIsOpening, CheckState.Checked, CheckState.Unchecked)
         End Get
         Set(ByVal value As CheckState)
             setStateOutDigitalChannel(TOutRole.Shutter_1_Close, CheckState.Checked)
@@ -1428,7 +1429,7 @@ keepgoing1:
         Get
             If GetOutput(TOutRole.Shutter_1_Open) = CheckState.Checked And
                    GetOutput(TOutRole.Shutter_1_Close) = CheckState.Unchecked Then m_Shutter_1_State = TShutterState.ShutterIsClosing
-            Return CType(m_Shutter_1_State, CheckState)
+            Return If(m_Shutter_1_State = TShutterState.ShutterIsClosing, CheckState.Checked, CheckState.Unchecked)
         End Get
         Set(ByVal value As CheckState)
             setStateOutDigitalChannel(TOutRole.Shutter_1_Open, CheckState.Checked)
@@ -1529,22 +1530,23 @@ keepgoing1:
     Public ReadOnly Property Shutter_2_StateTxt() As String
         Get
 
-            Select Case Shutter_1_State
+            Shutter_2_StateTxt = "Shutter Error"
+            Select Case m_Shutter_2_State
                 Case TShutterState.ShutterUnknown
-
+                    Shutter_2_StateTxt = "Shutter Error"
                 Case TShutterState.ShutterStop
-
+                    Shutter_2_StateTxt = "Stopped"
                 Case TShutterState.ShutterIsOpening
-
+                    Shutter_2_StateTxt = "Opening Now"
                 Case TShutterState.ShutterIsClosing
-
+                    Shutter_2_StateTxt = "Closing Now"
                 Case TShutterState.ShutterIsOpen
-
+                    Shutter_2_StateTxt = "Open"
                 Case TShutterState.ShutterIsClose
-
+                    Shutter_2_StateTxt = "Close"
             End Select
 
-            Return Shutter_1_StateTxt
+            Return Shutter_2_StateTxt
 
         End Get
     End Property
@@ -2132,6 +2134,7 @@ keepgoing1:
             If getBit(i, 4) = CheckState.Checked Then My.Settings.Def_Use_Card_PCLink_Sensor = True  ' Lose Comm.pc Link
             If getBit(i, 5) = CheckState.Checked Then My.Settings.Def_Use_Card_FreeInput_Sensor = True      ' Free Input
             If getBit(i, 6) = CheckState.Checked Then My.Settings.Def_Use_Low_Dome_Battery_Treshold = True    ' Low Dome battery
+            Return CInt(m_AutoClose_Events)
 
         End Get
         Set(ByVal value As Integer)
