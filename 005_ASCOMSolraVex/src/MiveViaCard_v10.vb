@@ -908,7 +908,10 @@ L2:
         End Get
         Set(ByVal value As CheckState)
             If DomeRotateCW Then CardClearDigitalChannel(CardIo.TOutRole.RotateCCW)
-            If DomeRotateCCW Then CardClearDigitalChannel(CardIo.TOutRole.RotateCW)
+            If DomeRotateCCW Then
+                CardClearDigitalChannel(CardIo.TOutRole.RotateCCW)
+                CardClearDigitalChannel(CardIo.TOutRole.RotateCW)
+            End If
         End Set
     End Property
 
@@ -1020,7 +1023,7 @@ L2:
         End Get
         Set(ByVal value As CheckState)
             ' This drives the Close relay, the direction relay for shutter 1.
-            setStateOutDigitalChannel(CardIo.TOutRole.Shutter_1_Close, CheckState.Checked)
+            setStateOutDigitalChannel(CardIo.TOutRole.Shutter_1_Close, value)
         End Set
     End Property
 
@@ -1035,7 +1038,7 @@ L2:
         Set(ByVal value As CheckState)
 
             ' This drives the Open relay, which must be on for shutter 1 to move either way.
-            setStateOutDigitalChannel(CardIo.TOutRole.Shutter_1_Open, CheckState.Checked)
+            setStateOutDigitalChannel(CardIo.TOutRole.Shutter_1_Open, value)
 
         End Set
     End Property
@@ -1128,16 +1131,23 @@ L2:
 
     Public ReadOnly Property Shutter_2_StateTxt() As String
         Get
-            Select Case Shutter_1_State
+            Shutter_2_StateTxt = "Shutter Error"
+            Select Case m_Shutter_2_State
                 Case CardIo.TShutterState.ShutterUnknown
+                    Shutter_2_StateTxt = "Shutter Error"
                 Case CardIo.TShutterState.ShutterStop
+                    Shutter_2_StateTxt = "Stopped"
                 Case CardIo.TShutterState.ShutterIsOpening
+                    Shutter_2_StateTxt = "Opening Now"
                 Case CardIo.TShutterState.ShutterIsClosing
+                    Shutter_2_StateTxt = "Closing Now"
                 Case CardIo.TShutterState.ShutterIsOpen
+                    Shutter_2_StateTxt = "Open"
                 Case CardIo.TShutterState.ShutterIsClose
+                    Shutter_2_StateTxt = "Close"
 
             End Select
-            Return Shutter_1_StateTxt
+            Return Shutter_2_StateTxt
         End Get
     End Property
 
@@ -1542,6 +1552,7 @@ L2:
             If getBit(Value, 4) = CheckState.Checked Then My.Settings.Def_Use_Card_PCLink_Sensor = True
             If getBit(Value, 5) = CheckState.Checked Then My.Settings.Def_Use_Card_FreeInput_Sensor = True
             If getBit(Value, 6) = CheckState.Checked Then My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
+            Return CInt(m_AutoClose_Events)
         End Get
         Set(Value As Integer)
             ' The mask is rebuilt from the settings alone. Example: rain and no power set give
