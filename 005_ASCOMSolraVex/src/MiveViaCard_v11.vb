@@ -874,7 +874,9 @@ Public Class MiveViaCard_v11
 
                 Dim i As Integer
                 For i = 1 To 18
-                    Out(i) = GetOutput(i)
+                    If i <> CardIo.TOutRole.Shutter_2_Open And i <> CardIo.TOutRole.Shutter_2_Close Then
+                        Out(i) = GetOutput(i)
+                    End If
                 Next
 
                 For i = 1 To 13
@@ -1054,6 +1056,7 @@ Public Class MiveViaCard_v11
             End If
 
             If DomeRotateCCW Then
+                CardClearDigitalChannel(CardIo.TOutRole.RotateCCW)
                 CardClearDigitalChannel(CardIo.TOutRole.RotateCW)
             End If
         End Set
@@ -1326,23 +1329,22 @@ Public Class MiveViaCard_v11
         '
         '*********************************************************
         Get
-            Select Case Shutter_1_State
+            Shutter_2_StateTxt = "Shutter Error"
+            Select Case m_Shutter_2_State
                 Case CardIo.TShutterState.ShutterUnknown
-
+                    Shutter_2_StateTxt = "Shutter Error"
                 Case CardIo.TShutterState.ShutterStop
-
+                    Shutter_2_StateTxt = "Stopped"
                 Case CardIo.TShutterState.ShutterIsOpening
-
+                    Shutter_2_StateTxt = "Opening Now"
                 Case CardIo.TShutterState.ShutterIsClosing
-
+                    Shutter_2_StateTxt = "Closing Now"
                 Case CardIo.TShutterState.ShutterIsOpen
-
+                    Shutter_2_StateTxt = "Open"
                 Case CardIo.TShutterState.ShutterIsClose
-
+                    Shutter_2_StateTxt = "Close"
 
             End Select
-
-            Shutter_2_StateTxt = Shutter_1_StateTxt
 
         End Get
     End Property
@@ -1853,6 +1855,7 @@ Public Class MiveViaCard_v11
             If getBit(m_AutoClose_Events_Flag, 4) = CheckState.Checked Then My.Settings.Def_Use_Card_PCLink_Sensor = True
             If getBit(m_AutoClose_Events_Flag, 5) = CheckState.Checked Then My.Settings.Def_Use_Card_FreeInput_Sensor = True
             If getBit(m_AutoClose_Events_Flag, 6) = CheckState.Checked Then My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
+            Shutter_AutoClose_Events = CInt(m_AutoClose_Events_Flag)
         End Get
 
         Set(value As Integer)
