@@ -1410,15 +1410,15 @@ Public Class MiveViaCard_v20
     End Property
 
 
+    Private mShutterPowerOnlyAtHome As Integer = 0
     Public Property Shutter_Power_OnlyAtHomePosition()
         Get
-            Dim Pom As Integer = 0
-            Card.PowerOnlyAtHome(CardHandler, CByte(Pom), myDome.CardError.ErrorNum)
-            Return Pom
+            Return mShutterPowerOnlyAtHome
         End Get
         Set(ByVal value)
             Dim Pom As Integer = CInt(IIf(value, 1, 0))
             Card.PowerOnlyAtHome(CardHandler, CByte(Pom), myDome.CardError.ErrorNum)
+            mShutterPowerOnlyAtHome = Pom
         End Set
     End Property
 
