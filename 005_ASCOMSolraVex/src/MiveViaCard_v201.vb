@@ -242,7 +242,7 @@ Public Class MiveViaCard_v201
                 ' 32767.
                 tmp = My.Settings.Def_DomeAzCounterFor360 - (My.Settings.Def_DomeHomePosition / (360 / My.Settings.Def_DomeAzCounterFor360))
 
-                Me.Card.SetHomeSensorPosition(CShort(tmp), mydome.CardError.ErrorNum)
+                Me.Card.SetHomeSensorPosition(CShort(Min(tmp, CUInt(Short.MaxValue))), mydome.CardError.ErrorNum)
 
                 ' The Shutters_Config setter ignores the assigned value and builds the byte
                 ' from settings. Assigning 0 here writes the current shutter settings to the
@@ -303,6 +303,7 @@ Public Class MiveViaCard_v201
 
         If (Me.CardCounts > 0) And Not (myDome.CardError.ErrorNum = 20) Then
             Me.Card.CloseDevice(mydome.CardError.ErrorNum)
+            Me.CardCounts = 0
         End If
     End Sub
     '-----------------------------------------------------------------------------
