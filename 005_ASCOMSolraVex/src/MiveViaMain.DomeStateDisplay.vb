@@ -401,6 +401,9 @@ Partial Public Class MiveViaMain
                     cpt += 1
                 End If
             Next
+            While DataGridView_Sensors.Rows.Count > cpt
+                DataGridView_Sensors.Rows.RemoveAt(cpt)
+            End While
         End If
         InternalSensor_Log()
         m_Read_Sensor_In_Progres = False
