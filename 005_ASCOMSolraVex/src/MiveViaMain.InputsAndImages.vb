@@ -292,7 +292,7 @@ Partial Public Class MiveViaMain
         '-----------------
         'Change transparence based on Link_Value
         '-----------------
-        MyColor = Color.FromArgb(Link_Value, R, Gr, B)
+        MyColor = Color.FromArgb(Math.Max(0, Math.Min(255, Link_Value)), R, Gr, B)
 
         '-----------------
         ' Different transparency for each of the 5 link levels based on the link_value.
@@ -321,6 +321,9 @@ Partial Public Class MiveViaMain
         If Link_Value >= 40 Then g.DrawLine(Pen_02, maxY, maxX - 10, maxY - 15, maxX - 10)
         If Link_Value >= 60 Then g.DrawLine(Pen_03, maxY, maxX - 13, maxY - 20, maxX - 13)
         If Link_Value >= 80 Then g.DrawLine(Pen_04, maxY, maxX - 16, maxY - 25, maxX - 16)
+
+        g.Dispose() : Font1.Dispose()
+        Pen_00.Dispose() : Pen_01.Dispose() : Pen_02.Dispose() : Pen_03.Dispose() : Pen_04.Dispose()
 
         Draw_Shutter_Link = bm
         ' Always sets PictureBox_ShutterLink, whichever box was passed in.
@@ -357,6 +360,8 @@ Partial Public Class MiveViaMain
 
         g.Clear(Color.White)
 
+        If Dome_TopLevel_Command.card Is Nothing Then g.Dispose() : PictureBox_DomeImage.Image = bm : Return bm
+
         ' Only the 3 m clamshell draws the base picture plus the three rotated leaves.
         Select Case Dome_TopLevel_Command.card.Dome_Type
             Case Class_Dome_Types.TDomeTypes.MiveVia_Clamshell_3M
@@ -380,9 +385,15 @@ Partial Public Class MiveViaMain
 
                 ' Each leaf turns about the same pivot (KDx, KDy) by its own position in degrees.
                 ' Indexes 1 to 3 pick the three shutter leaves.
-                g.DrawImage(RotateImage(New Bitmap(My.Resources.k1_m), Dome_TopLevel_Command.card.Shutter_Degrees_Position(1), KDx, KDy), 0, 0)
-                g.DrawImage(RotateImage(New Bitmap(My.Resources.k2_m), Dome_TopLevel_Command.card.Shutter_Degrees_Position(2), KDx, KDy), 0, 0)
-                g.DrawImage(RotateImage(New Bitmap(My.Resources.k3_m), Dome_TopLevel_Command.card.Shutter_Degrees_Position(3), KDx, KDy), 0, 0)
+                Using k1 As New Bitmap(My.Resources.k1_m), r1 As Bitmap = RotateImage(k1, Dome_TopLevel_Command.card.Shutter_Degrees_Position(1), KDx, KDy)
+                    g.DrawImage(r1, 0, 0)
+                End Using
+                Using k2 As New Bitmap(My.Resources.k2_m), r2 As Bitmap = RotateImage(k2, Dome_TopLevel_Command.card.Shutter_Degrees_Position(2), KDx, KDy)
+                    g.DrawImage(r2, 0, 0)
+                End Using
+                Using k3 As New Bitmap(My.Resources.k3_m), r3 As Bitmap = RotateImage(k3, Dome_TopLevel_Command.card.Shutter_Degrees_Position(3), KDx, KDy)
+                    g.DrawImage(r3, 0, 0)
+                End Using
 
         End Select
 
@@ -399,9 +410,9 @@ Partial Public Class MiveViaMain
                             Case CardIo.TDomeState.DomeStop
                                 g.DrawImage(My.Resources.dome_Stop_shutter_Close, 0, 0)
                             Case CardIo.TDomeState.DomeRotateCW
-                                g.DrawImage(My.Resources.dome_CCW_shutter_Close, 0, 0)
-                            Case CardIo.TDomeState.DomeRotateCCW
                                 g.DrawImage(My.Resources.dome_CW_shutter_Close, 0, 0)
+                            Case CardIo.TDomeState.DomeRotateCCW
+                                g.DrawImage(My.Resources.dome_CCW_shutter_Close, 0, 0)
                         End Select
 
                     Case CardIo.TShutterState.ShutterIsOpen
@@ -455,6 +466,7 @@ Partial Public Class MiveViaMain
             End If
         End If
 
+        g.Dispose()
         Draw_Dome_State = bm
         ' Always sets PictureBox_DomeImage, whichever box was passed in.
         PictureBox_DomeImage.Image = Draw_Dome_State
