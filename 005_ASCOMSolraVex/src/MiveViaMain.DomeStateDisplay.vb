@@ -340,7 +340,10 @@ Partial Public Class MiveViaMain
 
         ' All four pictures are redrawn on every refresh, after the state fields above have
         ' been updated.
+        ' The radar picture shown so far is released once the new one has replaced it.
+        Dim old_radar As Image = image_radar
         image_radar = Draw_Dome_Radar(PictureBox_Radar)
+        If old_radar IsNot Nothing Then old_radar.Dispose()
         image_DomeImage = Draw_Dome_State(PictureBox_DomeImage)
         image_ShutterLink = Draw_Shutter_Link(PictureBox_ShutterLink)
         image_SkyCondition = Draw_SkyCondition(PictureBox_SkyCondition)

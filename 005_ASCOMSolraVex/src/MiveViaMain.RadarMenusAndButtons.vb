@@ -103,7 +103,9 @@ Partial Public Class MiveViaMain
         ' This shifts the text left by 3 px for each character after the first, to roughly centre
         ' it. For example, "-180" gives 9, so x = CenterX - 14.
         xDummy = (m_DomeRotateCounter.ToString().Length - 1) * 3
-        Graphic.DrawString(m_DomeRotateCounter.ToString(), New Font("Arial", 8, FontStyle.Bold), DomeLetterBrush, CInt(CenterX - xDummy - 5), 12)
+        Using AngleFont As New Font("Arial", 8, FontStyle.Bold)
+            Graphic.DrawString(m_DomeRotateCounter.ToString(), AngleFont, DomeLetterBrush, CInt(CenterX - xDummy - 5), 12)
+        End Using
         Graphic.DrawString("W", DomeRectangleBrush, MapLeterColor, 5, CInt(CenterY - 5))
         ' The offsets of 13 and 16 px keep the E and S letters inside the outer ring.
         Graphic.DrawString("E", DomeRectangleBrush, MapLeterColor, Width - 13, CInt(CenterY - 5))
@@ -111,30 +113,32 @@ Partial Public Class MiveViaMain
         Graphic.DrawString("S", DomeRectangleBrush, MapLeterColor, CInt(CenterX - 5), Height - 16)
 
         ' Draw outline On The Form
+        Dim RingPen As New Pen(Color.LightGray, 3)
         Graphic.DrawEllipse( _
-        New Pen(Color.LightGray, 3), _
+        RingPen, _
         CInt(X + 4), CInt(Y + 4), Width - 8, Height - 8)
 
         ' This white line must be drawn after the 3 px grey ring, because it leaves a thin
         ' highlight down the middle of it.
         Graphic.DrawEllipse( _
-        New Pen(Color.White, 1), _
+        Pens.White, _
         CInt(X + 4), CInt(Y + 4), Width - 8, Height - 8)
 
         ' A 14 px circle with two 20 px cross lines marks the centre point.
         Graphic.DrawEllipse( _
-        New Pen(Color.LightGray, 1), _
+        Pens.LightGray, _
         CInt(CenterX - 7), CInt(CenterY - 7), CInt(14), CInt(14))
 
         Graphic.DrawLine( _
-        New Pen(Color.LightGray, 1), _
+        Pens.LightGray, _
         CInt(CenterX), CInt(CenterY - 10), CInt(CenterX), CInt(CenterY + 10))
         Graphic.DrawLine( _
-        New Pen(Color.LightGray, 1), _
+        Pens.LightGray, _
         CInt(CenterX - 10), CInt(CenterY), CInt(CenterX + 10), CInt(CenterY))
 
 
         '******** Draw the circle spines (90 bars NSWE and each 30 degrees)
+        Dim TickPen As New Pen(Color.DarkGray, 2)
         For X = 0 To 360 Step 90
 
             ' The loop includes 360, so the tick at 0 is drawn twice. X is reused here because the
@@ -145,7 +149,7 @@ Partial Public Class MiveViaMain
             ' The tick runs from radius + 1 to radius - 5 along the rotated X axis. The radius is
             ' Width / 2, so ticks only sit on the ring when the box is square.
             Graphic.DrawLine( _
-            New Pen(Color.DarkGray, 2), _
+            TickPen, _
             Width / 2 + 1, 0, _
             Width / 2 - 5, 0)
 
@@ -163,7 +167,7 @@ Partial Public Class MiveViaMain
             Graphic.RotateTransform(X)
 
             Graphic.DrawLine( _
-            New Pen(Color.DarkGray, 1), _
+            Pens.DarkGray, _
             Width / 2 + 1, 0, _
             Width / 2 - 2, 0)
 
@@ -173,6 +177,11 @@ Partial Public Class MiveViaMain
 
         Next X
 
+
+        DomeRectangleBrush.Dispose()
+        RingPen.Dispose()
+        TickPen.Dispose()
+        Graphic.Dispose()
 
         ReturnImage = MyBitmap
         PictureBox_Radar.Image = ReturnImage
@@ -401,9 +410,7 @@ Partial Public Class MiveViaMain
     End Sub
 
     Private Sub ToolStripMenuItem_RotateLimits_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem_RotateLimits.Click
-        ' This entry builds the path from the parent of the current directory, so it depends on
-        ' the working directory and not on App_Root_Directory.
-        Dim FileNameLocation As String = My.Computer.FileSystem.GetParentPath(CurDir())
+        Dim FileNameLocation As String = App_Root_Directory
 
         FileNameLocation = FileNameLocation + "\Doc\Dome_Rotate_Limits_EN.pdf"
 
