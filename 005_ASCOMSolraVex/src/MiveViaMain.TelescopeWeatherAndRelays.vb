@@ -344,29 +344,34 @@ Partial Public Class MiveViaMain
     '=============================================
     '=============================================
 
+    Private Function Stat_Percent_Txt(clear As Double, count As Double) As String
+        If count = 0 Then Return "0 %"
+        Return Format(100 * clear / count, "0") & " %"
+    End Function
+
     Public Sub Display_Cloud_Sensor_Statistic()
         Try
             ' Each value is the share of clear records in percent, rounded to a whole number, for
             ' example 30 clear of 120 records gives "25 %". Any exception skips all labels after
             ' the failing one.
-            Stat_G_D.Text = Format(100 * m_cloud_sensor_statistic.stat_Global.Clear_Per_Day / m_cloud_sensor_statistic.stat_Global.Records_counter_per_Day, "0") & " %"
-            Stat_G_N.Text = Format(100 * m_cloud_sensor_statistic.stat_Global.Clear_Per_Night / m_cloud_sensor_statistic.stat_Global.Records_counter_per_Night, "0") & " %"
-            Stat_G_A.Text = Format(100 * m_cloud_sensor_statistic.stat_Global.Clear / m_cloud_sensor_statistic.stat_Global.Records_counter, "0") & " %"
-            Stat_Y_D.Text = Format(100 * m_cloud_sensor_statistic.stat_Year.Clear_Per_Day / m_cloud_sensor_statistic.stat_Year.Records_counter_per_Day, "0") & " %"
-            Stat_Y_N.Text = Format(100 * m_cloud_sensor_statistic.stat_Year.Clear_Per_Night / m_cloud_sensor_statistic.stat_Year.Records_counter_per_Night, "0") & " %"
-            Stat_Y_A.Text = Format(100 * m_cloud_sensor_statistic.stat_Year.Clear / m_cloud_sensor_statistic.stat_Year.Records_counter, "0") & " %"
-            Stat_M_D.Text = Format(100 * m_cloud_sensor_statistic.stat_Month.Clear_Per_Day / m_cloud_sensor_statistic.stat_Month.Records_counter_per_Day, "0") & " %"
-            Stat_M_N.Text = Format(100 * m_cloud_sensor_statistic.stat_Month.Clear_Per_Night / m_cloud_sensor_statistic.stat_Month.Records_counter_per_Night, "0") & " %"
-            Stat_M_A.Text = Format(100 * m_cloud_sensor_statistic.stat_Month.Clear / m_cloud_sensor_statistic.stat_Month.Records_counter, "0") & " %"
-            Stat_W_D.Text = Format(100 * m_cloud_sensor_statistic.stat_Week.Clear_Per_Day / m_cloud_sensor_statistic.stat_Week.Records_counter_per_Day, "0") & " %"
-            Stat_W_N.Text = Format(100 * m_cloud_sensor_statistic.stat_Week.Clear_Per_Night / m_cloud_sensor_statistic.stat_Week.Records_counter_per_Night, "0") & " %"
-            Stat_W_A.Text = Format(100 * m_cloud_sensor_statistic.stat_Week.Clear / m_cloud_sensor_statistic.stat_Week.Records_counter, "0") & " %"
-            Stat_D_D.Text = Format(100 * m_cloud_sensor_statistic.stat_Day.Clear_Per_Day / m_cloud_sensor_statistic.stat_Day.Records_counter_per_Day, "0") & " %"
-            Stat_D_N.Text = Format(100 * m_cloud_sensor_statistic.stat_Day.Clear_Per_Night / m_cloud_sensor_statistic.stat_Day.Records_counter_per_Night, "0") & " %"
-            Stat_D_A.Text = Format(100 * m_cloud_sensor_statistic.stat_Day.Clear / m_cloud_sensor_statistic.stat_Day.Records_counter, "0") & " %"
-            Stat_H_D.Text = Format(100 * m_cloud_sensor_statistic.stat_Hour.Clear_Per_Day / m_cloud_sensor_statistic.stat_Hour.Records_counter_per_Day, "0") & " %"
-            Stat_H_N.Text = Format(100 * m_cloud_sensor_statistic.stat_Hour.Clear_Per_Night / m_cloud_sensor_statistic.stat_Hour.Records_counter_per_Night, "0") & " %"
-            Stat_H_A.Text = Format(100 * m_cloud_sensor_statistic.stat_Hour.Clear / m_cloud_sensor_statistic.stat_Hour.Records_counter, "0") & " %"
+            Stat_G_D.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Global.Clear_Per_Day, m_cloud_sensor_statistic.stat_Global.Records_counter_per_Day)
+            Stat_G_N.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Global.Clear_Per_Night, m_cloud_sensor_statistic.stat_Global.Records_counter_per_Night)
+            Stat_G_A.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Global.Clear, m_cloud_sensor_statistic.stat_Global.Records_counter)
+            Stat_Y_D.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Year.Clear_Per_Day, m_cloud_sensor_statistic.stat_Year.Records_counter_per_Day)
+            Stat_Y_N.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Year.Clear_Per_Night, m_cloud_sensor_statistic.stat_Year.Records_counter_per_Night)
+            Stat_Y_A.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Year.Clear, m_cloud_sensor_statistic.stat_Year.Records_counter)
+            Stat_M_D.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Month.Clear_Per_Day, m_cloud_sensor_statistic.stat_Month.Records_counter_per_Day)
+            Stat_M_N.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Month.Clear_Per_Night, m_cloud_sensor_statistic.stat_Month.Records_counter_per_Night)
+            Stat_M_A.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Month.Clear, m_cloud_sensor_statistic.stat_Month.Records_counter)
+            Stat_W_D.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Week.Clear_Per_Day, m_cloud_sensor_statistic.stat_Week.Records_counter_per_Day)
+            Stat_W_N.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Week.Clear_Per_Night, m_cloud_sensor_statistic.stat_Week.Records_counter_per_Night)
+            Stat_W_A.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Week.Clear, m_cloud_sensor_statistic.stat_Week.Records_counter)
+            Stat_D_D.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Day.Clear_Per_Day, m_cloud_sensor_statistic.stat_Day.Records_counter_per_Day)
+            Stat_D_N.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Day.Clear_Per_Night, m_cloud_sensor_statistic.stat_Day.Records_counter_per_Night)
+            Stat_D_A.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Day.Clear, m_cloud_sensor_statistic.stat_Day.Records_counter)
+            Stat_H_D.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Hour.Clear_Per_Day, m_cloud_sensor_statistic.stat_Hour.Records_counter_per_Day)
+            Stat_H_N.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Hour.Clear_Per_Night, m_cloud_sensor_statistic.stat_Hour.Records_counter_per_Night)
+            Stat_H_A.Text = Stat_Percent_Txt(m_cloud_sensor_statistic.stat_Hour.Clear, m_cloud_sensor_statistic.stat_Hour.Records_counter)
             stat_Log_From.Text = "Log data from: " & m_cloud_sensor_statistic.stat_Log_From & " (" & m_cloud_sensor_statistic.stat_Log_recCount.ToString & ")"
         Catch ex As Exception
 
