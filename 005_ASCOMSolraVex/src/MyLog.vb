@@ -312,7 +312,7 @@ Public Class MyLog
             For i As Integer = 1 To 3 Step 1
                 Dim sf As New StackFrame
                 sf = st.GetFrame(i)
-                Dim iname1 As String = My.Computer.FileSystem.GetName(sf.GetFileName()).PadRight(30)
+                Dim iname1 As String = My.Computer.FileSystem.GetName(If(sf.GetFileName(), "")).PadRight(30)
                 Dim num As String = sf.GetFileLineNumber().ToString.PadRight(5)
                 Dim iMenthod As String = sf.GetMethod().Name.ToString().PadRight(30)
                 Dim ss As String = Now().ToLongTimeString()
