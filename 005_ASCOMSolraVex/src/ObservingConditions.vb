@@ -106,11 +106,11 @@ Public Class ObservingConditions
         Exit Property
       End If
 
-      ' After this branch Connected reads True whatever the checks find. The Profile and card
-      ' checks only decide whether the setup dialog opens.
+      ' After this branch Connected reads True only when the Dome profile is registered and the
+      ' USB card is found; otherwise the setup dialog may open and Connected stays False.
       If value Then
 
-        connectedState = True
+        connectedState = False
 
         ' An unregistered Dome profile sends the user to setup instead of probing the USB card.
         If AscomProfileIsRegistered(DomeProfile, csDriverID, csDriverDescription) = False Then
