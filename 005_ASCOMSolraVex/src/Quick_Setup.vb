@@ -145,13 +145,14 @@ Public Class Quick_Setup
                 f2.Def_Shutter_Powered_By_Cable.CheckState = CheckState.Checked
         End Select
 
-        ' Travel limits are four turns either way, taken from the saved counts-per-360 setting.
+        ' Travel limits are four turns either way, taken from the counts-per-360 value chosen above.
         ' For example, 3280 counts gives Max 13120 and Min -13120.
-        f2.Def_DomeAzCounter_Max.Text = 4 * My.Settings.Def_DomeAzCounterFor360
-        f2.Def_DomeAzCounter_Min.Text = -4 * My.Settings.Def_DomeAzCounterFor360
+        Dim az_counter_for_360 As Integer = CInt(f2.Def_DomeAzCounterFor360.Text)
+        f2.Def_DomeAzCounter_Max.Text = 4 * az_counter_for_360
+        f2.Def_DomeAzCounter_Min.Text = -4 * az_counter_for_360
         ' This is counts per half degree, rounded. For example, 3280 / 720 = 4.56, which rounds to
         ' 5.
-        f2.Def_Precision.Text = Math.Round(My.Settings.Def_DomeAzCounterFor360 / 720)
+        f2.Def_Precision.Text = Math.Round(az_counter_for_360 / 720)
 
 
         ' Write default values with table function
