@@ -343,6 +343,7 @@ Public Class Telescope_TheSky6
 
             ' A synchronous slew is skipped while parked.
             If AtPark = True Then Exit Sub
+            m_Telescope.Asynchronous = False
             Tracking = False
 
             ' SlewToAzAlt takes azimuth first and altitude second, the reverse of this
@@ -370,6 +371,7 @@ Public Class Telescope_TheSky6
 
 
             If AtPark = True Then Exit Sub
+            m_Telescope.Asynchronous = False
             Tracking = False
             m_Telescope.SlewToRaDec(Ra, Dec, "")
             Tracking = True
@@ -636,12 +638,14 @@ Public Class Telescope_FileSystem
         Try
             m_Old_Dec = m_Declination
             m_Old_Ra = m_RightAscension
+            Dim Prev_Dec As Double = m_Declination
+            Dim Prev_Ra As Double = m_RightAscension
 
             FileSystem_Get_Telescope_Status()
 
 
             ' The Slewing value read from the file is replaced by this comparison.
-            If ComparePosition(m_Old_Dec, m_Old_Ra, m_Declination, m_RightAscension) Then
+            If ComparePosition(Prev_Dec, Prev_Ra, m_Declination, m_RightAscension) Then
                 m_Slewing = True
             Else
                 m_Slewing = False 'not slewing
@@ -788,7 +792,7 @@ Public Class Telescope_FileSystem
     End Property
     Public Property UTCDate() As Date
         Get
-            UTCDate = My.Computer.Clock.LocalTime
+            UTCDate = My.Computer.Clock.GmtTime
         End Get
 
         Set(ByVal value As Date)
