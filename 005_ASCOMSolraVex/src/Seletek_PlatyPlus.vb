@@ -13,7 +13,7 @@ Public Class Seletek_PlatyPlus
     Public Sub New()
         ' Late binding: board members resolve only at run time, so a misspelt name fails on
         ' first use.
-        Seletek = GetObject("Seletek.SeletekIO")
+        Seletek = CreateObject("Seletek.SeletekIO")
     End Sub
 
     Private m_link As Boolean
