@@ -624,11 +624,9 @@ Public Class Seletek_PlatyPlus_RollOffRoof
             If CardExists = True Then
 
                 CardState = 0
-                ' With an error pending, the total starts from CardStateOld instead of 0 and
-                ' Pause_Soft(100) runs before reading. The loops below then add the fresh readings
-                ' on top of that starting value.
+                ' With an error pending, Pause_Soft(100) runs before reading. The total still
+                ' starts from 0, so the loops below sum only the fresh readings.
                 If myDome.CardError.ErrorNum <> 0 Then
-                    CardState = CardStateOld
                     Dome_TopLevel_Command.Pause_Soft(100)
                 End If
                 For i As Integer = 1 To 18
