@@ -45,14 +45,14 @@ Public Class Seletek_SLP_old
     'ADC
     Public Declare Ansi Function ReadIntTempSensor Lib "slp.dll" Alias "_ReadIntTempSensor@4" (ByRef value As Long) As Long
     Public Declare Ansi Function ReadExtTempSensor Lib "slp.dll" Alias "_ReadExtTempSensor@4" (ByRef value As Long) As Long
-    Public Declare Ansi Function ReadAnalog Lib "slp.dll" Alias "_ReadAnalog@12" (ByVal port As Long, ByVal pin As Long, ByRef value As Long) As Long
-    Public Declare Ansi Function ReadDigital Lib "slp.dll" Alias "_ReadDigital@12" (ByVal port As Long, ByVal pin As Long, ByRef value As Long) As Long
+    Public Declare Ansi Function ReadAnalog Lib "slp.dll" Alias "_ReadAnalog@12" (ByVal port As Integer, ByVal pin As Integer, ByRef value As Integer) As Integer
+    Public Declare Ansi Function ReadDigital Lib "slp.dll" Alias "_ReadDigital@12" (ByVal port As Integer, ByVal pin As Integer, ByRef value As Integer) As Integer
     Public Declare Ansi Function SetIntTempSensorParams Lib "slp.dll" Alias "_SetIntTempSensorParams@24" (ByVal piC1 As Double, ByVal piC2 As Double, ByVal piF As Double) As Long
     Public Declare Ansi Function SetExtTempSensorParams Lib "slp.dll" Alias "_SetExtTempSensorParams@24" (ByVal peC1 As Double, ByVal peC2 As Double, ByVal peF As Double) As Long
     Public Declare Ansi Function ReadCalibIntTempSensor Lib "slp.dll" Alias "_ReadCalibIntTempSensor@4" (ByRef value As Long) As Long
     Public Declare Ansi Function ReadCalibExtTempSensor Lib "slp.dll" Alias "_ReadCalibExtTempSensor@4" (ByRef value As Long) As Long
     'Digital
-    Public Declare Ansi Function WriteDigital Lib "slp.dll" Alias "_WriteDigital@12" (ByVal port As Long, ByVal pin As Long, ByVal value As Long) As Long
+    Public Declare Ansi Function WriteDigital Lib "slp.dll" Alias "_WriteDigital@12" (ByVal port As Integer, ByVal pin As Integer, ByVal value As Integer) As Integer
     'Relio
     Public Declare Ansi Function RelioInputAnRead Lib "slp.dll" Alias "_RelioInputAnRead@12" (ByVal port As Long, ByVal address As Long, ByRef value As Long) As Long
     Public Declare Ansi Function RelioInputDigRead Lib "slp.dll" Alias "_RelioInputDigRead@12" (ByVal port As Long, ByVal address As Long, ByRef value As Long) As Long
@@ -80,7 +80,7 @@ Public Class Seletek_SLP_old
     Public Declare Ansi Function SLPSubExits Lib "slp.dll" Alias "_SLPSubExits@0" () As Long
     Public Declare Ansi Function SLPSetLanguage Lib "slp.dll" Alias "_SLPSetLanguage@4" (ByVal newlang As Long) As Long
     Public Declare Ansi Function SLPGetLanguage Lib "slp.dll" Alias "_SLPGetLanguage@0" () As Long
-    Public Declare Ansi Function SLPSerOpen Lib "slp.dll" Alias "_SLPSerOpen@4" (ByVal revno As Long) As Long
+    Public Declare Ansi Function SLPSerOpen Lib "slp.dll" Alias "_SLPSerOpen@4" (ByVal revno As Integer) As Integer
     Public Declare Ansi Function SLPSerClose Lib "slp.dll" Alias "_SLPSerClose@0" () As Long
     Public Declare Ansi Function SLPSockOpen Lib "slp.dll" Alias "_SLPSockOpen@0" () As Long
     Public Declare Ansi Function SLPSockClose Lib "slp.dll" Alias "_SLPSockClose@0" () As Long
@@ -184,7 +184,8 @@ Public Class Seletek_SLP_old
     Public Property PinState(ByVal port As Long, ByVal pinNo As Long) As Boolean
         Get
             Dim value As Long
-            Return slp_ReadDigital(port, pinNo, value)
+            slp_ReadDigital(port, pinNo, value)
+            Return value <> 0
         End Get
         Set(ByVal value As Boolean)
             ' CInt(True) is -1 in Visual Basic, so the native call receives -1 for True and 0
@@ -196,14 +197,16 @@ Public Class Seletek_SLP_old
     Public ReadOnly Property TemperatureIn As Long
         Get
             Dim lValue As Long
-            Return slp_ReadIntTempSensor(lValue)
+            slp_ReadIntTempSensor(lValue)
+            Return lValue
         End Get
     End Property
 
     Public ReadOnly Property TemperatureOut As Long
         Get
             Dim lValue As Long
-            Return slp_ReadExtTempSensor(lValue)
+            slp_ReadExtTempSensor(lValue)
+            Return lValue
         End Get
     End Property
 
