@@ -117,7 +117,7 @@ Public Class Telescope_ASCOM
                 m_errorInfo = ErrorInfo.BadTracking
             End Try
             ' If is not tracking is not slewing
-            If m_Telescope.Tracking = False Then
+            If m_Tracking = False Then
                 m_Slewing = False
                 m_Tracking = False
             Else
@@ -320,7 +320,7 @@ Public Class Telescope_ASCOM
     End Sub
     ' Alt/Az
     Public Sub Slew_To_AltAz(ByVal Alt As Double, ByVal Az As Double, ByVal Sync As Boolean)
-        If Not (m_Telescope.Connected) Then
+        If m_Telescope Is Nothing OrElse Not (m_Telescope.Connected) Then
             Exit Sub
         End If
         Try
@@ -374,7 +374,7 @@ Public Class Telescope_ASCOM
                 m_Telescope.SlewToCoordinates(Ra, Dec)
                 m_Telescope.Tracking = True
             Else
-                If Not (m_Telescope.CanSlewAltAzAsync) Then
+                If Not (m_Telescope.CanSlewAsync) Then
                     Exit Sub
                 End If
                 If (m_Telescope.AtPark) Then
@@ -472,7 +472,7 @@ Public Class Telescope_ASCOM
     End Property
     ' Set Rates
     Public Sub SetRates(ByVal ra As Double, ByVal dec As Double)
-        m_Telescope.RightAscensionRate(ra)
-        m_Telescope.DeclinationRate(dec)
+        m_Telescope.RightAscensionRate = ra
+        m_Telescope.DeclinationRate = dec
     End Sub
 End Class
