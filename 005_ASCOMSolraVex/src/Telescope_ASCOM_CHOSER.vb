@@ -84,7 +84,7 @@ Public Class Telescope_ASCOM_CHOSER
             Try
                 m_Telescope = New ASCOM.DriverAccess.Telescope(TelescopeID)
             Catch ex As Exception
-
+                Throw
             End Try
 
             ' Connect must run before the capability setters and site read, because they all query
@@ -175,10 +175,10 @@ Public Class Telescope_ASCOM_CHOSER
             End Try
 
 
-            ' This second Tracking read is outside the inner Try, so if it throws, the outer Catch
-            ' restores every value from the last good poll. Tracking off always forces Slewing to
+            ' This check uses the Tracking value read above, so a failed read keeps the previous
+            ' value. Tracking off always forces Slewing to
             ' False.
-            If m_Telescope.Tracking = False Then
+            If m_Tracking = False Then
                 m_Slewing = False
                 m_Tracking = False
             Else
@@ -284,9 +284,8 @@ Public Class Telescope_ASCOM_CHOSER
                 If m_Telescope Is Nothing Then
                     Try
 
-                        ' When no driver object exists, the ProgID "HUB.Telescope" is used instead
-                        ' of the stored one.
-                        m_Telescope = New ASCOM.DriverAccess.Telescope("HUB.Telescope")
+                        ' When no driver object exists, it is made again from the stored ID.
+                        m_Telescope = New ASCOM.DriverAccess.Telescope(TelescopeID)
                     Catch ex As Exception
 
                     End Try
@@ -406,7 +405,7 @@ Public Class Telescope_ASCOM_CHOSER
     ' Slew
     Public Sub Slew_To_AltAz(ByVal Alt As Double, ByVal Az As Double, ByVal Sync As Boolean)
         ' Returns silently when the driver is not connected; no message is shown.
-        If Not CBool(m_Telescope.Connected) Then
+        If m_Telescope Is Nothing OrElse Not CBool(m_Telescope.Connected) Then
             Exit Sub
         End If
 
@@ -560,7 +559,8 @@ Public Class Telescope_ASCOM_CHOSER
         Telescope_Chooser.DeviceType = "telescope"
         ' Only the stored ID changes. The current driver object is kept until the class is
         ' constructed again.
-        TelescopeID = Telescope_Chooser.Choose
+        Dim Chosen_ID As String = Telescope_Chooser.Choose(TelescopeID)
+        If Chosen_ID <> "" Then TelescopeID = Chosen_ID
     End Sub
 
     Public ReadOnly Property ObjectInfo() As String
