@@ -82,13 +82,13 @@ Public Class Telescope_ASCOM_DEVICE_HUB
 
         If (m_Telescope Is Nothing) Then Exit Sub
 
-        If (Not m_Telescope.Connected) Then Exit Sub
-
-        ' Cleared on every pass; when several reads fail, the last failing group decides which
-        ' error is reported.
-        m_errorInfo = Class_Telescope.ErrorInfo.noError
-
         Try
+
+            If (Not m_Telescope.Connected) Then Exit Sub
+
+            ' Cleared on every pass; when several reads fail, the last failing group decides which
+            ' error is reported.
+            m_errorInfo = Class_Telescope.ErrorInfo.noError
 
             Try
                 m_RightAscension = m_Telescope.RightAscension
@@ -129,10 +129,8 @@ Public Class Telescope_ASCOM_DEVICE_HUB
             End Try
 
             ' Tracking is read a second time outside the inner catch, so a failure here goes to
-            ' the outer catch and restores every field. When not tracking, Slewing is forced to
-            ' False whatever was read above.
+            ' the outer catch and restores every field.
             If Not (m_Telescope.Tracking) Then
-                m_Slewing = False
                 m_Tracking = False
             Else
                 m_Tracking = True
@@ -160,8 +158,8 @@ Public Class Telescope_ASCOM_DEVICE_HUB
             m_Old_SideOfPier = m_SideOfPier
 
         Catch ex As Exception
-            ' Only failures outside the inner Try blocks reach here (Tracking, SideOfPier,
-            ' AtPark).
+            ' Only failures outside the inner Try blocks reach here (Connected, Tracking,
+            ' SideOfPier, AtPark).
             m_errorInfo = Class_Telescope.ErrorInfo.UnexpectedError
             'In case of communication problem make position the old one and invalidate Telescope again
             m_Declination = m_Old_Dec
@@ -372,13 +370,13 @@ Public Class Telescope_ASCOM_DEVICE_HUB
     End Sub
 
     Public Sub Slew_To_AltAz(Alt As Double, Az As Double, Sync As Boolean)
-        If Not m_Telescope.Connected Then Exit Sub
+        If m_Telescope Is Nothing OrElse Not m_Telescope.Connected Then Exit Sub
         If Not m_Telescope.CanSlewAltAz Then Exit Sub
         Try
             If Sync Then
                 If m_Telescope.AtPark Then Exit Sub
                 ' Tracking is turned off before an alt-az slew and turned back on afterwards. In
-                ' the async branch it is turned back on right after the slew starts.
+                ' the async branch it is left off, since the slew is still running on return.
                 If m_Telescope.CanSetTracking Then m_Telescope.Tracking = False
                 ' The driver takes azimuth first, then altitude, which is the reverse of this
                 ' method's parameters.
@@ -389,14 +387,13 @@ Public Class Telescope_ASCOM_DEVICE_HUB
                 If m_Telescope.AtPark Then Exit Sub
                 If m_Telescope.CanSetTracking Then m_Telescope.Tracking = False
                 m_Telescope.SlewToAltAzAsync(Az, Alt)
-                If m_Telescope.CanSetTracking Then m_Telescope.Tracking = True
             End If
         Catch ex As Exception
             My_Msg_Box("SlewToAltAz - Problem with ASCOM HUB telescope driver:" & ControlChars.NewLine & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ex.Message), Microsoft.VisualBasic.MsgBoxStyle.Information, "")
         End Try
     End Sub
     Public Sub Slew_To_RaDec(Ra As Double, Dec As Double, Sync As Boolean)
-        If Not m_Telescope.Connected Then Exit Sub
+        If m_Telescope Is Nothing OrElse Not m_Telescope.Connected Then Exit Sub
         If Not m_Telescope.CanSlew Then Exit Sub
         Try
             If Sync Then
