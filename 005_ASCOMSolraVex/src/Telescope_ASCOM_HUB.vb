@@ -413,7 +413,7 @@ Partial Public Class Telescope_ASCOM_HUB
                 m_Telescope.Tracking = True
 
             Else
-                If Not m_Telescope.CanSlewAltAzAsync Then Exit Sub
+                If Not m_Telescope.CanSlewAsync Then Exit Sub
                 ' Check if parking, not slew if parking
                 If m_Telescope.AtPark Then
                     Exit Sub
