@@ -121,11 +121,9 @@ Partial Public Class Telescope_ASCOM_POTH
 
             End Try
 
-            ' Tracking is read from the driver a second time. A mount that is not tracking is
-            ' always reported as not slewing, which overrides the Slewing value read or inferred
-            ' above.
+            ' Tracking is read from the driver a second time. The Slewing value read or inferred
+            ' above is kept, since the mount can move with tracking off.
             If Not m_Telescope.Tracking Then
-                m_Slewing = False
                 m_Tracking = False
             Else
                 m_Tracking = True
@@ -331,6 +329,7 @@ Partial Public Class Telescope_ASCOM_POTH
     ''' SlewToAltAz takes azimuth first, and it requires tracking to be off during the slew.
     ''' </summary>
     Public Sub Slew_To_AltAz(ByVal Alt As Double, ByVal Az As Double, ByVal Sync As Boolean)
+        If CObj(m_Telescope) Is Nothing Then Exit Sub
         If Not m_Telescope.Connected Then Exit Sub
         Try
 
@@ -345,8 +344,7 @@ Partial Public Class Telescope_ASCOM_POTH
                 If m_Telescope.AtPark Then Exit Sub
                 m_Telescope.Tracking = False
                 m_Telescope.SlewToAltAzAsync(Az, Alt)
-                ' The async slew is still running when tracking is switched back on.
-                m_Telescope.Tracking = True
+                ' The async slew is still running here, so tracking stays off.
 
             End If
         Catch ex As Exception
@@ -359,6 +357,7 @@ Partial Public Class Telescope_ASCOM_POTH
     ''' is set both before and after the slew.
     ''' </summary>
     Public Sub Slew_To_RaDec(ByVal Ra As Double, ByVal Dec As Double, ByVal Sync As Boolean)
+        If CObj(m_Telescope) Is Nothing Then Exit Sub
         If Not m_Telescope.Connected Then Exit Sub
         Try
             If Sync Then
