@@ -71,6 +71,14 @@ Public Class Telescope_CdC
             TCP = Nothing
 
         Catch ex As Exception
+        Finally
+            If TCP IsNot Nothing Then
+                Try
+                    TCP.Close()
+                Catch
+                End Try
+                TCP = Nothing
+            End If
         End Try
         ' Any failure (no server, closed port, read error) is swallowed and yields an empty
         ' string, which callers must treat as "no answer".
@@ -298,10 +306,10 @@ Public Class Telescope_CdC
 
     Public Property UTCDate As Date
         Set(value As Date)
-            ' Ignore the request, use local time always
+            ' Ignore the request, use the computer clock always
         End Set
         Get
-            Return My.Computer.Clock.LocalTime
+            Return My.Computer.Clock.GmtTime
         End Get
     End Property
     Public Sub Site_Info_Get()
