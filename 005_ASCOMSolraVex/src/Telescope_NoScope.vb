@@ -223,8 +223,8 @@ Public Class Telescope_NoScope
 
     Public Property UTCDate() As Date
         Get
-            ' Returns the machine's local clock time. The setter ignores any value it is given.
-            Return My.Computer.Clock.LocalTime
+            ' Returns the machine's clock time in UTC. The setter ignores any value it is given.
+            Return My.Computer.Clock.GmtTime
         End Get
         Set(ByVal Value As Date)
         End Set
