@@ -482,12 +482,16 @@ Public Class Telescope_TheSkyX
             If AtPark Then
                 Exit Sub
             End If
+            m_Telescope.Asynchronous = False
             Tracking = False
             ' SlewToAzAlt takes azimuth first, the reverse of this method's parameter order.
             m_Telescope.SlewToAzAlt(Az, Alt, "")
 
             Tracking = True
         Else
+            If AtPark Then
+                Exit Sub
+            End If
             m_Telescope.Asynchronous = True
             Tracking = False
             m_Telescope.SlewToAzAlt(Az, Alt, "")
@@ -506,10 +510,12 @@ Public Class Telescope_TheSkyX
 
         If Sync Then
             If AtPark Then Exit Sub
+            m_Telescope.Asynchronous = False
             Tracking = False
             m_Telescope.SlewToRaDec(Ra, Dec, "")
             Tracking = True
         Else
+            If AtPark Then Exit Sub
             m_Telescope.Asynchronous = True
             Tracking = False
             m_Telescope.SlewToRaDec(Ra, Dec, "")
