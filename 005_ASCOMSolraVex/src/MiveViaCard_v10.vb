@@ -728,13 +728,13 @@ L2:
 
     Private ReadOnly Property Out13() As CheckState
         Get
-            Out13 = CheckState.Unchecked
+            Out13 = Out(CardIo.TOutRole.Shutter_2_Open)
         End Get
     End Property
 
     Private ReadOnly Property Out14() As CheckState
         Get
-            Out14 = CheckState.Unchecked
+            Out14 = Out(CardIo.TOutRole.Shutter_2_Close)
         End Get
     End Property
 
