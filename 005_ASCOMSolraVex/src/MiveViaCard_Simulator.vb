@@ -947,12 +947,12 @@ End Function
 
         Get
 
-            ' Reading sets ShutterIsOpening only while the open relay alone is on. Otherwise the
-            ' stored shutter state is returned unchanged, converted to CheckState.
+            ' Reading sets ShutterIsOpening only while the open relay alone is on. It returns Checked
+            ' while the stored shutter state is ShutterIsOpening, else Unchecked.
             If ((Out(CardIo.TOutRole.Shutter_1_Open) = CheckState.Checked) And (Out(CardIo.TOutRole.Shutter_1_Close) = CheckState.Unchecked)) Then
                 m_Shutter_1_State = CardIo.TShutterState.ShutterIsOpening
             End If
-            Return m_Shutter_1_State
+            Return If(m_Shutter_1_State = CardIo.TShutterState.ShutterIsOpening, CheckState.Checked, CheckState.Unchecked)
 
         End Get
         Set(ByVal value As CheckState)
@@ -974,7 +974,7 @@ End Function
             If ((Out(CardIo.TOutRole.Shutter_1_Close) = CheckState.Checked) And (Out(CardIo.TOutRole.Shutter_1_Open) = CheckState.Unchecked)) Then
                 m_Shutter_1_State = CardIo.TShutterState.ShutterIsClosing
             End If
-            Return m_Shutter_1_State
+            Return If(m_Shutter_1_State = CardIo.TShutterState.ShutterIsClosing, CheckState.Checked, CheckState.Unchecked)
 
         End Get
         Set(ByVal value As CheckState)
@@ -1093,7 +1093,7 @@ End Function
             If ((Out(CardIo.TOutRole.Shutter_2_Open) = CheckState.Checked) And (Out(CardIo.TOutRole.Shutter_2_Close) = CheckState.Unchecked)) Then
                 m_Shutter_2_State = CardIo.TShutterState.ShutterIsOpening
             End If
-            Return m_Shutter_2_State
+            Return If(m_Shutter_2_State = CardIo.TShutterState.ShutterIsOpening, CheckState.Checked, CheckState.Unchecked)
 
         End Get
 
@@ -1115,7 +1115,7 @@ End Function
             If ((Out(CardIo.TOutRole.Shutter_2_Close) = CheckState.Checked) And (Out(CardIo.TOutRole.Shutter_2_Open) = CheckState.Unchecked)) Then
                 m_Shutter_2_State = CardIo.TShutterState.ShutterIsClosing
             End If
-            Return m_Shutter_2_State
+            Return If(m_Shutter_2_State = CardIo.TShutterState.ShutterIsClosing, CheckState.Checked, CheckState.Unchecked)
 
         End Get
 
