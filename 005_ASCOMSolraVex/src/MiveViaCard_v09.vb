@@ -1420,7 +1420,7 @@ keepgoing1:
             Return If(m_Shutter_1_State = TShutterState.ShutterIsOpening, CheckState.Checked, CheckState.Unchecked)
         End Get
         Set(ByVal value As CheckState)
-            setStateOutDigitalChannel(TOutRole.Shutter_1_Close, CheckState.Checked)
+            setStateOutDigitalChannel(TOutRole.Shutter_1_Close, value)
             m_Shutter_1_State = TShutterState.ShutterIsOpening
         End Set
     End Property
@@ -1432,7 +1432,7 @@ keepgoing1:
             Return If(m_Shutter_1_State = TShutterState.ShutterIsClosing, CheckState.Checked, CheckState.Unchecked)
         End Get
         Set(ByVal value As CheckState)
-            setStateOutDigitalChannel(TOutRole.Shutter_1_Open, CheckState.Checked)
+            setStateOutDigitalChannel(TOutRole.Shutter_1_Open, value)
             m_Shutter_1_State = TShutterState.ShutterIsClosing
         End Set
     End Property
