@@ -1362,7 +1362,7 @@ Public Class MiveViaCard_v20
 
     ''' <summary>
     ''' The getter turns bits 0 to 6 of the card's event byte into settings flags. It only sets
-    ''' flags, never clears them, and returns 0.
+    ''' flags, never clears them, and returns the card's byte.
     ''' </summary>
     Public Property Shutter_AutoClose_Events() As Integer
         Get
@@ -1383,7 +1383,7 @@ Public Class MiveViaCard_v20
             If getBit(Pom, 5) = CheckState.Checked Then My.Settings.Def_Use_Card_FreeInput_Sensor = True
             'ChAutoClosingDomeBatterryLow
             If getBit(Pom, 6) = CheckState.Checked Then My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
-
+            Return Pom
         End Get
         Set(ByVal Pom As Integer)
             ' The setter ignores its argument and builds the mask from the settings. The weights 1

@@ -1404,11 +1404,10 @@ Public Class MiveViaCard_v21
     ''' <summary>
     ''' Reading copies each event bit that is set in the card into the matching preference. Bits
     ''' that are clear in the card leave preferences untouched, so reading can only turn options on.
-    ''' The value returned is always 0.
+    ''' The card's mask is returned.
     ''' </summary>
     Public Property Shutter_AutoClose_Events() As Integer
         Get
-            Dim i As Integer
             Dim events As Byte = Card.GetAutoCloseEvents(myDome.CardError.ErrorNum)
 
             If (getBit(events, 0) = CheckState.Checked) Then
@@ -1433,7 +1432,7 @@ Public Class MiveViaCard_v21
             If (getBit(events, 6) = CheckState.Checked) Then
                 My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
             End If
-            Return i
+            Return events
         End Get
         Set(ByVal value As Integer)
             ' The value passed in is ignored, and the mask is built from preferences. Bits from 1
