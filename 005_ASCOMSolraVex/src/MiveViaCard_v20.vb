@@ -588,10 +588,10 @@ Public Class MiveViaCard_v20
                 Card.SetStopTime(CardHandler, CInt((My.Settings.Def_DomeStopPause) / 4), myDome.CardError.ErrorNum)
                 ' Converts the home angle into counts measured back from a full turn. With 720
                 ' counts per turn and home at 90 degrees: 360 / 720 = 0.5 degrees per count, 90 /
-                ' 0.5 = 180 counts, 720 - 180 = 540. The result must fit in a Short (up to 32767)
+                ' 0.5 = 180 counts, 720 - 180 = 540. The result is limited to a Short (up to 32767)
                 ' for the conversion below.
                 Dim t As UInteger = CType(My.Settings.Def_DomeAzCounterFor360 - (My.Settings.Def_DomeHomePosition / (360 / My.Settings.Def_DomeAzCounterFor360)), UInteger)
-                Card.SetHomeSensorPosition(CardHandler, CType(t, Short), myDome.CardError.ErrorNum)
+                Card.SetHomeSensorPosition(CardHandler, CType(Math.Min(t, CUInt(Short.MaxValue)), Short), myDome.CardError.ErrorNum)
                 Dim Pom As Integer = CInt(IIf(My.Settings.Def_Use_Two_Shutters = True, 1, 0))
                 Card.SetShutterConfig(CardHandler, CType(Pom, UInteger), myDome.CardError.ErrorNum)
                 Pom = CInt(IIf(My.Settings.Def_Shutter_Powered_By_Cable = True, 0, 1))

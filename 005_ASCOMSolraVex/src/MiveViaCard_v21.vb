@@ -243,10 +243,10 @@ Public Class MiveViaCard_v21
                 ' The card takes the home sensor position as an impulse count measured back from
                 ' the full-turn count. With 3600 impulses per turn and home at 90°, one impulse is
                 ' 0.1°, 90° is 900 impulses, and the card gets 3600 - 900 = 2700. The home angle
-                ' must stay within 0..360 so the result is not negative, and the result must fit
-                ' in a Short (at most 32767) for the CShort below.
+                ' must stay within 0..360 so the result is not negative, and the result is limited
+                ' to a Short (at most 32767) for the CShort below.
                 Dim HomeDome As UInt32 = My.Settings.Def_DomeAzCounterFor360 - (My.Settings.Def_DomeHomePosition / (360 / My.Settings.Def_DomeAzCounterFor360))
-                Card.SetHomeSensorPosition(CShort(HomeDome), myDome.CardError.ErrorNum)
+                Card.SetHomeSensorPosition(CShort(Math.Min(HomeDome, CUInt(Short.MaxValue))), myDome.CardError.ErrorNum)
                 ' The 0 is ignored. The setter sends the shutter configuration built from
                 ' preferences.
                 Me.Shutters_Config = 0
