@@ -297,6 +297,7 @@ Public Class MiveViaCard_v21
         ' CloseDevice is skipped when no card was counted or when ErrorNum is 0x14.
         If Me.CardCounts > 0 And myDome.CardError.ErrorNum <> &H14 Then
             Card.CloseDevice(myDome.CardError.ErrorNum)
+            Me.CardCounts = 0
         End If
 
     End Sub
