@@ -82,11 +82,11 @@ Public Class Seletek_SLP_old
     Public Declare Ansi Function SLPGetLanguage Lib "slp.dll" Alias "_SLPGetLanguage@0" () As Long
     Public Declare Ansi Function SLPSerOpen Lib "slp.dll" Alias "_SLPSerOpen@4" (ByVal revno As Integer) As Integer
     Public Declare Ansi Function SLPSerClose Lib "slp.dll" Alias "_SLPSerClose@0" () As Long
-    Public Declare Ansi Function SLPSockOpen Lib "slp.dll" Alias "_SLPSockOpen@0" () As Long
+    Public Declare Ansi Function SLPSockOpen Lib "slp.dll" Alias "_SLPSockOpen@0" () As Integer
     Public Declare Ansi Function SLPSockClose Lib "slp.dll" Alias "_SLPSockClose@0" () As Long
     Public Declare Ansi Function SLPSubOpen Lib "slp.dll" Alias "_SLPSubOpen@0" () As Long
     Public Declare Ansi Function SLPSubClose Lib "slp.dll" Alias "_SLPSubClose@0" () As Long
-    Public Declare Ansi Function SLPSockSetParams Lib "slp.dll" Alias "_SLPSockSetParams@16" (ByVal remaddr As String, ByVal remport As Long, ByVal localport As Long, ByVal timeout As Long) As Long
+    Public Declare Ansi Function SLPSockSetParams Lib "slp.dll" Alias "_SLPSockSetParams@16" (ByVal remaddr As String, ByVal remport As Integer, ByVal localport As Integer, ByVal timeout As Integer) As Integer
     Public Declare Ansi Function SLPCheckSockClients Lib "slp.dll" Alias "_SLPCheckSockClients@0" () As Long
     Public Declare Ansi Function SLPCommIsUp Lib "slp.dll" Alias "_SLPCommIsUp@0" () As Long
     Public Declare Ansi Function SLPGetCommMethod Lib "slp.dll" Alias "_SLPGetCommMethod@0" () As Long
