@@ -938,15 +938,15 @@ CardInitExit:
 
     Public ReadOnly Property Shutter_2_StateTxt() As String
         Get
-            Select Case Shutter_1_State
-                Case TShutterState.ShutterUnknown : Exit Select
-                Case TShutterState.ShutterStop : Exit Select
-                Case TShutterState.ShutterIsOpening : Exit Select
-                Case TShutterState.ShutterIsClosing : Exit Select
-                Case TShutterState.ShutterIsOpen : Exit Select
-                Case TShutterState.ShutterIsClose : Exit Select
+            Select Case Me.m_Shutter_2_State
+                Case TShutterState.ShutterUnknown : Return "Shutter Error"
+                Case TShutterState.ShutterStop : Return "Stopped"
+                Case TShutterState.ShutterIsOpening : Return "Opening Now"
+                Case TShutterState.ShutterIsClosing : Return "Closing Now"
+                Case TShutterState.ShutterIsOpen : Return "Open"
+                Case TShutterState.ShutterIsClose : Return "Close"
             End Select
-            Return Me.Shutter_1_StateTxt
+            Return "Shutter Error"
         End Get
     End Property
 
@@ -1302,6 +1302,7 @@ CardInitExit:
             If getBit(CloseEvents, 4) = CheckState.Checked Then My.MySettings.Default.Def_Use_Card_PCLink_Sensor = True
             If getBit(CloseEvents, 5) = CheckState.Checked Then My.MySettings.Default.Def_Use_Card_FreeInput_Sensor = True
             If getBit(CloseEvents, 6) = CheckState.Checked Then My.MySettings.Default.Def_Use_Low_Dome_Battery_Treshold = True
+            Return CInt(CloseEvents)
         End Get
         Set(ByVal value As Integer)
 
