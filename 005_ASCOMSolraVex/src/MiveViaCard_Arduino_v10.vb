@@ -278,7 +278,7 @@ Public Class MiveViaCard_Arduino_v10
                 Low_Battery_Treshold_Shutter = My.Settings.Def_Low_Battery_Treshold_Shutter
 
                 ' Reading the property copies the card's enabled auto-close bits into the settings
-                ' and always returns 0. It only turns flags on and never clears a flag the card
+                ' and returns them. It only turns flags on and never clears a flag the card
                 ' has off.
                 Dim Auto_Close_Events As Integer = Shutter_AutoClose_Events 'Here You Can Set What will How Shutter AutoClose Code
 
@@ -322,6 +322,7 @@ Public Class MiveViaCard_Arduino_v10
 
         If CardCounts > 0 And mydome.CardError.ErrorNum <> 20 Then
             Card.CloseDevice(mydome.CardError.ErrorNum)
+            CardCounts = 0
         End If
 
     End Sub
@@ -1667,7 +1668,7 @@ Public Class MiveViaCard_Arduino_v10
         'return state
         Get
             Dim AutoCloseEvents As Byte = Card.GetAutoCloseEvents(mydome.CardError.ErrorNum)
-            Shutter_AutoClose_Events = 0
+            Shutter_AutoClose_Events = AutoCloseEvents
 
             ' Bit 0 rain, 1 cloud, 2 no power, 3 low shutter battery, 4 PC link, 5 free input, 6
             ' low dome battery. These are the same weights the setter adds.
