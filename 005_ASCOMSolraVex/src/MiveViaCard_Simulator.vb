@@ -1665,73 +1665,73 @@ End Function
         Get
             ' Reading only turns settings on for bits that are set. A clear bit leaves its setting
             ' as it was.
-            Dim TestINS As Long = m_AutoClose_Events
+            Dim events As Long = m_AutoClose_Events
 
-            If (getBit(CInt(TestINS), 0) = CheckState.Checked) Then
+            If (getBit(CInt(events), 0) = CheckState.Checked) Then
                 My.Settings.Def_Use_Card_Rain_Sensor = True
 
             End If
-            If (getBit(CInt(TestINS), 1) = CheckState.Checked) Then
+            If (getBit(CInt(events), 1) = CheckState.Checked) Then
                 My.Settings.Def_Use_Card_Cloud_Sensor = True
 
             End If
-            If (getBit(CInt(TestINS), 2) = CheckState.Checked) Then
+            If (getBit(CInt(events), 2) = CheckState.Checked) Then
                 My.Settings.Def_Use_Card_NoPower_Sensor = True
 
             End If
-            If (getBit(CInt(TestINS), 3) = CheckState.Checked) Then
+            If (getBit(CInt(events), 3) = CheckState.Checked) Then
                 My.Settings.Def_Use_Low_Shutter_Battery_Treshold = True
 
             End If
-            If (getBit(CInt(TestINS), 4) = CheckState.Checked) Then
+            If (getBit(CInt(events), 4) = CheckState.Checked) Then
                 My.Settings.Def_Use_Card_PCLink_Sensor = True
 
             End If
-            If (getBit(CInt(TestINS), 5) = CheckState.Checked) Then
+            If (getBit(CInt(events), 5) = CheckState.Checked) Then
                 My.Settings.Def_Use_Card_FreeInput_Sensor = True
 
             End If
-            If (getBit(CInt(TestINS), 6) = CheckState.Checked) Then
+            If (getBit(CInt(events), 6) = CheckState.Checked) Then
                 My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
 
             End If
 
-            Return CInt(TestINS)
+            Return CInt(events)
         End Get
 
         Set(ByVal value As Integer)
             ' The assigned value is not used; the mask is rebuilt from the current settings.
-            Dim TestINS As Integer = 0
+            Dim events As Integer = 0
 
             If My.Settings.Def_Use_Card_Rain_Sensor Then
-                TestINS += 1
+                events += 1
             End If
 
             If My.Settings.Def_Use_Card_Cloud_Sensor Then
-                TestINS += 2
+                events += 2
             End If
 
             If My.Settings.Def_Use_Card_NoPower_Sensor Then
-                TestINS += 4
+                events += 4
             End If
 
             If My.Settings.Def_Use_Low_Shutter_Battery_Treshold Then
-                TestINS += 8
+                events += 8
             End If
 
             If My.Settings.Def_Use_Card_PCLink_Sensor Then
-                TestINS += 16
+                events += 16
             End If
 
             If My.Settings.Def_Use_Card_FreeInput_Sensor Then
-                TestINS += 32
+                events += 32
             End If
 
             If My.Settings.Def_Use_Low_Dome_Battery_Treshold Then
-                TestINS += 64
+                events += 64
             End If
 
-            m_AutoClose_Events = TestINS
+            m_AutoClose_Events = events
         End Set
     End Property
 

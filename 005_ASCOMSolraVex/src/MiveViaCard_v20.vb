@@ -1366,46 +1366,46 @@ Public Class MiveViaCard_v20
     ''' </summary>
     Public Property Shutter_AutoClose_Events() As Integer
         Get
-            Dim Pom As Byte = Card.GetAutoCloseEvents(CardHandler, myDome.CardError.ErrorNum)
+            Dim events As Byte = Card.GetAutoCloseEvents(CardHandler, myDome.CardError.ErrorNum)
 
             'Setup Shutter AtoClose Events
             'ChAutoClosingRainSensor
-            If getBit(Pom, 0) = CheckState.Checked Then My.Settings.Def_Use_Card_Rain_Sensor = True
+            If getBit(events, 0) = CheckState.Checked Then My.Settings.Def_Use_Card_Rain_Sensor = True
             'ChAutoClosingCloseSensor
-            If getBit(Pom, 1) = CheckState.Checked Then My.Settings.Def_Use_Card_Cloud_Sensor = True
+            If getBit(events, 1) = CheckState.Checked Then My.Settings.Def_Use_Card_Cloud_Sensor = True
             'ChAutoClosingNoPower
-            If getBit(Pom, 2) = CheckState.Checked Then My.Settings.Def_Use_Card_NoPower_Sensor = True
+            If getBit(events, 2) = CheckState.Checked Then My.Settings.Def_Use_Card_NoPower_Sensor = True
             'ChAutoClosingLowBattery
-            If getBit(Pom, 3) = CheckState.Checked Then My.Settings.Def_Use_Low_Shutter_Battery_Treshold = True
+            If getBit(events, 3) = CheckState.Checked Then My.Settings.Def_Use_Low_Shutter_Battery_Treshold = True
             'ChAutoClosingPCLink
-            If getBit(Pom, 4) = CheckState.Checked Then My.Settings.Def_Use_Card_PCLink_Sensor = True
+            If getBit(events, 4) = CheckState.Checked Then My.Settings.Def_Use_Card_PCLink_Sensor = True
             'ChAutoFreeInput
-            If getBit(Pom, 5) = CheckState.Checked Then My.Settings.Def_Use_Card_FreeInput_Sensor = True
+            If getBit(events, 5) = CheckState.Checked Then My.Settings.Def_Use_Card_FreeInput_Sensor = True
             'ChAutoClosingDomeBatterryLow
-            If getBit(Pom, 6) = CheckState.Checked Then My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
-            Return Pom
+            If getBit(events, 6) = CheckState.Checked Then My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
+            Return events
         End Get
-        Set(ByVal Pom As Integer)
+        Set(ByVal value As Integer)
             ' The setter ignores its argument and builds the mask from the settings. The weights 1
             ' to 64 match bits 0 to 6 in the getter. Rain, no-power and PC link give 1 + 4 + 16 =
             ' 21.
-            Dim Vysledek As Integer = 0
+            Dim events As Integer = 0
             'Setup Shutter AtoClose Events
             'ChAutoClosingRainSensor
-            If My.Settings.Def_Use_Card_Rain_Sensor = True Then Vysledek = Vysledek + 1
+            If My.Settings.Def_Use_Card_Rain_Sensor = True Then events = events + 1
             'ChAutoClosingCloseSensor
-            If My.Settings.Def_Use_Card_Cloud_Sensor = True Then Vysledek = Vysledek + 2
+            If My.Settings.Def_Use_Card_Cloud_Sensor = True Then events = events + 2
             'ChAutoClosingNoPower
-            If My.Settings.Def_Use_Card_NoPower_Sensor = True Then Vysledek = Vysledek + 4
+            If My.Settings.Def_Use_Card_NoPower_Sensor = True Then events = events + 4
             'ChAutoClosingLowBattery
-            If My.Settings.Def_Use_Low_Shutter_Battery_Treshold = True Then Vysledek = Vysledek + 8
+            If My.Settings.Def_Use_Low_Shutter_Battery_Treshold = True Then events = events + 8
             'ChAutoClosingPCLink
-            If My.Settings.Def_Use_Card_PCLink_Sensor = True Then Vysledek = Vysledek + 16
+            If My.Settings.Def_Use_Card_PCLink_Sensor = True Then events = events + 16
             'ChAutoFreeInput
-            If My.Settings.Def_Use_Card_FreeInput_Sensor = True Then Vysledek = Vysledek + 32
+            If My.Settings.Def_Use_Card_FreeInput_Sensor = True Then events = events + 32
             'ChAutoClosingDomeBatterryLow
-            If My.Settings.Def_Use_Low_Dome_Battery_Treshold = True Then Vysledek = Vysledek + 64
-            Card.SetAutoCloseEvents(CardHandler, CUInt(Vysledek), myDome.CardError.ErrorNum)
+            If My.Settings.Def_Use_Low_Dome_Battery_Treshold = True Then events = events + 64
+            Card.SetAutoCloseEvents(CardHandler, CUInt(events), myDome.CardError.ErrorNum)
         End Set
     End Property
 
