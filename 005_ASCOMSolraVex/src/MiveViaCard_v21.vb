@@ -876,11 +876,11 @@ Public Class MiveViaCard_v21
     ''' </summary>
     Public Property DomeRotateCCW() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.RotateCCW) = CheckState.Checked And Me.Out(CardIo.TOutRole.RotateCW) = CheckState.Unchecked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.RotateCCW, value)
@@ -890,11 +890,11 @@ Public Class MiveViaCard_v21
 
     Public Property DomeRotateCW() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.RotateCW) = CheckState.Checked And Me.Out(CardIo.TOutRole.RotateCCW) = CheckState.Unchecked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.RotateCW, value)
@@ -905,12 +905,12 @@ Public Class MiveViaCard_v21
     ''' </summary>
     Public Property DomeStop() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.RotateCCW) = CheckState.Unchecked And Me.Out(CardIo.TOutRole.RotateCW) = CheckState.Unchecked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
 
         Set(ByVal value As System.Windows.Forms.CheckState)
@@ -996,12 +996,12 @@ Public Class MiveViaCard_v21
 
     Public Property Shutter_1_Open() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Shutter_1_Open) = CheckState.Checked And Me.Out(CardIo.TOutRole.Shutter_1_Close) = CheckState.Unchecked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Shutter_1_Open, value)
@@ -1010,12 +1010,12 @@ Public Class MiveViaCard_v21
 
     Public Property Shutter_1_Close() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Shutter_1_Open) = CheckState.Unchecked And Me.Out(CardIo.TOutRole.Shutter_1_Close) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Shutter_1_Close, value)
@@ -1027,12 +1027,12 @@ Public Class MiveViaCard_v21
     ''' </summary>
     Public Property Shutter_1_Stop() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Shutter_1_Open) = CheckState.Unchecked And Me.Out(CardIo.TOutRole.Shutter_1_Close) = CheckState.Unchecked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Shutter_1_Close, CheckState.Unchecked)
@@ -1092,12 +1092,12 @@ Public Class MiveViaCard_v21
 
     Public Property Shutter_2_Open() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Shutter_2_Open) = CheckState.Checked And Me.Out(CardIo.TOutRole.Shutter_2_Close) = CheckState.Unchecked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Shutter_2_Open, value)
@@ -1106,12 +1106,12 @@ Public Class MiveViaCard_v21
 
     Public Property Shutter_2_Close() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Shutter_2_Open) = CheckState.Unchecked And Me.Out(CardIo.TOutRole.Shutter_2_Close) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Shutter_2_Close, value)
@@ -1123,12 +1123,12 @@ Public Class MiveViaCard_v21
     ''' </summary>
     Public Property Shutter_2_Stop() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Shutter_2_Open) = CheckState.Unchecked And Me.Out(CardIo.TOutRole.Shutter_2_Close) = CheckState.Unchecked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             CardClearDigitalChannel(CardIo.TOutRole.Shutter_2_Open)
@@ -1141,12 +1141,12 @@ Public Class MiveViaCard_v21
 
     Public Property TelescopeOnOff() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.TelescopeOnOff) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.TelescopeOnOff, value)
@@ -1155,12 +1155,12 @@ Public Class MiveViaCard_v21
 
     Public Property CCDOnOff() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.CCDOnOff) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.CCDOnOff, value)
@@ -1170,12 +1170,12 @@ Public Class MiveViaCard_v21
     Public Property LightOnOff() As System.Windows.Forms.CheckState
 
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.LightOnOff) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.LightOnOff, value)
@@ -1184,12 +1184,12 @@ Public Class MiveViaCard_v21
     Public Property FanOnOff() As System.Windows.Forms.CheckState
 
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.FanOnOff) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.FanOnOff, value)
@@ -1198,12 +1198,12 @@ Public Class MiveViaCard_v21
     Public Property REL1_OnOff() As System.Windows.Forms.CheckState
 
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Rel1) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Rel1, value)
@@ -1213,12 +1213,12 @@ Public Class MiveViaCard_v21
     Public Property REL2_OnOff() As System.Windows.Forms.CheckState
 
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Rel2) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Rel2, value)
@@ -1227,12 +1227,12 @@ Public Class MiveViaCard_v21
     Public Property REL3_OnOff() As System.Windows.Forms.CheckState
 
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Rel3) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Rel3, value)
@@ -1241,12 +1241,12 @@ Public Class MiveViaCard_v21
     Public Property REL4_OnOff() As System.Windows.Forms.CheckState
 
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Rel4) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Rel4, value)
@@ -1255,12 +1255,12 @@ Public Class MiveViaCard_v21
 
     Public Property Shift() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.Shift) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.Shift, value)
@@ -1270,12 +1270,12 @@ Public Class MiveViaCard_v21
 
     Public Property ScopeSync() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.ScopeSync) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.ScopeSync, value)
@@ -1284,12 +1284,12 @@ Public Class MiveViaCard_v21
 
     Public Property WindSync() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.WindSync) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.WindSync, value)
@@ -1297,12 +1297,12 @@ Public Class MiveViaCard_v21
     End Property
     Public Property WeatherProtect() As System.Windows.Forms.CheckState
         Get
-            Dim ll = CheckState.Unchecked
+            Dim result = CheckState.Unchecked
             If Me.Out(CardIo.TOutRole.WeatherProtect) = CheckState.Checked Then
-                ll = CheckState.Checked
+                result = CheckState.Checked
             End If
 
-            Return ll
+            Return result
         End Get
         Set(ByVal value As System.Windows.Forms.CheckState)
             setStateOutDigitalChannel(CardIo.TOutRole.WeatherProtect, value)
