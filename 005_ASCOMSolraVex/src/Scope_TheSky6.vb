@@ -355,6 +355,7 @@ Public Class Telescope_TheSky6
 
         Else
 
+            If AtPark = True Then Exit Sub
             m_Telescope.Asynchronous = True
             Tracking = False
             m_Telescope.SlewToAzAlt(Az, Alt, "")
@@ -379,6 +380,7 @@ Public Class Telescope_TheSky6
 
         Else
 
+            If AtPark = True Then Exit Sub
             m_Telescope.Asynchronous = True
             Tracking = False
             m_Telescope.SlewToRaDec(Ra, Dec, "")
