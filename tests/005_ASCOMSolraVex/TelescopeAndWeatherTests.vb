@@ -97,6 +97,39 @@ Public Class TelescopeAndWeatherTests
         Reload()
     End Sub
 
+    ' TheSky6 and TheSkyX on the TheSky stand-in: a synchronous slew after an asynchronous one waits for the mount.
+    <Fact>
+    Public Sub TheSkyScopesWaitForASynchronousSlewAfterAnAsynchronousOne()
+        For Each x As Object In {New Telescope_TheSky6, New Telescope_TheSkyX}
+            x.Get_Telescope_Status()
+            Dim ra As Double = x.Position_RightAscension, dec As Double = x.Position_Declination, d = If(dec > 0, -10, 10)
+            x.Slew_To_RaDec(ra, dec + 2 * d, False)
+            x.Slew_To_RaDec(ra, dec + d, True)
+            Assert.False(x.Slewing)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ParkedTheSkyScopesIgnoreAnAsynchronousSlew()
+        For Each x As Object In {New Telescope_TheSky6, New Telescope_TheSkyX}
+            x.Park = True
+            x.Get_Telescope_Status()
+            x.Slew_To_RaDec(x.Position_RightAscension, 80, False)
+            Assert.False(x.Slewing)
+            x.Park = False
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FileTelescopeSlewsWhileItsPositionChanges()
+        If G("m_Weather") Is Nothing Then Md.GetField("m_Weather", Fl).SetValue(Nothing, New Weather)
+        Dim st = String.Join(vbCrLf, {"[Telescope]", "Alt=10", "Az=20", "SideOfPier=0", "Slewing=False", "AtPark=False", "Dec=2", "Ra="})
+        Dim t As New Telescope_FileSystem(F("scope.txt", st & "1"))
+        F("scope.txt", st & "3")
+        t.Get_Telescope_Status()
+        Assert.True(t.Slewing)
+    End Sub
+
     <Fact>
     Public Sub DomeFollowsTheTelescopeByGeometryAndByMapPoints()
         Dim lines As New List(Of String), n = 0
