@@ -34,7 +34,7 @@ Public Class Telescope_CdC
     Dim m_Old_Tracking As Boolean = False
     Dim m_Old_SideOfPier As ASCOM.DeviceInterface.PierSide = PierSide.pierUnknown
 
-    Dim m_CdC_Socket As Long = My.Settings.Def_Telescope_IP_Port_For_CdC
+    Dim m_CdC_Port As Long = My.Settings.Def_Telescope_IP_Port_For_CdC
 
     Dim m_errorInfo As Class_Telescope.ErrorInfo
 
@@ -47,14 +47,14 @@ Public Class Telescope_CdC
     ''' <summary>
     ''' Send a command to CdC socket interface, get result and return it
     ''' </summary>
-    Private Function Cdc_Command(ByVal Socket As Long, ByVal Command As String, ByVal Parameter As String) As String
+    Private Function Cdc_Command(ByVal Port As Long, ByVal Command As String, ByVal Parameter As String) As String
         Dim result As String = ""
         Dim TCP As Object
         Try
             ' Each command opens its own connection and closes it afterwards, so no socket state
             ' carries over between calls.
             TCP = CreateObject("Socket.TCP")
-            TCP.Host = "localhost:" & CStr(Socket).Trim
+            TCP.Host = "localhost:" & CStr(Port).Trim
             TCP.open()
             ' The first line the server sends on connect is read and dropped so that the next read
             ' is the reply to the command, not the greeting.
@@ -86,12 +86,10 @@ Public Class Telescope_CdC
     End Function
     Private Property CdC_Site_Info() As String
         Get
-            Dim Result As String
-            Result = Cdc_Command(m_CdC_Socket, "GETOBS", "")
-            Return Result
+            Return Cdc_Command(m_CdC_Port, "GETOBS", "")
         End Get
         Set(ByVal SiteInfo As String)
-            Cdc_Command(m_CdC_Socket, "SETOBS", SiteInfo)
+            Cdc_Command(m_CdC_Port, "SETOBS", SiteInfo)
         End Set
     End Property
 
@@ -105,7 +103,7 @@ Public Class Telescope_CdC
             Dim Ra_string As String
             Dim Dec_string As String
 
-            Result = Cdc_Command(m_CdC_Socket, "GETSCOPERADEC", "")
+            Result = Cdc_Command(m_CdC_Port, "GETSCOPERADEC", "")
             ' The reply is expected as "RA DEC", split at the first space. An empty reply gives -1
             ' here, so the Substring throws and the catch below keeps the last good values.
             Dim SepIndex As Integer = Result.IndexOf(" ")
