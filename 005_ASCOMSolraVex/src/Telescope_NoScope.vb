@@ -76,9 +76,8 @@ Public Class Telescope_NoScope
         m_Declination = 0.0#
         m_Altitude = 0.0#
         m_Azimuth = 0.0#
-        ' -1 is PierSide.pierUnknown. Without this the field would keep its default of 0, which
-        ' reads as pierEast.
-        m_SideOfPier = -1
+        ' Without this the field would keep its default of 0, which reads as pierEast.
+        m_SideOfPier = PierSide.pierUnknown
         m_Slewing = False
         m_AtPark = False
     End Sub
