@@ -37,7 +37,7 @@ Public Class Telescope_TheSkyX
     ''' <summary>
     ''' Mount orientation
     ''' </summary>
-    Private m_SideOfPier As ASCOM.DeviceInterface.PierSide = -1
+    Private m_SideOfPier As ASCOM.DeviceInterface.PierSide = ASCOM.DeviceInterface.PierSide.pierUnknown
 
     ''' <summary>
     ''' Telescope Slewing status
@@ -70,7 +70,7 @@ Public Class Telescope_TheSkyX
     Private m_Connected As Boolean = False
 
     ''' <summary>
-    ''' The m_Old_* fields below hold the last complete status read. PierSide -1 means unknown
+    ''' The m_Old_* fields below hold the last complete status read. PierSide is pierUnknown
     ''' until the first read.
     ''' </summary>
     Private m_CanGetSideOfPier As Boolean = False
@@ -90,7 +90,7 @@ Public Class Telescope_TheSkyX
     Private m_Old_AtPark As Boolean = False
     Private m_Old_Slewing As Boolean = False
     Private m_Old_Tracking As Boolean = False
-    Private m_Old_SideOfPier As ASCOM.DeviceInterface.PierSide = -1
+    Private m_Old_SideOfPier As ASCOM.DeviceInterface.PierSide = ASCOM.DeviceInterface.PierSide.pierUnknown
 
     ''' <summary>
     ''' Error Info
@@ -159,8 +159,7 @@ Public Class Telescope_TheSkyX
     ByVal Declination, _
     ByVal RightAscension)
 
-        Dim res = Math.Round(Old_Dec, 4) <> Math.Round(Declination, 4) Or Math.Round(Old_Ra, 4) <> Math.Round(RightAscension, 4)
-        Return res
+        Return Math.Round(Old_Dec, 4) <> Math.Round(Declination, 4) Or Math.Round(Old_Ra, 4) <> Math.Round(RightAscension, 4)
 
     End Function
 
@@ -200,9 +199,9 @@ Public Class Telescope_TheSkyX
                 Catch ex As Exception
 
                 End Try
-                m_SideOfPier = -1
+                m_SideOfPier = ASCOM.DeviceInterface.PierSide.pierUnknown
                 ' The command result is cast to PierSide. If the call throws, the outer Catch
-                ' puts back the last good snapshot and sets UnexpectedError, so -1 is never
+                ' puts back the last good snapshot and sets UnexpectedError, so pierUnknown is never
                 ' left behind.
                 m_SideOfPier = m_Telescope.DoCommand(11, "")
 
@@ -594,14 +593,14 @@ Public Class Telescope_TheSkyX
 
         ' A new chart object is created for each call and released at the end. Errors are not
         ' caught and reach the caller.
-        Dim SkyChartprecess As THESKYXADAPTORLib.StarChart6
-        SkyChartprecess = New THESKYXADAPTORLib.StarChart6
-        m_site_Latitude = SkyChartprecess.DocumentProperty(SkDocumentProperty.skDocProp_Latitude)
+        Dim SkyChart As THESKYXADAPTORLib.StarChart6
+        SkyChart = New THESKYXADAPTORLib.StarChart6
+        m_site_Latitude = SkyChart.DocumentProperty(SkDocumentProperty.skDocProp_Latitude)
         ' Longitude is negated on read and again on write in Site_Info_Set. For example, a
         ' value of 10 in TheSkyX becomes -10 here and is written back as 10.
-        m_site_Longitude = (-1) * SkyChartprecess.DocumentProperty(SkDocumentProperty.skDocProp_Longitude)
-        m_site_Elevation = SkyChartprecess.DocumentProperty(SkDocumentProperty.skDocProp_ElevationInMeters)
-        SkyChartprecess = Nothing
+        m_site_Longitude = (-1) * SkyChart.DocumentProperty(SkDocumentProperty.skDocProp_Longitude)
+        m_site_Elevation = SkyChart.DocumentProperty(SkDocumentProperty.skDocProp_ElevationInMeters)
+        SkyChart = Nothing
 
     End Sub
 
@@ -610,13 +609,13 @@ Public Class Telescope_TheSkyX
     ByVal Site_Longitude, _
     ByVal Site_Latitude)
 
-        Dim SkyChartprecess As THESKYXADAPTORLib.StarChart6
-        SkyChartprecess = New THESKYXADAPTORLib.StarChart6
+        Dim SkyChart As THESKYXADAPTORLib.StarChart6
+        SkyChart = New THESKYXADAPTORLib.StarChart6
 
-        SkyChartprecess.DocumentProperty(SkDocumentProperty.skDocProp_Latitude) = Site_Latitude
-        SkyChartprecess.DocumentProperty(SkDocumentProperty.skDocProp_Longitude) = (-1) * Site_Longitude
-        SkyChartprecess.DocumentProperty(SkDocumentProperty.skDocProp_ElevationInMeters) = Site_Elevation
-        SkyChartprecess = Nothing
+        SkyChart.DocumentProperty(SkDocumentProperty.skDocProp_Latitude) = Site_Latitude
+        SkyChart.DocumentProperty(SkDocumentProperty.skDocProp_Longitude) = (-1) * Site_Longitude
+        SkyChart.DocumentProperty(SkDocumentProperty.skDocProp_ElevationInMeters) = Site_Elevation
+        SkyChart = Nothing
 
     End Sub
 
