@@ -555,8 +555,6 @@ Public Class Telescope_FileSystem
     End Property
     Public Sub FileSystem_Get_Telescope_Status()
         ' Use file system to read the Telescope status
-        Dim Temp_Text = ""
-
         m_errorInfo = Class_Telescope.ErrorInfo.noError
         Try
             m_RightAscension = My_CDbl(m_Weather.ReadINI("Telescope", "Ra", m_Telescope_StatusFileName), "TempDecimal", "TempGroup")
