@@ -293,14 +293,14 @@ Partial Public Class MiveViaMain
         ' or the placeholder set after a folder error.
         Try
             Dim my_img As Bitmap
-            Dim img_sorce As System.Drawing.Image
+            Dim img_source As System.Drawing.Image
             ' The file is drawn into a new Bitmap and then disposed, because Image.FromFile keeps
             ' the file locked while the image lives. Without this, the next cycle could not delete
             ' CurrentSky.jpg.
-            img_sorce = Image.FromFile(AllSkyDestination_FName)
-            my_img = New Bitmap(img_sorce)
+            img_source = Image.FromFile(AllSkyDestination_FName)
+            my_img = New Bitmap(img_source)
             PictureBox_CurrentSkyImage.Image = my_img
-            img_sorce.Dispose()
+            img_source.Dispose()
             GC.Collect()
         Catch ex As Exception
         End Try
@@ -467,7 +467,7 @@ Partial Public Class MiveViaMain
         Dim temp As Object = sender.name.replace("_", " ")
         temp = temp.replace("Button", "")
 
-        My_Quick_Help_Window(temp, st.ToString, Me)
+        My_Quick_Help_Window(temp, st, Me)
     End Sub
 
     Public Sub Display_Tips_Off(ByVal sender As Object, ByVal e As System.EventArgs)
