@@ -156,10 +156,7 @@ Partial Module Dome_TopLevel_Command
     ''' </summary>
     Public Function Relay_To_Name(ByVal Relay As CardIo.TOutRole) As String
 
-        Dim n As String
-        n = System.Enum.GetName(GetType(CardIo.TOutRole), Relay)
-
-        Return n
+        Return System.Enum.GetName(GetType(CardIo.TOutRole), Relay)
     End Function
     ''' <summary>
     ''' Reverse of Relay_To_Name, using an exact, case-sensitive name match. An unmatched name
