@@ -267,6 +267,9 @@ Public Class Class_DomeMapPoints
 
         MapPoints.Clear()
 
+        m_NumberOfPoints_Normal = 0
+        m_NumberOfPoints_Oposite = 0
+
         Randomize()
 
         pertika = 0
@@ -326,6 +329,9 @@ Public Class Class_DomeMapPoints
         Dim CumulusAlt As Double
 
         MapPoints.Clear()
+
+        m_NumberOfPoints_Normal = 0
+        m_NumberOfPoints_Oposite = 0
 
         Dim SynchronFlag As Boolean
         SynchronFlag = My.Settings.Def_MapPoint_UseMapPoint
