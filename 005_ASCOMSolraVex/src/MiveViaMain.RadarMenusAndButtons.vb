@@ -418,22 +418,22 @@ Partial Public Class MiveViaMain
     End Sub
 
     Private Sub ToolStripMenuItem_Scripts_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem_Scripts.Click
-        Dim FileNameLocation As String = My.Computer.FileSystem.GetParentPath(CurDir())
+        Dim FileNameLocation As String = App_Root_Directory
         FileNameLocation = FileNameLocation + "\Doc\Scripts_Guide_5.5.21_ENG.pdf"
 
         Process.Start(FileNameLocation)
     End Sub
 
     Private Sub ToolStripMenuItem_MapPoint_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem_MapPoint.Click
-        Dim FileNameLocation As String = My.Computer.FileSystem.GetParentPath(CurDir())
+        Dim FileNameLocation As String = App_Root_Directory
         FileNameLocation = FileNameLocation + "\Doc\MapPoint_EN.pdf"
 
         Process.Start(FileNameLocation)
     End Sub
 
     Private Sub VersionHistoryToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VersionHistoryToolStripMenuItem.Click
-        ' Version.txt is read from the current directory itself, not from its parent.
-        Dim FileNameLocation As String = CurDir()
+        ' Version.txt is read from the program's own folder, not from App_Root_Directory above it.
+        Dim FileNameLocation As String = My.Application.Info.DirectoryPath
 
         FileNameLocation = FileNameLocation + "\Version.txt"
 
