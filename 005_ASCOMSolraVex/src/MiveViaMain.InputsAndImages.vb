@@ -252,6 +252,7 @@ Partial Public Class MiveViaMain
             End Select
         End If
 
+        g.Dispose()
         ' The same bitmap is returned and set as the picture box image, so both refer to one
         ' object.
         Draw_SkyCondition = bm
