@@ -340,14 +340,16 @@ Partial Public Class MiveViaMain
 
         ' All four pictures are redrawn on every refresh, after the state fields above have
         ' been updated.
-        ' The radar picture shown so far is released once the new one has replaced it.
-        Dim old_radar As Image = image_radar
+        ' The pictures shown so far are released once the new ones have replaced them.
+        Dim old_images() As Image = {image_radar, image_DomeImage, image_ShutterLink, image_SkyCondition, image_SkyCondition_Small}
         image_radar = Draw_Dome_Radar(PictureBox_Radar)
-        If old_radar IsNot Nothing Then old_radar.Dispose()
         image_DomeImage = Draw_Dome_State(PictureBox_DomeImage)
         image_ShutterLink = Draw_Shutter_Link(PictureBox_ShutterLink)
         image_SkyCondition = Draw_SkyCondition(PictureBox_SkyCondition)
         image_SkyCondition_Small = Draw_SkyCondition(PictureBox_SkyCondition_Small)
+        For Each old_image As Image In old_images
+            If old_image IsNot Nothing Then old_image.Dispose()
+        Next
 
         ' The shutter link watchdog runs last, once per refresh.
         Shutter_Link_WathDog()
