@@ -89,9 +89,6 @@ Module Img_Processor
 
         End If
 
-        Dim heightSize As Single = thHeight / iHeight
-        Dim widthSize As Single = thWidth / iWidth
-
         Dim bitm As New Bitmap(thWidth, thHeight, PixelFormat.Format24bppRgb)
 
         Dim g As Graphics = Graphics.FromImage(bitm)
@@ -190,8 +187,6 @@ Module Img_Processor
 
         End If
 
-        Dim heightSize As Single = thHeight / iHeight
-        Dim widthSize As Single = thWidth / iWidth
         Dim bitm As New Bitmap(thWidth, thHeight, PixelFormat.Format24bppRgb)
 
         Dim g As Graphics = Graphics.FromImage(bitm)
@@ -209,8 +204,6 @@ Module Img_Processor
             g.DrawImage(img, 0, 0, thWidth, thHeight)
 
         End If
-
-        thCaption = thCaption
 
         If thCaption <> "" Then
             Dim aFont As New Font("Tahoma", 8, FontStyle.Bold)
