@@ -49,7 +49,7 @@ Partial Public Class MiveViaMain
         ' The shutter colour fills the 40 degree slot that starts at -110 + DomeAz, which puts it
         ' at DomeAz +/- 20 with north at the top.
         Dim DomeShutterBrush As Brush = Brushes.LightSteelBlue
-        Dim DomeRectangleBrush As Font = New Font("Arial", 7, FontStyle.Regular)
+        Dim MapLetterFont As Font = New Font("Arial", 7, FontStyle.Regular)
         Dim DomeLetterBrush As Brush = Brushes.Black
 
         Dim MapLeterColor As Brush = Brushes.Maroon
@@ -98,19 +98,19 @@ Partial Public Class MiveViaMain
 
 
         'write the angle 
-        Dim xDummy As Integer
-        xDummy = 0
+        Dim AngleTextShift As Integer
+        AngleTextShift = 0
         ' This shifts the text left by 3 px for each character after the first, to roughly centre
         ' it. For example, "-180" gives 9, so x = CenterX - 14.
-        xDummy = (m_DomeRotateCounter.ToString().Length - 1) * 3
+        AngleTextShift = (m_DomeRotateCounter.ToString().Length - 1) * 3
         Using AngleFont As New Font("Arial", 8, FontStyle.Bold)
-            Graphic.DrawString(m_DomeRotateCounter.ToString(), AngleFont, DomeLetterBrush, CInt(CenterX - xDummy - 5), 12)
+            Graphic.DrawString(m_DomeRotateCounter.ToString(), AngleFont, DomeLetterBrush, CInt(CenterX - AngleTextShift - 5), 12)
         End Using
-        Graphic.DrawString("W", DomeRectangleBrush, MapLeterColor, 5, CInt(CenterY - 5))
+        Graphic.DrawString("W", MapLetterFont, MapLeterColor, 5, CInt(CenterY - 5))
         ' The offsets of 13 and 16 px keep the E and S letters inside the outer ring.
-        Graphic.DrawString("E", DomeRectangleBrush, MapLeterColor, Width - 13, CInt(CenterY - 5))
-        Graphic.DrawString("N", DomeRectangleBrush, MapLeterColor, CInt(CenterX - 5), 4)
-        Graphic.DrawString("S", DomeRectangleBrush, MapLeterColor, CInt(CenterX - 5), Height - 16)
+        Graphic.DrawString("E", MapLetterFont, MapLeterColor, Width - 13, CInt(CenterY - 5))
+        Graphic.DrawString("N", MapLetterFont, MapLeterColor, CInt(CenterX - 5), 4)
+        Graphic.DrawString("S", MapLetterFont, MapLeterColor, CInt(CenterX - 5), Height - 16)
 
         ' Draw outline On The Form
         Dim RingPen As New Pen(Color.LightGray, 3)
@@ -178,7 +178,7 @@ Partial Public Class MiveViaMain
         Next X
 
 
-        DomeRectangleBrush.Dispose()
+        MapLetterFont.Dispose()
         RingPen.Dispose()
         TickPen.Dispose()
         Graphic.Dispose()
