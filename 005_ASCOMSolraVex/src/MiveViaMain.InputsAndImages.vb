@@ -234,8 +234,6 @@ Partial Public Class MiveViaMain
         ' images blend onto it.
         Dim bm As New Bitmap(PictureBox.Width, PictureBox.Height, Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(bm)
-        Dim lastX As Integer = 0
-        Dim lastY As Integer = 0
 
         g.Clear(Color.White)
 
@@ -264,8 +262,6 @@ Partial Public Class MiveViaMain
     Private Function Draw_Shutter_Link(PictureBox As PictureBox) As Image
         Dim bm As New Bitmap(PictureBox.Width, PictureBox.Height, Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(bm)
-        Dim lastX As Integer = 0
-        Dim lastY As Integer = 0
 
         g.Clear(Color.White)
 
@@ -279,7 +275,6 @@ Partial Public Class MiveViaMain
         Dim R As Byte = MyColor.R
         Dim Gr As Byte = MyColor.G
         Dim B As Byte = MyColor.B
-        Dim AL As Byte = MyColor.A
 
         Dim Link_Value As Integer = 0
 
@@ -356,8 +351,6 @@ Partial Public Class MiveViaMain
     Public Function Draw_Dome_State(PictureBox As PictureBox) As Image
         Dim bm As New Bitmap(PictureBox.Width, PictureBox.Height, Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(bm)
-        Dim lastX As Integer = 0
-        Dim lastY As Integer = 0
 
         g.Clear(Color.White)
 
