@@ -153,7 +153,7 @@ Public Class Class_DomeMapPoints
 
         ' Load points to MapPoints variable
         Dim sr As System.IO.StreamReader
-        Dim S As String, sgn As Double
+        Dim S As String
 
         MapPoints.Clear()
 
@@ -167,14 +167,13 @@ Public Class Class_DomeMapPoints
             S = sr.ReadLine
             ' Field order must match Save: counter, T_az, T_alt, D_az, D_alt, status, pier
             ' flip. The counter is read only into EventCode.
-            sgn = ConvertNumber(ReadNextNumber(S))
-            EventCode = sgn
+            EventCode = ConvertNumber(ReadNextNumber(S))
 
             Dim t_az As Double = ConvertNumber(ReadNextNumber(S))
             Dim t_alt As Double = ConvertNumber(ReadNextNumber(S))
             Dim d_az As Double = ConvertNumber(ReadNextNumber(S))
             Dim d_alt As Double = ConvertNumber(ReadNextNumber(S))
-            Dim serial As Double = ConvertNumber(ReadNextNumber(S))
+            Dim point_status As Double = ConvertNumber(ReadNextNumber(S))
             Dim PierFlip As Double = ConvertNumber(ReadNextNumber(S))
 
             Dim point As New DomeMapPoint_Org.Point
@@ -190,7 +189,7 @@ Public Class Class_DomeMapPoints
 
             point.D_az = d_az
             point.D_alt = d_alt
-            point.status = serial
+            point.status = point_status
             MapPoints.Add(point)
             point = Nothing
         Loop
@@ -341,13 +340,12 @@ Public Class Class_DomeMapPoints
         If Not Global_Telescope Is Nothing Then
             Dim SiteLat As Double = Global_Telescope.Site_Latitude
 
-            Dim T_az_Gr_Num, T_az_gradus As Double
+            Dim T_az_gradus As Double
             Dim T_Alt_gradus As Double
 
-            T_az_Gr_Num = GridAz
             ' Dome altitude is taken equal to telescope altitude; only the azimuth is
             ' computed.
-            For T_az_gradus = 0 To 360 Step T_az_Gr_Num
+            For T_az_gradus = 0 To 360 Step GridAz
                 For T_Alt_gradus = 0 To 90 Step GridAlt
                     CumulusAz = T_az_gradus
                     CumulusAlt = T_Alt_gradus
