@@ -203,6 +203,25 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' A thermometer switched off while the window runs (as the settings window does) leaves the sensor grid.
+    <Fact>
+    Public Sub SensorGridDropsTheRowOfADisabledThermometer()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim thermometers = CType(Top("th").thermometers, IEnumerable(Of Object)).ToList()
+                Dim show = Sub()
+                               Pump(6, Function() Not CBool(Top("th").ReadData_InProgress))
+                               window.GetType().GetMethod("Display_InternalSensors").Invoke(window, Nothing)
+                           End Sub
+                thermometers(0).Enabled = True : thermometers(1).Enabled = True
+                show()
+                thermometers(0).Enabled = False
+                show()
+                Assert.Equal(thermometers.Where(Function(t) t.Enabled).Select(Function(t) CStr(t.Name)),
+                             CType(Ctl("DataGridView_Sensors"), DataGridView).Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
+            End Sub)
+    End Sub
+
     ' The size button cycles full, interface only and small; the topmost button toggles and is kept.
     <Fact>
     Public Sub WindowSizeAndTopmostCycle()
