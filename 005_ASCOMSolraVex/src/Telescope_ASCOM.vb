@@ -116,13 +116,6 @@ Public Class Telescope_ASCOM
             Catch ex As Exception
                 m_errorInfo = ErrorInfo.BadTracking
             End Try
-            ' If is not tracking is not slewing
-            If m_Tracking = False Then
-                m_Slewing = False
-                m_Tracking = False
-            Else
-                m_Tracking = True
-            End If
             ' Get Side of pier. Only Ececk if implemented
             If CanGetSideOfPier Then
                 m_SideOfPier = m_Telescope.SideOfPier

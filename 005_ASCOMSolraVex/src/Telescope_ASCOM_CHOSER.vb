@@ -174,17 +174,6 @@ Public Class Telescope_ASCOM_CHOSER
                 m_errorInfo = ErrorInfo.BadTracking
             End Try
 
-
-            ' This check uses the Tracking value read above, so a failed read keeps the previous
-            ' value. Tracking off always forces Slewing to
-            ' False.
-            If m_Tracking = False Then
-                m_Slewing = False
-                m_Tracking = False
-            Else
-                m_Tracking = True
-            End If
-
             'Side of PIER
             If CanGetSideOfPier Then m_SideOfPier = m_Telescope.SideOfPier
 

@@ -135,11 +135,9 @@ Partial Public Class Telescope_ASCOM_HUB
                 m_errorInfo = Class_Telescope.ErrorInfo.BadTracking
             End Try
 
-            ' Because scope might be still slewing
             If Not m_Telescope.Tracking Then
                 ' Tracking is read again here outside any inner Try, so a failure jumps to the
-                ' outer Catch. A False reading also clears Slewing.
-                m_Slewing = False
+                ' outer Catch.
                 m_Tracking = False
             Else
                 m_Tracking = True
