@@ -128,14 +128,6 @@ Public Class Telescope_ASCOM_DEVICE_HUB
                 m_errorInfo = Class_Telescope.ErrorInfo.BadTracking
             End Try
 
-            ' Tracking is read a second time outside the inner catch, so a failure here goes to
-            ' the outer catch and restores every field.
-            If Not (m_Telescope.Tracking) Then
-                m_Tracking = False
-            Else
-                m_Tracking = True
-            End If
-
 
             ' This flag is only set by the CanGetSideOfPier setter, so pier side stays unread
             ' until that setter has been called.
@@ -158,8 +150,8 @@ Public Class Telescope_ASCOM_DEVICE_HUB
             m_Old_SideOfPier = m_SideOfPier
 
         Catch ex As Exception
-            ' Only failures outside the inner Try blocks reach here (Connected, Tracking,
-            ' SideOfPier, AtPark).
+            ' Only failures outside the inner Try blocks reach here (Connected, SideOfPier,
+            ' AtPark).
             m_errorInfo = Class_Telescope.ErrorInfo.UnexpectedError
             'In case of communication problem make position the old one and invalidate Telescope again
             m_Declination = m_Old_Dec

@@ -135,14 +135,6 @@ Partial Public Class Telescope_ASCOM_HUB
                 m_errorInfo = Class_Telescope.ErrorInfo.BadTracking
             End Try
 
-            If Not m_Telescope.Tracking Then
-                ' Tracking is read again here outside any inner Try, so a failure jumps to the
-                ' outer Catch.
-                m_Tracking = False
-            Else
-                m_Tracking = True
-            End If
-
             If CanGetSideOfPier Then
                 m_SideOfPier = m_Telescope.SideOfPier
             End If
@@ -162,9 +154,9 @@ Partial Public Class Telescope_ASCOM_HUB
             m_Old_SideOfPier = m_SideOfPier
 
         Catch ex As Exception
-            ' This is reached only by failures outside the inner Try blocks: the Tracking
-            ' recheck, SideOfPier or AtPark. Every field goes back to the last snapshot, so a
-            ' failed poll reports the previous poll's values.
+            ' This is reached only by failures outside the inner Try blocks: SideOfPier or
+            ' AtPark. Every field goes back to the last snapshot, so a failed poll reports the
+            ' previous poll's values.
             m_errorInfo = Class_Telescope.ErrorInfo.UnexpectedError
 
             m_Declination = m_Old_Dec

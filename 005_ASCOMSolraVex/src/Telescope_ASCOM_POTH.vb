@@ -121,14 +121,6 @@ Partial Public Class Telescope_ASCOM_POTH
 
             End Try
 
-            ' Tracking is read from the driver a second time. The Slewing value read or inferred
-            ' above is kept, since the mount can move with tracking off.
-            If Not m_Telescope.Tracking Then
-                m_Tracking = False
-            Else
-                m_Tracking = True
-            End If
-
             If CanGetSideOfPier Then
                 m_SideOfPier = m_Telescope.SideOfPier
             End If
