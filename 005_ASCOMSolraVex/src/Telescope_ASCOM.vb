@@ -341,7 +341,6 @@ Public Class Telescope_ASCOM
                 ' Set Tracking Mode to avoid Bisque MX to hang
                 m_Telescope.Tracking = False
                 m_Telescope.SlewToAltAzAsync(Az, Alt)
-                m_Telescope.Tracking = True
             End If
         Catch ex As Exception
             MsgBox("Thre is the problem with ASCOM telescope driver:" & vbCrLf & _

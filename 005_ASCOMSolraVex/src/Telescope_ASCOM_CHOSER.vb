@@ -418,7 +418,6 @@ Public Class Telescope_ASCOM_CHOSER
 
                 m_Telescope.Tracking = False
                 m_Telescope.SlewToAltAzAsync(Az, Alt)
-                m_Telescope.Tracking = True
             End If
         Catch ex As Exception
             My_Msg_Box("SlewToAltAz - Problem with ASCOM telescope driver:" & vbNewLine & If(ex.InnerException IsNot Nothing, ex.InnerException.Message, ex.Message), MsgBoxStyle.Information, "")

@@ -370,11 +370,9 @@ Partial Public Class Telescope_ASCOM_HUB
                 End If
                 m_Telescope.Tracking = False
 
-                ' Azimuth comes first here too. The async call returns at once, so tracking is
-                ' switched back on while the mount may still be moving.
+                ' Azimuth comes first here too. The async call returns at once, so tracking
+                ' stays off while the mount may still be moving.
                 m_Telescope.SlewToAltAzAsync(Az, Alt)
-
-                m_Telescope.Tracking = True
             End If
 
         Catch ex As Exception
