@@ -352,7 +352,7 @@ Public Class Telescope_ASCOM
     ' NOTE: you should convert from Topocentric RA to Astrometric RA to fix a bug in 10-Micron GM2000  ASCOM driver
     '
     Public Sub Slew_To_RaDec(ByVal Ra As Double, ByVal Dec As Double, ByVal Sync As Boolean)
-        If Not (m_Telescope.Connected) Then
+        If m_Telescope Is Nothing OrElse Not (m_Telescope.Connected) Then
             Exit Sub
         End If
         Try

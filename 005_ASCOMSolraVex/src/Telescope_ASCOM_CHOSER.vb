@@ -427,7 +427,7 @@ Public Class Telescope_ASCOM_CHOSER
     ' Slew
     Public Sub Slew_To_RaDec(ByVal Ra As Double, ByVal Dec As Double, ByVal Sync As Boolean)
 
-        If Not CBool(m_Telescope.Connected) Then
+        If m_Telescope Is Nothing OrElse Not CBool(m_Telescope.Connected) Then
             Exit Sub
         End If
 

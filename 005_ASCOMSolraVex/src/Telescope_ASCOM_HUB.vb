@@ -343,7 +343,7 @@ Partial Public Class Telescope_ASCOM_HUB
     End Sub
 
     Public Sub Slew_To_AltAz(ByVal Alt As Double, ByVal Az As Double, ByVal Sync As Boolean)
-        If m_Telescope.Connected = False Then
+        If m_Telescope Is Nothing OrElse m_Telescope.Connected = False Then
             Exit Sub
         End If
 
@@ -381,7 +381,7 @@ Partial Public Class Telescope_ASCOM_HUB
     End Sub
 
     Public Sub Slew_To_RaDec(ByVal Ra As Double, ByVal Dec As Double, ByVal Sync As Boolean)
-        If Not m_Telescope.Connected Then
+        If m_Telescope Is Nothing OrElse Not m_Telescope.Connected Then
             Exit Sub
         End If
 
