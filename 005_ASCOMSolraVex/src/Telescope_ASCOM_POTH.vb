@@ -81,9 +81,9 @@ Partial Public Class Telescope_ASCOM_POTH
     ''' </summary>
     Public Sub Get_Telescope_Status()
         If CObj(m_Telescope) Is Nothing Then Exit Sub
-        If Not m_Telescope.Connected Then Exit Sub
-        m_errorInfo = Class_Telescope.ErrorInfo.noError
         Try
+            If Not m_Telescope.Connected Then Exit Sub
+            m_errorInfo = Class_Telescope.ErrorInfo.noError
             Try
                 m_RightAscension = m_Telescope.RightAscension
                 m_Declination = m_Telescope.Declination
