@@ -80,6 +80,39 @@ Public Class TelescopeAndWeatherTests
         Reload()
     End Sub
 
+    ' A computed side of pier comes from the sky part of the same poll: az 350 is part B, west.
+    <Fact>
+    Public Sub ComputedSideOfPierFollowsTheScopeIntoANewSkyPart()
+        Dim t = Scope()
+        S()("Def_SideOfPier_Calculate") = True
+        t.Slew_To_AltAz(45, 350, True)
+        t.Get_Telescope_Status()
+        Assert.Equal(ASCOM.DeviceInterface.PierSide.pierWest, t.SideOfPier)
+        Reload()
+    End Sub
+
+    ' An async alt-az slew runs with tracking off and still reads as slewing.
+    <Fact>
+    Public Sub AnAltAzSlewWithTrackingOffReadsAsSlewing()
+        Dim t = Scope()
+        t.Slew_To_AltAz(80, 10, False)
+        t.Get_Telescope_Status()
+        Assert.True(t.Slewing)
+    End Sub
+
+    ' A chosen driver that cannot be made leaves the scope unconnected, not connected to another driver.
+    <Fact>
+    Public Sub AChosenDriverThatCannotBeMadeIsNotSwappedForAnother()
+        S()("Def_Ascom_Choser_Telescope_Type") = "Missing.Telescope"
+        Dim tm As New Timer With {.Interval = 500, .Enabled = True}
+        AddHandler tm.Tick, Sub() Application.OpenForms.OfType(Of My_Message_Form)().ToList().ForEach(Sub(m) m.Close())
+        Dim t As New Class_Telescope("ASCOM CHOSER")
+        t.Connect = True
+        tm.Dispose()
+        Assert.False(t.Connect)
+        Reload()
+    End Sub
+
     ' Config's Get: the POTH telescope's site fills the settings window's site boxes.
     <Fact>
     Public Sub GetSiteFromTheTelescopeFillsTheSiteBoxes()
