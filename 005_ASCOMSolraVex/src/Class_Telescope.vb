@@ -848,22 +848,21 @@ Public Class Class_Telescope
         TelescopeDecInDegrees = transform.DECTopocentric
 
         Dim jd As Double = ASCOMUtilitiesUtil.JulianDate
-        Dim Local_JulSiderealTimeInRadians As Double = 0.0
+        Dim GreenwichSiderealTimeInHours As Double = 0.0
 
-        AstrometryNOVASNOVAS31.SiderealTime(jd, 0.0, 0.0, GstType.GreenwichApparentSiderealTime, Method.CIOBased, Accuracy.Full, Local_JulSiderealTimeInRadians)
+        AstrometryNOVASNOVAS31.SiderealTime(jd, 0.0, 0.0, GstType.GreenwichApparentSiderealTime, Method.CIOBased, Accuracy.Full, GreenwichSiderealTimeInHours)
         ' Aha good info to hour stuff 
 
-        Dim Local_SiderealTimeLongitude As Double = raddeg(SiteLongitude)
-        Dim Local_SiderealTimeLongitudeInHoures As Double = deghr(Local_SiderealTimeLongitude)
+        Dim SiteLongitudeInDegrees As Double = raddeg(SiteLongitude)
+        Dim SiteLongitudeInHours As Double = deghr(SiteLongitudeInDegrees)
         ' The sidereal time from NOVAS is added to the longitude in hours, so both are treated as
         ' hours and wrapped into 0..24. Example: 15° E is 1 h, and with GST 23.5 h the sum 24.5
         ' becomes 0.5 h.
-        Dim SiderealTime1am As Double = Local_SiderealTimeLongitudeInHoures + Local_JulSiderealTimeInRadians
-        If SiderealTime1am > 24 Then SiderealTime1am = SiderealTime1am - 24
-        If SiderealTime1am < 0 Then SiderealTime1am = SiderealTime1am + 24
+        Dim LocalSiderealTime As Double = SiteLongitudeInHours + GreenwichSiderealTimeInHours
+        If LocalSiderealTime > 24 Then LocalSiderealTime = LocalSiderealTime - 24
+        If LocalSiderealTime < 0 Then LocalSiderealTime = LocalSiderealTime + 24
 
-        Local_JulSiderealTimeInRadians = SiderealTime1am - TelescopeRaInHours
-        TelescopeHourAngleInRadians = degrad(hrdeg(Local_JulSiderealTimeInRadians))
+        TelescopeHourAngleInRadians = degrad(hrdeg(LocalSiderealTime - TelescopeRaInHours))
 
         ' Hour angle is folded into -π..π. Example: LST 2 h minus RA 22 h gives -20 h, which is
         ' -5.236 rad. Adding 2π gives 1.047 rad, which is +4 h.
@@ -923,20 +922,19 @@ Public Class Class_Telescope
 
     Public ReadOnly Property LocalSideralTime() As Double
         Get
-            Dim JulSiderealTimeInRadians As Double, JulDate1 As Double
-            Dim SiderealTimeLongitudeInHoures As Double, Wsp As Double, SiderealTime1am As Double
+            Dim GreenwichSiderealTimeInHours As Double, JulDate1 As Double
+            Dim SiteLongitudeInHours As Double, LocalSiderealTime As Double
             JulDate1 = ASCOMUtilitiesUtil.JulianDate  'Get currenty time and return as SiderealTime
-            JulSiderealTimeInRadians = 0.0
+            GreenwichSiderealTimeInHours = 0.0
 
-            AstrometryNOVASNOVAS31.SiderealTime(JulDate1, 0.0, 0.0, GstType.GreenwichApparentSiderealTime, Method.CIOBased, Accuracy.Full, JulSiderealTimeInRadians)
+            AstrometryNOVASNOVAS31.SiderealTime(JulDate1, 0.0, 0.0, GstType.GreenwichApparentSiderealTime, Method.CIOBased, Accuracy.Full, GreenwichSiderealTimeInHours)
             ' The longitude is read from settings on each call, not from the cached site. Example:
             ' 15° E adds 1 h to GST.
-            SiderealTimeLongitudeInHoures = deghr(Get_Site_Longitude_From_Settings())
-            Wsp = SiderealTimeLongitudeInHoures + JulSiderealTimeInRadians
-            If Wsp > 24 Then Wsp = Wsp - 24
-            If Wsp < 0 Then Wsp = Wsp + 24
-            SiderealTime1am = Wsp
-            Return SiderealTime1am
+            SiteLongitudeInHours = deghr(Get_Site_Longitude_From_Settings())
+            LocalSiderealTime = SiteLongitudeInHours + GreenwichSiderealTimeInHours
+            If LocalSiderealTime > 24 Then LocalSiderealTime = LocalSiderealTime - 24
+            If LocalSiderealTime < 0 Then LocalSiderealTime = LocalSiderealTime + 24
+            Return LocalSiderealTime
         End Get
     End Property
     Enum FocusControl
