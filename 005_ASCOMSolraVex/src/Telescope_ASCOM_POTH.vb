@@ -70,9 +70,9 @@ Partial Public Class Telescope_ASCOM_POTH
     ''' round to 10.00 and count as unchanged.
     ''' </summary>
     Private Function ComparePosition(ByVal Old_Dec, ByVal Old_Ra, ByVal Declination, ByVal RightAscension)
-        Dim The_Round As Integer
-        The_Round = 2
-        Return Math.Round(Old_Dec, The_Round) <> Math.Round(Declination, The_Round) Or Math.Round(Old_Ra, The_Round) <> Math.Round(RightAscension, The_Round)
+        Dim Digits As Integer
+        Digits = 2
+        Return Math.Round(Old_Dec, Digits) <> Math.Round(Declination, Digits) Or Math.Round(Old_Ra, Digits) <> Math.Round(RightAscension, Digits)
     End Function
     ''' <summary>
     ''' This exits silently when there is no driver or it is disconnected, so the cached values and
