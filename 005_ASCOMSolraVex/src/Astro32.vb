@@ -41,21 +41,21 @@ Module Astro32
         Dim SexaStr As String
     Dim sign As String = "+"
     Dim d As Integer
-    Dim m, s, frac As String
+    Dim DegText, MinText, SecText As String
 
     If n < 0.0 Then
         n = -n
         sign = "-"
     End If
     d = CInt(Fix(n))
-    m = Format(d, "000")
+    DegText = Format(d, "000")
     n = (n - CDbl(d)) * 60.0
     d = CInt(Fix(n))
-    s = Format(d, "00")
+    MinText = Format(d, "00")
     n = (n - CDbl(d)) * 60.0
     d = CInt(Fix(n))
-    frac = Format(d, "00")
-    SexaStr = m & "°" & s & "'" & frac & "''" 'degr. min. sec. for Alt/Az
+    SecText = Format(d, "00")
+    SexaStr = DegText & "°" & MinText & "'" & SecText & "''" 'degr. min. sec. for Alt/Az
         If ShowPlus Or sign = "-" Then SexaStr = sign & SexaStr
     FmtSexa = SexaStr
 End Function
@@ -66,21 +66,21 @@ Function FmtSexaHour(ByVal n As Double, ShowPlus As Boolean)
     Dim SexaStr As String
     Dim sign As String = "+"
     Dim d As Integer
-    Dim m, s, frac As String
+    Dim HourText, MinText, SecText As String
 
     If n < 0.0 Then
         n = -n
         sign = "-"
     End If
     d = CInt(Fix(n))
-    m = Format(d, "00")
+    HourText = Format(d, "00")
     n = (n - CDbl(d)) * 60.0
     d = CInt(Fix(n))
-    s = Format(d, "00")
+    MinText = Format(d, "00")
     n = (n - CDbl(d)) * 60.0
     d = CInt(Fix(n))
-    frac = Format(d, "00")
-    SexaStr = m & "h" & s & "m" & frac & "s" 'h m s for Ra
+    SecText = Format(d, "00")
+    SexaStr = HourText & "h" & MinText & "m" & SecText & "s" 'h m s for Ra
     If ShowPlus Or sign = "-" Then SexaStr = sign & SexaStr
     FmtSexaHour = SexaStr
 End Function
