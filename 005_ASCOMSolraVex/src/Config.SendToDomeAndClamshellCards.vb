@@ -15,7 +15,7 @@ Partial Public Class Config
         Dim tmp = ""
 
         ' The main form's card connection is released first so this upload can open its own
-        ' connection. It is reopened at the end of the method.
+        ' connection. It is reopened at the end of the method, or on a failed connect.
         If (MiveViaMainForm IsNot Nothing) Then Dome_Card_Disconnect_Top(False)
 
         objArduino.arduinodevice.responce = "SD_ROLLOFF"
@@ -37,6 +37,7 @@ Partial Public Class Config
         ' card keeps its previous configuration.
         If objArduino.last_command_Error_Status <> Arduino.command_error_status.no_Error Then
             My_Msg_Box("Can not connect to the card: " & vbNewLine & objArduino.last_command_Error_Status.ToString, MsgBoxStyle.Information, "")
+            If (MiveViaMainForm IsNot Nothing) Then Dome_Card_Connect_Top(False, Get_Card_Type_From_Settings_Top)
             Exit Sub
         End If
 
@@ -170,8 +171,8 @@ Partial Public Class Config
             ' The threshold sent is the entered voltage divided by Vdiv, negated, and formatted to
             ' four decimals. For example, 12 V gives -12 / 237.7952756 = -0.0505. The shutter
             ' value below uses the same formula.
-            Sensor_Treshold = Format((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc.Text, "TempDecimal", "TempGroup")) / Vdiv, "0.0000")
-            Sensor_Treshold_Shutter = Format((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup")) / Vdiv, "0.0000")
+            Sensor_Treshold = ((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc.Text, "TempDecimal", "TempGroup")) / Vdiv).ToString("0.0000", System.Globalization.CultureInfo.InvariantCulture)
+            Sensor_Treshold_Shutter = ((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup")) / Vdiv).ToString("0.0000", System.Globalization.CultureInfo.InvariantCulture)
             ' Dome Battery
             If (My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc.Text, "TempDecimal", "TempGroup") <> 0) Then
                 tmp4 = Arduino.Command_ToString(Action, sensor_Type, Sensor_Pin_AN, Sensor_Period, Sensor_CMax, Sensor_Treshold)
@@ -210,6 +211,7 @@ Partial Public Class Config
         End If
         If objArduino.last_command_Error_Status <> Arduino.command_error_status.no_Error Then
             My_Msg_Box("Can not connect to the card: " & vbNewLine & objArduino.last_command_Error_Status.ToString, MsgBoxStyle.Information, "")
+            If (MiveViaMainForm IsNot Nothing) Then Dome_Card_Connect_Top(False, Get_Card_Type_From_Settings_Top)
             Exit Sub
         End If
 
@@ -314,7 +316,7 @@ Partial Public Class Config
             ' The clamshell has only the shutter battery rule. It reads the shutter voltage box,
             ' uses the same -V / Vdiv formula (12 V gives -0.0505), and sends inpA_Voltage_0_64 without negating
             ' it, unlike the dome version.
-            Sensor_Ci = Format((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup")) / Vdiv, "0.0000")
+            Sensor_Ci = ((-1 * My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup")) / Vdiv).ToString("0.0000", System.Globalization.CultureInfo.InvariantCulture)
             ' If the shutter voltage is zero, no battery rule is sent even though the checkbox is
             ' ticked.
             If (My_CDbl(Def_CloseShutter_Automatically_Low_Battery_Treshold_Vcc_Shutter.Text, "TempDecimal", "TempGroup") <> 0) Then
