@@ -151,6 +151,25 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' Dew control leaves its relay as it is while the difference to the compare thermometer (7.2 - 5 = 2.2)
+    ' lies inside trigger 2 +/- hysteresis 1 / 2.
+    <Fact>
+    Public Sub DewControlInsideItsBandLeavesTheRelay()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim th As Global.ASCOM.SolraVex.Class_Thermometers = CType(Top("th"), Global.ASCOM.SolraVex.Class_Thermometers)
+                Dim compare = Global.ASCOM.SolraVex.Class_Thermometers.Thermometer_Id.Telescope_Dec
+                th(compare).Value_With_Offset_List.Add(Now.ToOADate(), 5.0)
+                Dim dew As New Global.ASCOM.SolraVex.Class_Thermometers.Class_Thrmometer With {.Enabled = True, .Thermostate_Mode = Global.ASCOM.SolraVex.Class_Thermometers.Thermostate_Mode.DevControl,
+                    .Triger_Themperature = 2.0, .Histeresis = 1.0, .Relay_1 = Global.ASCOM.SolraVex.CardIo.TOutRole.LightOnOff, .Dev_Control_Compare_Thermometer = compare}
+                dew.Value_With_Offset_List.Add(Now.ToOADate(), 7.2)
+                Assert.Equal(CheckState.Unchecked, CType(Card("Out", dew.Relay_1), CheckState))
+                dew.Thermostat_Action()
+                Pump(3)
+                Assert.Equal(CheckState.Unchecked, CType(Card("Out", dew.Relay_1), CheckState))
+            End Sub)
+    End Sub
+
     ' The Action menu's Park and Shutter On, clicked as the menu does, run to their end through the command queue.
     <Fact>
     Public Sub ActionMenuParksTheDomeAndOpensTheShutter()

@@ -81,6 +81,39 @@ Public Class SettingsWindowTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SettingsFileSavedThenLoadedRestoresThePwmValues()
+        Dim file As String = IO.Path.GetTempFileName()
+        Using f As New Config
+            Dim pwm As PWM_Control.PWM = CType(Ctl(f, "Def_Heater_Mirror_1_Set_Temperature"), PWM_Control.PWM)
+            pwm.PWM_Value = 40
+            f.Settings_Save_To_File(file)
+            pwm.PWM_Value = 10
+            f.Settings_Load_From_File(file)
+            Assert.Equal(40, pwm.PWM_Value)
+        End Using
+    End Sub
+
+    ' The heating editor shows each sensor's own graph flag: one ticked and saved for one sensor is not
+    ' saved over the next sensor chosen.
+    <Fact>
+    Public Sub HeatingEditorKeepsEachSensorsGraphFlag()
+        Using f As New Config
+            GetType(Config).GetMethod("Heating_Setup_Init", Any).Invoke(f, Nothing)
+            Dim th As Class_Thermometers = CType(Modul("th"), Class_Thermometers)
+            Dim sensor As ComboBox = CType(Ctl(f, "Selected_Sensor_Idx"), ComboBox)
+            Dim save = Sub() GetType(Config).GetMethod("th_Save_Settings_Click", Any).Invoke(f, {Nothing, EventArgs.Empty})
+            th(Class_Thermometers.Thermometer_Id.Telescope_Alt).Graph = False
+            sensor.SelectedIndex = Class_Thermometers.Thermometer_Id.Telescope_Az
+            CType(Ctl(f, "th_On_Graph"), CheckBox).Checked = True
+            save()
+            sensor.SelectedIndex = Class_Thermometers.Thermometer_Id.Telescope_Alt
+            save()
+            Assert.True(th(Class_Thermometers.Thermometer_Id.Telescope_Az).Graph)
+            Assert.False(th(Class_Thermometers.Thermometer_Id.Telescope_Alt).Graph)
+        End Using
+    End Sub
+
     ' Restore for a card type: every value back to its default, then the card's default file on
     ' top, and the dome type's default inertia table in place of the program's.
     <Fact>
