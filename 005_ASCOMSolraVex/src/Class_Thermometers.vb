@@ -192,28 +192,28 @@ Public Class Class_Thermometers
         ' sprawdza czy nie ma wartosci jakie wpadaja czasami gdy jest odlaczona elektronika (nie wierzyc tez w wartosci powyzej max zakresu)
         Public Sub RemoveBadValues()
             ' Only the newest point is checked, and at most one point is removed per call. Setting
-            ' Is_OK to True marks it for removal.
-            Dim Is_OK As Boolean = False
+            ' Is_Bad to True marks it for removal.
+            Dim Is_Bad As Boolean = False
             Dim Bad_One_List() As Double = {Double.NaN, 108.55, -127.00, 327.67, 85.0, 999.9, 3276.7, 1008.92, 1037.55}
             If Value_With_Offset_List.Count > 0 Then
                 Dim Value_As_Double As Double = Value_With_Offset_List(Value_With_Offset_List.Count - 1).Y
                 ' The range check applies only when Unit is exactly "°C". Other units are filtered
                 ' by the list and NaN only.
                 If Unit = "°C" Then
-                    If Not (InRange(-70, +110, Value_As_Double)) Then Is_OK = True
+                    If Not (InRange(-70, +110, Value_As_Double)) Then Is_Bad = True
                 End If
 
                 For Each b As Double In Bad_One_List
                     ' Exact equality, so a reading that differs from a listed value in any digit
                     ' is kept.
                     If Value_As_Double = b Then
-                        Is_OK = True
+                        Is_Bad = True
                     End If
                 Next
                 ' = never matches NaN, so this check is the one that drops NaN samples.
-                If Double.IsNaN(Value_As_Double) Then Is_OK = True
+                If Double.IsNaN(Value_As_Double) Then Is_Bad = True
             End If
-            If Is_OK Then Value_With_Offset_List.RemoveAt(Value_With_Offset_List.Count - 1)
+            If Is_Bad Then Value_With_Offset_List.RemoveAt(Value_With_Offset_List.Count - 1)
         End Sub
 
 
