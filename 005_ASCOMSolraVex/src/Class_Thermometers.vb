@@ -664,8 +664,7 @@ Public Class Class_Thermometers
         If m_Read_Sensor_In_Progres Then Return
         ReadData_InProgress = True
         For Each d As Object In Me.List_Of_Thermometers_Name()
-            Dim Thermometer_Item As New Class_Thrmometer
-            Thermometer_Item = Me.Thermometer(d)
+            Dim Thermometer_Item As Class_Thrmometer = Me.Thermometer(d)
             If Thermometer_Item.Enabled Then
                 Dim TimeDiferece As Long = DateDiff(DateInterval.Second, Thermometer_Item.Last_Read_Date_Time, Now())
                 ' The test is strictly greater on whole seconds, and the loop pauses 5 s between
@@ -725,7 +724,6 @@ Public Class Class_Thermometers
 
         Try
             For Each d As Class_Thrmometer In thermometers
-                Dim Termometer_Id_i As Thermometer_Id = d.Thermometer_Id
                 Dim Termometer_Name As String = d.Name
                 ' Used only for the message, so the error still names something when Name is
                 ' empty.
@@ -818,17 +816,14 @@ Public Class Class_Thermometers
 
     ' odczyt temperatur z list
     Public Function Get_Thermometer_Value_With_Offset_List(Thermometer_Id As Thermometer_Id) As ZedGraph.PointPairList
-        Dim List_Temp_out_Log As New ZedGraph.PointPairList
         ' Returns the live list, not a copy. Callers see later samples, and anything they change
         ' alters the history and what the thermostat reads.
-        List_Temp_out_Log = Thermometer(Thermometer_Id).Value_With_Offset_List
-        Return List_Temp_out_Log
+        Return Thermometer(Thermometer_Id).Value_With_Offset_List
     End Function
 
     ' odczyt ostatniej wartosci dodania do listy 
     Public Function Get_Last_Thermometer_Value(Thermometer_Id As Thermometer_Id) As Double
-        Dim Thermometer_List As New ZedGraph.PointPairList
-        Thermometer_List = Get_Thermometer_Value_With_Offset_List(Thermometer_Id)
+        Dim Thermometer_List As ZedGraph.PointPairList = Get_Thermometer_Value_With_Offset_List(Thermometer_Id)
         If Thermometer_List.Count > 0 Then
             Return Thermometer_List(Thermometer_List.Count - 1).Y
         Else
@@ -905,8 +900,7 @@ Public Class Class_Thermometers
                                                                Thermostate_Controlled_By_Card_Hardware As Boolean, _
                                                                Themperature As Double, Histeresis As Double, _
                                                                Optional Termometer_Compare_Id As Thermometer_Id = Class_Thermometers.Thermometer_Id.none)
-        Dim Thermometer_Item As New Class_Thrmometer
-        Thermometer_Item = Me.Thermometer(Thermometer_Id)
+        Dim Thermometer_Item As Class_Thrmometer = Me.Thermometer(Thermometer_Id)
         Thermometer_Item.Thermostate_Id = Thermostate_Id
         Thermometer_Item.Thermostate_Mode = Thermostate_Mode
         Thermometer_Item.Thermostate_Controlled_By_Card_Hardware = Thermostate_Controlled_By_Card_Hardware
