@@ -60,8 +60,7 @@ Public Class Cloud_Sensor_Statistic
                 ' Each line ends with vbCrLf, so the file can end in an empty entry. Dropping
                 ' it keeps the real last line for parsing.
                 If Last_Log_Line = "" Then Log.RemoveAt(Log.Count - 1)
-                Dim z As Long = Log.Count
-                Last_Log_Line = Log.Item(CInt((z - 1L)))
+                Last_Log_Line = Log.Item(Log.Count - 1)
                 ' Seeds Last_Stat_* from the newest line so the slot already in the file is
                 ' not written again. An empty file throws at Item and is swallowed.
                 Call Get_Values_From_Log_line(Last_Log_Line)
@@ -200,7 +199,6 @@ Public Class Cloud_Sensor_Statistic
     End Sub
     Private Sub Add_To_Log()
         Call TruncateLog(FileName, 20 * 1024)
-        Dim cloudLog As New MyLog()
         Dim s As String = Get_Line_Str()
 
         ' Values are read again instead of parsed from s, so they can differ slightly from the
@@ -232,7 +230,6 @@ Public Class Cloud_Sensor_Statistic
             ' Used when the form's sky image cannot be accessed.
             I = My.Resources.unknown_weather
         End Try
-        Dim Img_Height As Integer = 25 'reduced size in percent
         I = Img_Processor.Img_Scale(I, "", 0, 0, 30)
         ' One folder per day beside the application folder. Files are named "yyyy-MM-dd
         ' HH-mm.jpg" by slot.
