@@ -53,7 +53,7 @@ Public Class Quick_Setup
     ''' Checking and unchecking both clear the first-run flag and save it at once. Unchecking does
     ''' not restore the flag.
     ''' </summary>
-    Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Do_Not_Show_This_Window.CheckedChanged
+    Private Sub CheckBox_Do_Not_Show_This_Window_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox_Do_Not_Show_This_Window.CheckedChanged
         My.Settings.Def_Driver_First_Run = False
         My.Settings.Save()
     End Sub
