@@ -260,7 +260,7 @@ Partial Public Class Config
     Private Sub Button_Active_Sensors_Display_Preset_Click(sender As Object, e As EventArgs) Handles Button_Active_Sensors_Display_Preset_Card.Click
         If Not th Is Nothing Then
             Dim CardType As Class_Card_Types.TCardTypes = Get_Card_Type_From_Settings_Top()
-            th.Pre_Set_Thermometers(Get_Card_Type_From_Settings_Top())
+            th.Pre_Set_Thermometers(CardType)
         End If
         ' After a preset, only enabled entries are shown, so the result of the preset is what
         ' remains visible.
