@@ -177,6 +177,17 @@ Public Class SettingsWindowTests
         End Using
     End Sub
 
+    ' The mirror heater's preset keeps the hysteresis it gives the card (0.5), not the default band.
+    <Fact>
+    Public Sub MirrorHeaterPresetKeepsItsHysteresis()
+        Using f As New Config
+            f.LoadSettings()
+            Answering(Sub() GetType(Config).GetMethod("Button_Mirror_1_Heat_Enable_Click", Any).Invoke(f, {Nothing, EventArgs.Empty}))
+        End Using
+        Dim th As Class_Thermometers = CType(Modul("th"), Class_Thermometers)
+        Assert.Equal(0.5, th(Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_1).Histeresis)
+    End Sub
+
     ' Quick help: pointing at a control shows its tooltip in the help window.
     <Fact>
     Public Sub QuickHelpShowsTheControlsTip()
