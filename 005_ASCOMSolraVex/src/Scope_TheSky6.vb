@@ -117,10 +117,10 @@ Public Class Telescope_TheSky6
                 ' matches CanGetSideOfPier being False.
                 m_SideOfPier = PierSide.pierUnknown
 
-                ' Slewing is read from the telescope here, not from the cache, and the value
-                ' is then forced to False whenever tracking is off.
+                ' Slewing and Tracking are read from the telescope here, not from the cache. The
+                ' Slewing value is kept with tracking off, since the mount can move then.
                 m_Slewing = Slewing
-                If Tracking = False Then m_Slewing = False
+                m_Tracking = Tracking
 
                 ' Snapshot of the last good readings. The disconnected branch and the outer
                 ' Catch restore from these, so callers get the previous state instead of

@@ -206,10 +206,10 @@ Public Class Telescope_TheSkyX
                 m_SideOfPier = m_Telescope.DoCommand(11, "")
 
                 ' The Slewing and Tracking getters each query the mount again and update their
-                ' own fields.
+                ' own fields. The Slewing value is kept with tracking off, since the mount can move then.
                 m_Slewing = Slewing
 
-                If Not Tracking Then : m_Slewing = False : End If
+                m_Tracking = Tracking
 
                 ' The snapshot is taken only after a full read gets this far. It is the
                 ' fallback used when the mount is disconnected or a later read fails.
