@@ -100,14 +100,12 @@ Public Class SafetyMonitor : Inherits LocalServer.ASCOM.SolraVex.ReferenceCounte
             Return IsConnected
         End Get
         Set(value As Boolean)
-            ' The comparison uses IsConnected, so it probes the card rather than trusting the
-            ' cached field. Asking for the state the card already reports does nothing.
+            ' The comparison uses IsConnected, so it needs both the cached field and the card.
+            ' Asking for the state already reported does nothing.
             If value = IsConnected Then Return            ' return if already in the requested state
 
             If value Then
 
-                ' This value lasts only until the next IsConnected read, which rebuilds it
-                ' from the card.
                 connectedState = True
                 ' The dome driver's profile registration is checked, not this driver's. If the
                 ' dome profile is missing, its setup dialog opens in place of the card probe.
@@ -226,9 +224,8 @@ Public Class SafetyMonitor : Inherits LocalServer.ASCOM.SolraVex.ReferenceCounte
             Try
                 If card IsNot Nothing Then
 
-                    ' This overwrites the cached field on every read, so the card is the only
-                    ' lasting source of the connected state.
-                    connectedState = Dome_TopLevel_Command.card.CardExists
+                    ' Connected only while the client's connection holds and the card is found.
+                    Return connectedState AndAlso Dome_TopLevel_Command.card.CardExists
 
                 Else
                     connectedState = False    ' no card so we are not connected
