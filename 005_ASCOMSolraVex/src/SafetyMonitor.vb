@@ -106,7 +106,8 @@ Public Class SafetyMonitor : Inherits LocalServer.ASCOM.SolraVex.ReferenceCounte
 
             If value Then
 
-                connectedState = True
+                ' Stays False unless the card is found below.
+                connectedState = False
                 ' The dome driver's profile registration is checked, not this driver's. If the
                 ' dome profile is missing, its setup dialog opens in place of the card probe.
                 If AscomProfileIsRegistered(DomeProfile, csDriverID, csDriverDescription) = False Then
