@@ -34,6 +34,25 @@ Public Class DriverTests
         Assert.True(sm.IsSafe)
     End Sub
 
+    ' A client that disconnects reads the driver disconnected, though the card stays attached.
+    <Fact>
+    Public Sub DomeReadsDisconnectedAfterTheClientDisconnects()
+        Dim d As New Dome("ASCOM.SolraVex.DomeLS")
+        d.Connected = True
+        Assert.True(Soon(Function() d.Connected))
+        d.Connected = False
+        Assert.False(d.Connected)
+    End Sub
+
+    <Fact>
+    Public Sub SafetyMonitorReadsDisconnectedAfterTheClientDisconnects()
+        Dim sm As Object = CreateObject("ASCOM.SolraVex.DomeLS.SafetyMonitor")
+        sm.Connected = True
+        Assert.True(Soon(Function() sm.Connected))
+        sm.Connected = False
+        Assert.False(sm.Connected)
+    End Sub
+
     ' The Switch hands Action on to its Dome driver; th_ names read the thermometer of that name.
     <Fact>
     Public Sub ThermometerActionAnswersTheDomeAzimuth()

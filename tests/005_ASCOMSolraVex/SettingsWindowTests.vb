@@ -138,6 +138,18 @@ Public Class SettingsWindowTests
         Assert.StartsWith("4  ; 6 ", IO.File.ReadAllLines(table)(4))
     End Sub
 
+    ' Quick setup's dome type: its default inertia table takes the place of the program's, which is
+    ' kept under the day's date.
+    <Fact>
+    Public Sub DomeTypeDefaultTableReplacesTheProgramsTable()
+        Dim table As String = CStr(Modul("card").GetType().GetField("Dome_Inertia_Table_FileName").GetValue(Modul("card"))).Replace("\", "/")
+        Dim defaults As String = IO.Path.Combine(CStr(Modul("App_Root_Directory")), "_Def_Config_Files", "MiveVia_DomeInertia_Table_")
+        IO.File.Copy(defaults & "2M.txt", table, True)
+        Call New Class_Dome_Types().Dome_Inertia_Table_Load_Default("MiveVia 4M")
+        Assert.Equal(IO.File.ReadAllText(defaults & "4M.txt"), IO.File.ReadAllText(table))
+        Assert.Equal(IO.File.ReadAllText(defaults & "2M.txt"), IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetDirectoryName(table), Format(Now, "yyyy_MM_dd") & "_" & IO.Path.GetFileName(table))))
+    End Sub
+
     ' Send to the card: the simulated Dome board takes the encoder range it is sent.
     <Fact>
     Public Sub SendSettingsReachTheSimulatedCard()
