@@ -310,32 +310,30 @@ Public Class MyLog
             ' Frame 0 is DebugToFile itself. Frames 1 to 3 are the caller and the two methods
             ' above it.
             For i As Integer = 1 To 3 Step 1
-                Dim sf As New StackFrame
-                sf = st.GetFrame(i)
-                Dim iname1 As String = My.Computer.FileSystem.GetName(If(sf.GetFileName(), "")).PadRight(30)
+                Dim sf As StackFrame = st.GetFrame(i)
+                Dim fileName As String = My.Computer.FileSystem.GetName(If(sf.GetFileName(), "")).PadRight(30)
                 Dim num As String = sf.GetFileLineNumber().ToString.PadRight(5)
-                Dim iMenthod As String = sf.GetMethod().Name.ToString().PadRight(30)
-                Dim ss As String = Now().ToLongTimeString()
+                Dim methodName As String = sf.GetMethod().Name.PadRight(30)
+                Dim time As String = Now().ToLongTimeString()
                 ' FreeLogAdd takes its own lock, which is a different object from
                 ' DebugToFile_Lock.
-                log.FreeLogAdd(App_Root_Directory & "\FreeLog.txt", ss + " | i=" + i.ToString + " | " + iname1 + " | " + num + " | " + iMenthod & vbNewLine)
+                log.FreeLogAdd(App_Root_Directory & "\FreeLog.txt", time + " | i=" + i.ToString + " | " + fileName + " | " + num + " | " + methodName & vbNewLine)
             Next
         End SyncLock
     End Sub
 
 
     Public Sub Debug_On_Console(ByVal value As String)
-        Dim ss As String = Now().ToLongTimeString()
+        Dim time As String = Now().ToLongTimeString()
         Dim st As StackTrace = New StackTrace(True)
-        Dim sf As New StackFrame
         ' Frame 1 is the method that called Debug_On_Console. Without debug symbols its line
         ' number reads 0.
-        sf = st.GetFrame(1)
+        Dim sf As StackFrame = st.GetFrame(1)
         Dim num As String = sf.GetFileLineNumber().ToString
-        Dim iMenthod As String = sf.GetMethod().Name.ToString
+        Dim methodName As String = sf.GetMethod().Name
 
         ' Debug.WriteLine produces output only in builds where DEBUG is defined.
-        Debug.WriteLine(ss + " | " + num + " | " + iMenthod + " | " + value)
+        Debug.WriteLine(time + " | " + num + " | " + methodName + " | " + value)
     End Sub
 
 End Class
