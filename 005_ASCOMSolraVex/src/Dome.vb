@@ -293,7 +293,7 @@ Public Class Dome
     Public Sub CommandBlind(ByVal Command As String, Optional ByVal Raw As Boolean = False) Implements ASCOM.DeviceInterface.IDomeV2.CommandBlind, IMiveViaLSInterface.CommandBlind
         Try
             log.AddToASCOMLog("Sub", "CommandBlind", Command)
-            Dim retobj As String = ASCOM_Command_Procesor(Command)
+            ASCOM_Command_Procesor(Command)
         Catch ex As Exception
             ' Any failure, including a Nothing command, surfaces as
             ' ArgumentOutOfRangeException carrying the command text; the original exception is
@@ -755,11 +755,11 @@ Public Class Dome
         Next
 
         If th IsNot Nothing Then
-            For Each myp As Class_Thermometers.Class_Thrmometer In th.thermometers
-                Dim x As String = "th_" & myp.Name
+            For Each thermometer As Class_Thermometers.Class_Thrmometer In th.thermometers
+                Dim actionName As String = "th_" & thermometer.Name
                 ' A thermometer named "none" is not published.
-                If x <> "th_none" Then
-                    m_SupportedAction.Add(x)
+                If actionName <> "th_none" Then
+                    m_SupportedAction.Add(actionName)
                 End If
             Next
         End If
@@ -777,7 +777,6 @@ Public Class Dome
         Dim ret As String = ""
         Dim p1 As String = ""
         Dim p2 As String = ""
-        Dim p3 As String = ""
 
         Dim separator() As Char = {" "c}
         Dim arr() As String = Command.Split(separator, StringSplitOptions.RemoveEmptyEntries)
