@@ -130,9 +130,7 @@ Public Class ObservingConditions
 
   Public ReadOnly Property Description As String Implements IObservingConditions.Description
     Get
-      ' this pattern seems to be needed to allow a public property to return a private field
-      Dim d As String = driverDescription
-      Return d
+      Return driverDescription
     End Get
   End Property
 
@@ -159,8 +157,7 @@ Public Class ObservingConditions
 
   Public ReadOnly Property Name As String Implements IObservingConditions.Name
     Get
-      Dim s_name As String = "MiveVia ObservingConditions"
-      Return s_name
+      Return "MiveVia ObservingConditions"
     End Get
   End Property
 

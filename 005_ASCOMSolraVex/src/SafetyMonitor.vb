@@ -130,9 +130,7 @@ Public Class SafetyMonitor : Inherits LocalServer.ASCOM.SolraVex.ReferenceCounte
 
     Public ReadOnly Property Description() As String Implements DeviceInterface.ISafetyMonitor.Description
         Get
-            ' this pattern seems to be needed to allow a public property to return a private field
-            Dim d As String = driverDescription
-            Return d
+            Return driverDescription
         End Get
     End Property
 
@@ -161,9 +159,7 @@ Public Class SafetyMonitor : Inherits LocalServer.ASCOM.SolraVex.ReferenceCounte
 
     Public ReadOnly Property Name() As String Implements DeviceInterface.ISafetyMonitor.Name
         Get
-            ' this pattern seems to be needed to allow a public property to return a private field
-            Dim d As String = "MiveVia Safety Monitor"
-            Return d
+            Return "MiveVia Safety Monitor"
         End Get
     End Property
 
