@@ -25,8 +25,6 @@ Public Class Class_Dome_Types
         ' MiveVia_2M.
         Get_Id = -1
 
-        Dim Dome_Names() As String = [Enum].GetNames(GetType(TDomeTypes))
-
         For Each Dome_Id As TDomeTypes In [Enum].GetValues(GetType(TDomeTypes))
             If name.ToLower = Get_Name(Dome_Id).ToLower Then
                 Get_Id = Dome_Id
