@@ -105,16 +105,16 @@ Public Class Driver_Register
     End Sub
 
     Private Function NonEg(ByVal FieldName As String, ByVal s As String) As String
-        Dim strMiveVia As String = ""
+        Dim entry As String = ""
 
         ' Any field whose text still contains "e.g" counts as an untouched placeholder and is left
         ' out of the message. A real value that happens to contain "e.g" anywhere is dropped too.
         If Not s.Contains("e.g") Then
-            strMiveVia = FieldName & ": " & s & vbCrLf & vbCrLf
+            entry = FieldName & ": " & s & vbCrLf & vbCrLf
         Else
-            strMiveVia = ""
+            entry = ""
         End If
-        Return strMiveVia
+        Return entry
     End Function
 
     Private Function Registration_Text() As String
