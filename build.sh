@@ -28,7 +28,7 @@ set +e
 # runs in a test process of its own; the test projects run one at a time (the GUI tests time their devices).
 dotnet test ObservatorySuite.sln -m:1 --no-build --filter "FullyQualifiedName!~ASCOMSolraVex.Tests." 2>&1 | tee /tmp/observatory-tests.log
 rc=${PIPESTATUS[0]}
-for c in StartTests MainWindowTests MainWindowTests+DomeStateTests SettingsWindowTests TelescopeAndWeatherTests DriverTests; do
+for c in StartTests MainWindowTests MainWindowTests+DomeStateTests SettingsWindowTests TelescopeAndWeatherTests DriverTests DriverTests+DisconnectTests; do
   dotnet test tests/005_ASCOMSolraVex/ASCOMSolraVex.Tests.vbproj --no-build --filter "FullyQualifiedName~ASCOMSolraVex.Tests.$c." 2>&1 | tee -a /tmp/observatory-tests.log
   [ "${PIPESTATUS[0]}" = 0 ] || rc=1
 done

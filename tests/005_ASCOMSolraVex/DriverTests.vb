@@ -34,30 +34,38 @@ Public Class DriverTests
         Assert.True(sm.IsSafe)
     End Sub
 
-    ' A client that disconnects reads the driver disconnected, though the card stays attached.
-    <Fact>
-    Public Sub DomeReadsDisconnectedAfterTheClientDisconnects()
-        Dim d As New Dome("ASCOM.SolraVex.DomeLS")
-        d.Connected = True
-        Assert.True(Soon(Function() d.Connected))
-        d.Connected = False
-        Assert.False(d.Connected)
-    End Sub
-
-    <Fact>
-    Public Sub SafetyMonitorReadsDisconnectedAfterTheClientDisconnects()
-        Dim sm As Object = CreateObject("ASCOM.SolraVex.DomeLS.SafetyMonitor")
-        sm.Connected = True
-        Assert.True(Soon(Function() sm.Connected))
-        sm.Connected = False
-        Assert.False(sm.Connected)
-    End Sub
-
     ' The Switch hands Action on to its Dome driver; th_ names read the thermometer of that name.
     <Fact>
     Public Sub ThermometerActionAnswersTheDomeAzimuth()
         Dim s As New Switch("ASCOM.SolraVex.DomeLS.Switch")
         Assert.InRange(CDbl(s.Action("th_Dome_Azimuth_Value", "")), 0.0, 360.0)
     End Sub
+
+    ' A client that disconnects reads the driver disconnected, though the card stays attached. In a process of its own,
+    ' so that in the one above a client alone still starts the window.
+    <Collection("005")>
+    Public Class DisconnectTests
+        Shared Sub New()
+            Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(DriverTests).TypeHandle)
+        End Sub
+
+        <Fact>
+        Public Sub DomeReadsDisconnectedAfterTheClientDisconnects()
+            Dim d As New Dome("ASCOM.SolraVex.DomeLS")
+            d.Connected = True
+            Assert.True(Soon(Function() d.Connected))
+            d.Connected = False
+            Assert.False(d.Connected)
+        End Sub
+
+        <Fact>
+        Public Sub SafetyMonitorReadsDisconnectedAfterTheClientDisconnects()
+            Dim sm As Object = CreateObject("ASCOM.SolraVex.DomeLS.SafetyMonitor")
+            sm.Connected = True
+            Assert.True(Soon(Function() sm.Connected))
+            sm.Connected = False
+            Assert.False(sm.Connected)
+        End Sub
+    End Class
 
 End Class
