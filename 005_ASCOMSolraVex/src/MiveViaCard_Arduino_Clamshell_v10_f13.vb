@@ -100,6 +100,7 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
     ''' polling worker wait on it.
     ''' </summary>
     Private lock_Arduino_Command_In_Progress As Boolean = False
+    Private ReadOnly lock_Arduino_Command_Sync As New Object
     Private m_power_state As CheckState = CheckState.Checked
 
     ''' <summary>
@@ -458,14 +459,20 @@ Public Class MiveViaCard_Arduino_Clamshell_v10_f13
         If arduino Is Nothing Then Return ""
         'after ardino busy , commnd is lost
         Dim lock_loop_counter As Integer = 0
-        ' Waits in 100 ms steps while another exchange holds the flag. This wait has no give-up
-        ' path while the flag stays set, so every exit below must clear it.
-        While lock_Arduino_Command_In_Progress = True Or lock_loop_counter > 50
+        ' Waits in 100 ms steps while another exchange holds the flag, and takes it anyway after
+        ' about five seconds. Every exit below must clear it.
+        Do
+            SyncLock lock_Arduino_Command_Sync
+                If Not lock_Arduino_Command_In_Progress Or lock_loop_counter > 50 Then
+                    lock_Arduino_Command_In_Progress = True
+                    Exit Do
+                End If
+            End SyncLock
 
             Pause_Soft(100)
             lock_loop_counter += 1
             If lock_loop_counter > 100 Then lock_loop_counter = 0
-        End While
+        Loop
         Dim new_command As String = ""
         Dim responce As String = ""
 
