@@ -257,6 +257,7 @@ Public Sub myDomeShutter_GoTo_Angle_Top(ByVal Shutter_Selector As Byte, ByVal Go
 
             Do While x0 > GoTo_ShutterAngle
             x0 = GetCurrentShutterAngle(Shutter_Selector)
+            If Get_Shutter_State(Shutter_Selector) = CardIo.TShutterState.ShutterIsClose Then Exit Do
             If Get_Shutter_State(Shutter_Selector) = CardIo.TShutterState.ShutterStop Then
                 st_Ascom_Shutter_SlewToAlt_InProgress = False
                 Exit Sub
