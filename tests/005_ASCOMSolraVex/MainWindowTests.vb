@@ -187,6 +187,51 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' A shutter GoTo past the angle the shutter reaches at its end finishes once the card reports it open.
+    <Fact>
+    Public Sub ShutterGoToBeyondItsEndFinishesWhenOpen()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Ctl("Shutter_1_Angle_GoTo").Text = "200"
+                Click("Button_Shutter_1_Angle_GoTo_Click")
+                Pump(10, Function() CBool(Top("st_Ascom_Shutter_SlewToAlt_InProgress")))
+                Pump(120, Function() Not CBool(Top("st_Ascom_Shutter_SlewToAlt_InProgress")))
+                Assert.Equal("ShutterIsOpen", Card("Shutter_State", CByte(1)).ToString())
+                Assert.False(CBool(Top("st_Ascom_Shutter_SlewToAlt_InProgress")))
+            End Sub)
+    End Sub
+
+    ' Connectivity checks against a web server that answers: each one answers at once, also past the two connections a host gets.
+    <Fact>
+    Public Sub HttpConnectionChecksAnswerAtOnceOneAfterAnother()
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start() : Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
+        Dim server As New Net.HttpListener()
+        server.Prefixes.Add("http://127.0.0.1:" & port & "/")
+        server.Start()
+        Dim answer As New Thread(Sub()
+                                     Try
+                                         Do : server.GetContext().Response.Close() : Loop
+                                     Catch
+                                     End Try
+                                 End Sub) With {.IsBackground = True}
+        answer.Start()
+        Dim watch = Diagnostics.Stopwatch.StartNew()
+        For i = 1 To 3
+            Assert.True(CBool(TopLevel.GetMethod("IsOneOffHttpConnectionsIsAvailable", Any).Invoke(Nothing, {"http://127.0.0.1:" & port & "/", 0L})))
+        Next
+        server.Close()
+        Assert.InRange(watch.Elapsed.TotalSeconds, 0, 3)
+    End Sub
+
+    ' A site given with a port and path whose web server is down still counts as reachable when its host answers the ping.
+    <Fact>
+    Public Sub HttpConnectionCheckPingsTheHostOfTheSite()
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start() : Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
+        Assert.True(CBool(TopLevel.GetMethod("IsOneOffHttpConnectionsIsAvailable", Any).Invoke(Nothing, {"http://127.0.0.1:" & port & "/status", 0L})))
+    End Sub
+
     ' The LCD button switches the card's display on, then off: the simulated board keeps it, the monitor shows no command error.
     <Fact>
     Public Sub LcdButtonSwitchesTheCardDisplay()
