@@ -283,21 +283,22 @@ Module myDome
 
     ''' <summary>
     ''' The first line of the remote file is the version; the rest becomes What_New. Versions are
-    ''' compared as strings, so the remote line must match the format of getVersionNumber. Any
+    ''' compared part by part, and as strings only when the remote line is no version. Any
     ''' network or read error returns False. An empty first line leaves NewVersionFromWeb unchanged
     ''' and also returns False.
     ''' </summary>
     Public Function CheckForNewDriverVersion() As Boolean
         Try
-            Dim client As New System.Net.WebClient
-            Dim reader As New System.IO.StreamReader(client.OpenRead(http_version_Info))
-            Dim newVersion As String = reader.ReadLine()
-            What_New = reader.ReadToEnd()
-            reader.Close()
+            Dim newVersion As String
+            Using client As New System.Net.WebClient, reader As New System.IO.StreamReader(client.OpenRead(http_version_Info))
+                newVersion = reader.ReadLine()
+                What_New = reader.ReadToEnd()
+            End Using
 
             If newVersion <> "" Then
                 NewVersionFromWeb = newVersion
-                If newVersion > getVersionNumber() Then
+                Dim vOnline As Version = Nothing
+                If If(Version.TryParse(newVersion, vOnline), vOnline > Version.Parse(getVersionNumber()), newVersion > getVersionNumber()) Then
                     Return True
                 End If
                 Return False
@@ -1091,7 +1092,7 @@ Module myDome
         Dim d1 As Long = Angle_To_Encoder_Clicks(a1)
         Dim d2 As Long = Angle_To_Encoder_Clicks(a2)
 
-        If Math.Abs(d1 - d2) <= precision Then
+        If Math.Min(Math.Abs(d1 - d2), Math.Abs(Angle_To_Encoder_Clicks(360) - Math.Abs(d1 - d2))) <= precision Then
             r = True
         Else
             r = False
@@ -1258,9 +1259,8 @@ Module myDome
         Dim DomeHome_Position As Integer = My.Settings.Def_DomeHomePosition
 
         ' With an integer home position the two home terms cancel, leaving 360/N * (N -
-        ' DomeRotateCounter) - 360. With N = 1000 and a counter of 250 that is -90. The result
-        ' comes from the module-level DomeRotateCounter.
-        r = -DomeHome_Position - 360 + My.Settings.Def_DomeHomePosition + 360 / My.Settings.Def_DomeAzCounterFor360 * (My.Settings.Def_DomeAzCounterFor360 - DomeRotateCounter)
+        ' RotateCounter) - 360. With N = 1000 and a counter of 250 that is -90.
+        r = -DomeHome_Position - 360 + My.Settings.Def_DomeHomePosition + 360 / My.Settings.Def_DomeAzCounterFor360 * (My.Settings.Def_DomeAzCounterFor360 - RotateCounter)
         Return r
     End Function
 
