@@ -133,7 +133,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
                     Dim td As Long = DateDiff(DateInterval.Second, last_Get_Status_Time, Now)
                     ' Status is read at most about once per second, except in communication mode
                     ' 5, where it is read on every pass of the loop.
-                    If (td >= 1 Or Communication_Mode_Get(My.Settings.Def_Arduino_Communication_Mode) = 5) Then
+                    If (td >= 1 Or Communication_Mode_Get(My.Settings.Def_Arduino_Communication_Mode) = ArduinoLibrary.ArduinoDevice.Communication_Mode_Enum.DomeSimulator) Then
                         last_Get_Status_Time = Now
 
                         Read_Card_Inputs_Outputs_Buttons_State()
@@ -265,7 +265,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         arduino.Connect(arduino.arduinodevice, Dome_TopLevel_Command.CardError.ErrorNum)
         Dome_TopLevel_Command.CardError.ErrorNum = 0
         Dim reply As String = ""
-        reply = Arduino_Command(CardIo.TBoardRole.Main, CType(5, ArduinoLibrary.Arduino.Commands))
+        reply = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getFirmwareVersion)
         If Dome_TopLevel_Command.CardError.ErrorNum <> 0 Then
             CardCounts = 0
         End If
@@ -364,7 +364,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             Dim separators() As Char = {"|"c, " "c, ";"c, ControlChars.Tab, ","c}
             cmd = cmdText
             ' Command code 0 sends param1 as the raw command text instead of a built command.
-            If command = CType(0, ArduinoLibrary.Arduino.Commands) Then cmd = param1
+            If command = ArduinoLibrary.Arduino.Commands._none Then cmd = param1
             ' ErrorNum is cleared at the start of every call, so it reflects only this call.
             ' Callers read it straight after the call, and any later command overwrites it.
             Dome_TopLevel_Command.CardError.ErrorNum = 0
@@ -442,9 +442,9 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         ' One status command returns both boards' data. The library fills Status_Master,
         ' Status_Slave and Status_Complex, and each board's part is format-checked separately
         ' below.
-        Dim status As String = Arduino_Command(CardIo.TBoardRole.Main, CType(42, ArduinoLibrary.Arduino.Commands))
+        Dim status As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getStatus)
         Dim commandOk As Boolean = arduino.last_command_Error_Status = 0
-        Dim mainFormatOk As Boolean = ArduinoLibrary.Helper.CheckStatusFormat(CType(0, ArduinoLibrary.Arduino.Boards), status)
+        Dim mainFormatOk As Boolean = ArduinoLibrary.Helper.CheckStatusFormat(ArduinoLibrary.Arduino.Boards.master, status)
         ' Taken from the library's complex status, before any format check. It also decides
         ' whether the slave block below runs.
         Card_Rotary_Connected = arduino.Status_Complex.IS_SLAVE_ONLINE = CheckState.Checked
@@ -489,7 +489,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             Button(CardIo.TButtonRole.Button_Pair_Main) = Status_Main.Button_Pair
         End If
         If Card_Rotary_Connected Then
-            Dim slaveFormatOk As Boolean = ArduinoLibrary.Helper.CheckStatusFormat(CType(1, ArduinoLibrary.Arduino.Boards), status)
+            Dim slaveFormatOk As Boolean = ArduinoLibrary.Helper.CheckStatusFormat(ArduinoLibrary.Arduino.Boards.slave, status)
             ' Status_Slave keeps its previous contents when the slave is offline or its status
             ' fails the check. Later code that reads Status_Slave then sees those old values.
             If commandOk And slaveFormatOk Then
@@ -563,7 +563,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             ' board's flag after the next status read.
             Dim flag As Integer = 0
             If value <> 0 Then flag = 1
-            Arduino_Command(CardIo.TBoardRole.Main, CType(4, ArduinoLibrary.Arduino.Commands), CStr(flag))
+            Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.setFresh, CStr(flag))
         End Set
     End Property
 
@@ -657,7 +657,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
     End Property
 
     Public Sub FindHome()
-        Arduino_Command(CardIo.TBoardRole.Main, CType(75, ArduinoLibrary.Arduino.Commands))
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.findHome)
     End Sub
 
     Public Property DomeRotateCCW As CheckState
@@ -669,9 +669,9 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             Return state
         End Get
         Set(value As CheckState)
-            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, CType(73, ArduinoLibrary.Arduino.Commands), "CCW")
+            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CCW")
             ' Unchecked sends the same command code as DomeStop. Indeterminate sends nothing.
-            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, CType(74, ArduinoLibrary.Arduino.Commands))
+            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopDome)
         End Set
     End Property
 
@@ -682,8 +682,8 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             Return state
         End Get
         Set(value As CheckState)
-            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, CType(73, ArduinoLibrary.Arduino.Commands), "CW")
-            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, CType(74, ArduinoLibrary.Arduino.Commands))
+            If value = CheckState.Checked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CW")
+            If value = CheckState.Unchecked Then Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopDome)
         End Set
     End Property
 
@@ -695,7 +695,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         End Get
         Set(value As CheckState)
             ' Sends the stop command whatever value is assigned.
-            Arduino_Command(CardIo.TBoardRole.Main, CType(74, ArduinoLibrary.Arduino.Commands))
+            Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopDome)
         End Set
     End Property
 
@@ -709,9 +709,9 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         ' Any direction other than CW or CCW sends nothing.
         Select Case direction
             Case CardIo.TDomeState.DomeRotateCW
-                Arduino_Command(CardIo.TBoardRole.Main, CType(73, ArduinoLibrary.Arduino.Commands), "CW", CStr(DeltaAzCounter))
+                Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CW", CStr(DeltaAzCounter))
             Case CardIo.TDomeState.DomeRotateCCW
-                Arduino_Command(CardIo.TBoardRole.Main, CType(73, ArduinoLibrary.Arduino.Commands), "CCW", CStr(DeltaAzCounter))
+                Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveDome, "CCW", CStr(DeltaAzCounter))
         End Select
     End Sub
 
@@ -1073,7 +1073,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
                     ' in milliseconds and a sensor delay. For example, a MaxOpeningTime of 30 is
                     ' sent as 30000. Shutter 2 is driven by switching its relay on the rotary
                     ' board directly.
-                    Arduino_Command(CardIo.TBoardRole.Main, CType(64, ArduinoLibrary.Arduino.Commands), "OPEN", CStr(My.Settings.Def_Shutter_1_MaxOpeningTime * 1000), CStr(My.Settings.Def_Shutter_1_SensorDelay))
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveShutter, "OPEN", CStr(My.Settings.Def_Shutter_1_MaxOpeningTime * 1000), CStr(My.Settings.Def_Shutter_1_SensorDelay))
                 Case 2
                     setStateOutDigitalChannel(CardIo.TBoardRole.Rotary, CardIo.TOutRole.Shutter_2_Open, CheckState.Checked)
             End Select
@@ -1140,7 +1140,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         If value = CheckState.Checked Then
             Select Case Shutter_Selector
                 Case 1
-                    Arduino_Command(CardIo.TBoardRole.Main, CType(64, ArduinoLibrary.Arduino.Commands), "CLOSE", CStr(My.Settings.Def_Shutter_1_MaxOpeningTime * 1000), CStr(My.Settings.Def_Shutter_1_SensorDelay))
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.moveShutter, "CLOSE", CStr(My.Settings.Def_Shutter_1_MaxOpeningTime * 1000), CStr(My.Settings.Def_Shutter_1_SensorDelay))
                 Case 2
                     setStateOutDigitalChannel(CardIo.TBoardRole.Rotary, CardIo.TOutRole.Shutter_2_Close, CheckState.Checked)
             End Select
@@ -1180,7 +1180,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             ' relays. Other selectors send nothing.
             Select Case Shutter_Selector
                 Case 1
-                    Arduino_Command(CardIo.TBoardRole.Main, CType(65, ArduinoLibrary.Arduino.Commands))
+                    Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.stopShutter)
                 Case 2
                     setStateOutDigitalChannel(CardIo.TBoardRole.Rotary, CardIo.TOutRole.Shutter_2_Open, CheckState.Unchecked)
                     setStateOutDigitalChannel(CardIo.TBoardRole.Rotary, CardIo.TOutRole.Shutter_2_Close, CheckState.Unchecked)
@@ -1266,12 +1266,12 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
         ' Commands for the rotary board are dropped without any error while the rotary board is
         ' not reported online.
         If Not Card_Rotary_Connected And board = CardIo.TBoardRole.Rotary Then Exit Sub
-        Arduino_Command(board, CType(56, ArduinoLibrary.Arduino.Commands), CStr(OutRole_To_local_Out_Card_Pin(relay)))
+        Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchOnRelay, CStr(OutRole_To_local_Out_Card_Pin(relay)))
     End Sub
 
     Private Sub CardClearDigitalChannel(board As CardIo.TBoardRole, relay As CardIo.TOutRole)
         If Not Card_Rotary_Connected And board = CardIo.TBoardRole.Rotary Then Exit Sub
-        Arduino_Command(board, CType(57, ArduinoLibrary.Arduino.Commands), CStr(OutRole_To_local_Out_Card_Pin(relay)))
+        Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchOffRelay, CStr(OutRole_To_local_Out_Card_Pin(relay)))
     End Sub
 
     ''' <summary>
@@ -1292,12 +1292,12 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
     Public ReadOnly Property Firmware_Version_Main As String
         Get
             Dim version As String = "0.0"
-            version = Arduino_Command(CardIo.TBoardRole.Main, CType(5, ArduinoLibrary.Arduino.Commands)).ToUpper()
+            version = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper()
             ' Any reply containing "ERROR", in any case, returns "0".
             If Not (version.IndexOf("ERROR") < 0) Then
                 Return "0"
             Else
-                Dim commandName As String = ArduinoLibrary.Arduino.Command_ToString(CType(5, ArduinoLibrary.Arduino.Commands)).ToUpper()
+                Dim commandName As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper()
                 ' Arduino_Command returns the reply whole only when it has more than four fields.
                 ' In that case the leading command echo is stripped here; otherwise the replace
                 ' has nothing to match.
@@ -1313,8 +1313,8 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             Dim version As String = "0.0"
             ' The status query refreshes the slave online flag before the rotary board is asked
             ' for its version.
-            Arduino_Command(CardIo.TBoardRole.Main, CType(42, ArduinoLibrary.Arduino.Commands))
-            If Dome_TopLevel_Command.card.Status_Complex.IS_SLAVE_ONLINE <> CheckState.Unchecked Then version = Arduino_Command(CardIo.TBoardRole.Rotary, CType(5, ArduinoLibrary.Arduino.Commands)).ToUpper()
+            Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getStatus)
+            If Dome_TopLevel_Command.card.Status_Complex.IS_SLAVE_ONLINE <> CheckState.Unchecked Then version = Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper()
             ' An error reply returns "0" and clears ErrorNum, so a missing rotary version does not
             ' leave a card error behind. If the slave is offline, no query is sent and "0.0" is
             ' returned.
@@ -1322,7 +1322,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
                 Dome_TopLevel_Command.CardError.ErrorNum = 0
                 Return "0"
             Else
-                Dim commandName As String = ArduinoLibrary.Arduino.Command_ToString(CType(5, ArduinoLibrary.Arduino.Commands)).ToUpper()
+                Dim commandName As String = ArduinoLibrary.Arduino.Command_ToString(ArduinoLibrary.Arduino.Commands.getFirmwareVersion).ToUpper()
                 version = version.Replace("SLAVE=", "")
                 version = version.Replace(commandName & " | " & commandName & "|OK|", "")
                 version = version.Replace(vbCrLf, "")
@@ -1372,7 +1372,7 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
     ''' </summary>
     Public Sub CardRotateCounter_Reset()
         m_encoder_1_Dome_value = m_counter_base
-        Arduino_Command(CardIo.TBoardRole.Main, CType(27, ArduinoLibrary.Arduino.Commands), CStr(m_encoder_1_Dome_value))
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.setEncoderA, CStr(m_encoder_1_Dome_value))
     End Sub
 
     Public ReadOnly Property ErrorNum As Integer
@@ -1529,10 +1529,10 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
     Public Sub FullSystemCal(ScriptName As String)
         ' The fixed 6000 ms pause comes before the wait for the dome to stop. The counter per 360
         ' degrees is read only after the dome has stopped.
-        Arduino_Command(CardIo.TBoardRole.Main, CType(76, ArduinoLibrary.Arduino.Commands))
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.calibrate)
         Dome_TopLevel_Command.Pause_Soft(6000)
         Dome_TopLevel_Command.Wait_For_Dome_Stop(ScriptName)
-        Dim counterFor360 As Double = Dome_TopLevel_Command.My_CDbl(Arduino_Command(CardIo.TBoardRole.Main, CType(69, ArduinoLibrary.Arduino.Commands)), "TempDecimal", "TempGroup")
+        Dim counterFor360 As Double = Dome_TopLevel_Command.My_CDbl(Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getCalibratedRotation), "TempDecimal", "TempGroup")
         ' Only a positive reply replaces the stored counter per 360 degrees, so a zero or failed
         ' reply keeps the old value.
         If counterFor360 > 0 Then DomeAzCounterFor360 = CUInt(counterFor360)
@@ -1544,10 +1544,10 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
     ''' board is offline.
     ''' </summary>
     Public Sub Thermostats_Disable_All()
-        Arduino_Command(CardIo.TBoardRole.Main, CType(40, ArduinoLibrary.Arduino.Commands))
-        Arduino_Command(CardIo.TBoardRole.Rotary, CType(40, ArduinoLibrary.Arduino.Commands))
-        Arduino_Command(CardIo.TBoardRole.Main, CType(55, ArduinoLibrary.Arduino.Commands))
-        Arduino_Command(CardIo.TBoardRole.Rotary, CType(55, ArduinoLibrary.Arduino.Commands))
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.clearThermostats)
+        Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.clearThermostats)
+        Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.clearRelayInputSwitches)
+        Arduino_Command(CardIo.TBoardRole.Rotary, ArduinoLibrary.Arduino.Commands.clearRelayInputSwitches)
         For Each thermometer As Class_Thermometers.Class_Thrmometer In Dome_TopLevel_Command.th.thermometers
             thermometer.Thermostate_Mode = Class_Thermometers.Thermostate_Mode.none
             thermometer.Thermostate_Controlled_By_Card_Hardware = False
@@ -1576,16 +1576,16 @@ Public Class MiveViaCard_Arduino_Dome_v10_f13
             Case Class_Thermometers.Thermostate_Mode.Heater, Class_Thermometers.Thermostate_Mode.Cooler, Class_Thermometers.Thermostate_Mode.DevControl
                 ' Without a compare thermometer, the last parameter is sent empty.
                 If CompareThermometer_id = Class_Thermometers.Thermometer_Id.none Then
-                    Arduino_Command(board, CType(41, ArduinoLibrary.Arduino.Commands), CStr(thermometerPin), CStr(enabled), modeText, temperatureText, hysteresisText, CStr(relayPin), "")
+                    Arduino_Command(board, ArduinoLibrary.Arduino.Commands.setThermostat, CStr(thermometerPin), CStr(enabled), modeText, temperatureText, hysteresisText, CStr(relayPin), "")
                 Else
-                    Arduino_Command(board, CType(41, ArduinoLibrary.Arduino.Commands), CStr(thermometerPin), CStr(enabled), modeText, temperatureText, hysteresisText, CStr(relayPin), CStr(comparePin))
+                    Arduino_Command(board, ArduinoLibrary.Arduino.Commands.setThermostat, CStr(thermometerPin), CStr(enabled), modeText, temperatureText, hysteresisText, CStr(relayPin), CStr(comparePin))
                 End If
             Case Class_Thermometers.Thermostate_Mode.DigitalInput
                 Dim inputPin As ArduinoLibrary.Arduino.Pins = ThermometerRole_To_Local_Card_Pin(board, thermometer_id)
                 ' Disabling a digital-input thermostat sends input pin 0. The enable flag sent
                 ' stays True.
                 If Not enabled Then inputPin = CType(0, ArduinoLibrary.Arduino.Pins)
-                Arduino_Command(board, CType(54, ArduinoLibrary.Arduino.Commands), CStr(True), CStr(relayPin), CStr(inputPin), CStr(True))
+                Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchRelayWithInput, CStr(True), CStr(relayPin), CStr(inputPin), CStr(True))
         End Select
     End Sub
 
