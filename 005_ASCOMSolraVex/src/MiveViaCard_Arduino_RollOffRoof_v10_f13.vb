@@ -591,7 +591,7 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
         Dim r As String = Arduino_Command(CardIo.TBoardRole.Main, ArduinoLibrary.Arduino.Commands.getStatus)
         CardState = r
 
-        Dim a = ArduinoLibrary.Helper.CheckStatusFormat(1, r)
+        Dim a = ArduinoLibrary.Helper.CheckStatusFormat(ArduinoLibrary.Arduino.Boards.slave, r)
 
         Card_Rotary_Connected = arduino.Status_Complex.IS_SLAVE_ONLINE = CheckState.Checked
         Card_Rotary_Connected = True
@@ -682,15 +682,15 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
 
                 Inp(CardIo.TInpRole.Shutter_2_Open) = Status_Slave.Cloud
 
-                Dim xxxxx As CheckState = CheckState.Indeterminate
+                Dim shutter_2_close_state As CheckState = CheckState.Indeterminate
                 ' T_PT100 below 0.5 reads as Checked for the shutter 2 close input. For
                 ' example, 0.0 gives Checked and 1.0 gives Unchecked.
                 If (Status_Slave.T_PT100 < 0.5) Then
-                    xxxxx = CheckState.Checked
+                    shutter_2_close_state = CheckState.Checked
                 Else
-                    xxxxx = CheckState.Unchecked
+                    shutter_2_close_state = CheckState.Unchecked
                 End If
-                Inp(CardIo.TInpRole.Shutter_2_Close) = xxxxx
+                Inp(CardIo.TInpRole.Shutter_2_Close) = shutter_2_close_state
 
                 Inp(CardIo.TInpRole.Shutter_3_Open) = Status_Slave.DomeAtHome
                 Inp(CardIo.TInpRole.Shutter_3_Close) = Status_Slave.EncoderSensor
@@ -2085,13 +2085,13 @@ Public Class MiveViaCard_Arduino_RollOffRoof_v10_f13
                 End If
             Case Class_Thermometers.Thermostate_Mode.DigitalInput
 
-                Dim h2 As ArduinoLibrary.Arduino.Pins = ThermometerRole_To_Local_Card_Pin(board, thermometer_id)
+                Dim input_pin As ArduinoLibrary.Arduino.Pins = ThermometerRole_To_Local_Card_Pin(board, thermometer_id)
                 ' In DigitalInput mode a disabled rule is sent with pin 0 in place of its
                 ' sensor pin.
-                If Not enabled Then h2 = 0
+                If Not enabled Then input_pin = 0
 
 
-                Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchRelayWithInput, True, RelayPin1, h2, True)
+                Dim result As String = Arduino_Command(board, ArduinoLibrary.Arduino.Commands.switchRelayWithInput, True, RelayPin1, input_pin, True)
 
         End Select
 
