@@ -222,8 +222,8 @@ Partial Module Dome_TopLevel_Command
         End If
 
         '=== was connected and we lost connection; try to reconnenct ====
-        Dim SSx As Long = DateDiff(DateInterval.Second, Reconnect_Time, Now())
-        If (local_is_connected = CheckState.Unchecked Or local_is_connected = CheckState.Indeterminate) And SSx > 30 Then
+        Dim SecondsSinceReconnect As Long = DateDiff(DateInterval.Second, Reconnect_Time, Now())
+        If (local_is_connected = CheckState.Unchecked Or local_is_connected = CheckState.Indeterminate) And SecondsSinceReconnect > 30 Then
             Try
 
                 ' The timestamp is taken before the attempt, so a failing reconnect still waits 30

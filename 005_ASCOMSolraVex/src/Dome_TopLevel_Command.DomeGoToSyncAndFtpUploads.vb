@@ -10,7 +10,7 @@ Imports edtFTPnet
 Partial Module Dome_TopLevel_Command
 
     Public Sub myDome_GoTo_Top(ByVal GoToAz As Double, ByVal ScriptName As String)
-        Dim Abba As Double
+        Dim DomeWayAngle As Double
         Dim counter As Integer
         Dim RotAngle As Double
         Dim RotaAz As Double
@@ -55,11 +55,11 @@ Partial Module Dome_TopLevel_Command
             End If
 
             counter += 1
-            Abba = 0
+            DomeWayAngle = 0
 
             card.DomeCommand = CardIo.TDomeState.DomeRotateTo
 
-            Dome_GoToAz_Is_Cross_Limits = card.GoToAz_Cross_From_To_Limits(DomeAz, DomeGoToAz, Direction, Abba, DeltaAzCounter)
+            Dome_GoToAz_Is_Cross_Limits = card.GoToAz_Cross_From_To_Limits(DomeAz, DomeGoToAz, Direction, DomeWayAngle, DeltaAzCounter)
 
             Dome_GoToAz_Is_In_Range = card.GoToAz_In_Range(DomeAz, DomeGoToAz, Direction)
             Dome_GoToAz_Is_In_DerotateAngle = card.Derotate_Angle_In_Range(DomeAz, DomeGoToAz, Direction)

@@ -155,8 +155,8 @@ Partial Module Dome_TopLevel_Command
 
 
         Catch ex As Exception
-            Dim String1 As String = "Error " & ReadWritestr & " Config Values from ASCOM Profile: " & Name & " type: " & My.Settings.Item(Name).GetType().FullName & " value: " & value
-            My_Message_Window(String1, 1, "Script Message")
+            Dim ErrorText As String = "Error " & ReadWritestr & " Config Values from ASCOM Profile: " & Name & " type: " & My.Settings.Item(Name).GetType().FullName & " value: " & value
+            My_Message_Window(ErrorText, 1, "Script Message")
 
         End Try
 
@@ -189,8 +189,8 @@ Partial Module Dome_TopLevel_Command
                 End Select
             End If
         Catch ex As Exception
-            Dim String1 As String = "Error - Read Value: " & Name & " type: " & My.Settings.Item(Name).GetType().FullName & " value: " & value
-            My_Message_Window(String1, 1, "Script Message")
+            Dim ErrorText As String = "Error - Read Value: " & Name & " type: " & My.Settings.Item(Name).GetType().FullName & " value: " & value
+            My_Message_Window(ErrorText, 1, "Script Message")
 
         End Try
 
