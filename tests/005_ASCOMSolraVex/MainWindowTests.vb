@@ -201,7 +201,8 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
-    ' Connectivity checks against a web server that answers: each one answers at once, also past the two connections a host gets.
+    ' Connectivity checks, run as the auto close runs them, against a web server that answers: each one answers at once,
+    ' also past the two connections a host gets.
     <Fact>
     Public Sub HttpConnectionChecksAnswerAtOnceOneAfterAnother()
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -216,12 +217,15 @@ Public Class MainWindowTests
                                      End Try
                                  End Sub) With {.IsBackground = True}
         answer.Start()
-        Dim watch = Diagnostics.Stopwatch.StartNew()
-        For i = 1 To 3
-            Assert.True(CBool(TopLevel.GetMethod("IsOneOffHttpConnectionsIsAvailable", Any).Invoke(Nothing, {"http://127.0.0.1:" & port & "/", 0L})))
-        Next
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim watch = Diagnostics.Stopwatch.StartNew()
+                For i = 1 To 3
+                    Assert.True(CBool(TopLevel.GetMethod("IsOneOffHttpConnectionsIsAvailable", Any).Invoke(Nothing, {"http://127.0.0.1:" & port & "/", 0L})))
+                Next
+                Assert.InRange(watch.Elapsed.TotalSeconds, 0, 3)
+            End Sub)
         server.Close()
-        Assert.InRange(watch.Elapsed.TotalSeconds, 0, 3)
     End Sub
 
     ' A site given with a port and path whose web server is down still counts as reachable when its host answers the ping.
@@ -229,7 +233,8 @@ Public Class MainWindowTests
     Public Sub HttpConnectionCheckPingsTheHostOfTheSite()
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         probe.Start() : Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port : probe.Stop()
-        Assert.True(CBool(TopLevel.GetMethod("IsOneOffHttpConnectionsIsAvailable", Any).Invoke(Nothing, {"http://127.0.0.1:" & port & "/status", 0L})))
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub() Assert.True(CBool(TopLevel.GetMethod("IsOneOffHttpConnectionsIsAvailable", Any).Invoke(Nothing, {"http://127.0.0.1:" & port & "/status", 0L}))))
     End Sub
 
     ' The LCD button switches the card's display on, then off: the simulated board keeps it, the monitor shows no command error.
