@@ -28,7 +28,7 @@ Public Class SetupTests
     <Fact>
     Public Sub TelescopeStepChoosesTheTelescopeDriver()
         Dim settings = GetType(ASCOM.SolraVex.Dome).Assembly.GetType("ASCOM.SolraVex.My.MySettings").GetProperty("Default").GetValue(Nothing)
-        settings("Def_Ascom_Choser_Telescope_Type") = "none"
+        settings("Def_Ascom_Choser_Telescope_Type") = ""
         RunStep(5).Close()
         Assert.EndsWith(".Telescope", CStr(settings("Def_Ascom_Choser_Telescope_Type")))
     End Sub
