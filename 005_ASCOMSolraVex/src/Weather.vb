@@ -538,7 +538,9 @@ Public Class Weather
     End Function
 
     Private Function Calculate_Average_Wind_Direction() As Double
-        Return Calculate_Average(s_Wind_Direction_Average_List, s_Wind_Direction_Current_Value, s_Wind_Direction_Average_Counter_Max)
+        Calculate_Average(s_Wind_Direction_Average_List, s_Wind_Direction_Current_Value, s_Wind_Direction_Average_Counter_Max)
+        Dim a = Math.Atan2(s_Wind_Direction_Average_List.Sum(Function(d) Math.Sin(d * Math.PI / 180)), s_Wind_Direction_Average_List.Sum(Function(d) Math.Cos(d * Math.PI / 180))) * 180 / Math.PI
+        Return Math.Round((a + 360) Mod 360, 2)
     End Function
     Private Function Calculate_Average_Wind_Speed() As Double
         Return Calculate_Average(s_Wind_Speed_Average_List, s_Wind_Speed_Current_Value, s_Wind_Speed_Average_Counter_Max)

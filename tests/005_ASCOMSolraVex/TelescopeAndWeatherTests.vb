@@ -229,6 +229,15 @@ Public Class TelescopeAndWeatherTests
     End Sub
 
     <Fact>
+    Public Sub WindDirectionAveragedAcrossNorthStaysNearNorth()
+        Dim dv = "2024 01 15 22 10 00 6.2 9.3 {0} 40 80 68.0 41.0 35.6 0 0 1013.2 0 0 0 0 0.0"
+        Dim w = Read("Davis Vantage Pro", F("davis.txt", String.Format(dv, 350)))
+        F("davis.txt", String.Format(dv, 30)) : w.Read_WeatherStationStatus()
+        Assert.Equal(10, w.HW_Wind_Direction, 0)
+        Reload()
+    End Sub
+
+    <Fact>
     Public Sub BadWeatherCountsDownThenRefusesOpeningAndIsUnsafe()
         Dim line = Now.ToString("yyyy-MM-dd HH:mm:ss") & " C K -30.1 5.0 10.2 10.0 80 1.8 0 0 0 0 00000 "
         S()("Def_Weather_StationType") = "None" : S()("Def_Use_Separators_For_CloudSensor") = False
