@@ -151,7 +151,7 @@ Public Class Driver_Register
         Dim mailMsg As New Net.Mail.MailMessage
         Try
 
-            Emailer.Credentials = New Net.NetworkCredential("register@vendor.example", "<SMTP_PASSWORD>")
+            Emailer.Credentials = New Net.NetworkCredential(System.Configuration.ConfigurationManager.AppSettings("Register_Mail_Login"), System.Configuration.ConfigurationManager.AppSettings("Register_Mail_Password"))
             Emailer.Port = 587
             Emailer.EnableSsl = True
             Emailer.Host = "mail.vendor.example"
