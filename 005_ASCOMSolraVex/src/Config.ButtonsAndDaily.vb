@@ -26,8 +26,7 @@ Partial Public Class Config
             Dim Default_Setting As Object = Nothing
 
             ' The case is chosen by the type of the value now stored, not by the declared property
-            ' type. A type not listed only shows a message, and Default_Setting is still Nothing
-            ' when it is assigned below.
+            ' type. A type not listed only shows a message and keeps the value it holds.
             Select Case My.Settings(One_Setting_Cmd).GetType.FullName
                 Case "System.String"
                     Default_Setting = prop.DefaultValue.ToString()
@@ -41,7 +40,7 @@ Partial Public Class Config
                     Default_Setting = CType(prop.DefaultValue.ToString(), Long)
                 Case "System.Double"
                     Default_Setting = CType(prop.DefaultValue, Double)
-                Case "System.Date"
+                Case "System.DateTime"
                     Default_Setting = CType(prop.DefaultValue.ToString(), Date)
                 Case "System.Boolean"
                     Default_Setting = CType(prop.DefaultValue.ToString(), Boolean)
@@ -49,6 +48,7 @@ Partial Public Class Config
                     Default_Setting = CType(prop.DefaultValue.ToString(), Byte)
                 Case Else
                     My_Msg_Box("Save Settings - Unhandlet settings type", MsgBoxStyle.Information, "")
+                    Default_Setting = My.Settings(One_Setting_Cmd)
             End Select
             My.Settings(One_Setting_Cmd) = Default_Setting
         Next
