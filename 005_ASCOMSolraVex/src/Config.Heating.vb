@@ -121,7 +121,7 @@ Partial Public Class Config
 
     Private Sub Button_Mirror_2_Heat_Enable_Click(sender As Object, e As EventArgs) Handles Button_Mirror_2_Heat_Enable.Click
         Dim cardtype As Class_Card_Types.TCardTypes = Get_Card_Type_From_Settings_Top()
-        If Def_Heater_Mirror_1_Relative_To_Outside.CheckState = CheckState.Unchecked Then
+        If Def_Heater_Mirror_2_Relative_To_Outside.CheckState = CheckState.Unchecked Then
             th.Pre_Set_Theromometer_Parameters_For_Thermostate(cardtype, CardIo.TBoardRole.Main, Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_2, True, CardIo.TOutRole.Heater_PWM_2_Main, CardIo.TOutRole.Unknown_Output, Class_Thermometers.Thermostate_Id.Main_Mirror_2, Class_Thermometers.Thermostate_Mode.Heater, True, Def_Heater_Mirror_2_Set_Temperature.PWM_Value, 0.5, Class_Thermometers.Thermometer_Id.none)
         Else
             th.Pre_Set_Theromometer_Parameters_For_Thermostate(cardtype, CardIo.TBoardRole.Main, Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_2, True, CardIo.TOutRole.Heater_PWM_2_Main, CardIo.TOutRole.Unknown_Output, Class_Thermometers.Thermostate_Id.Main_Mirror_2, Class_Thermometers.Thermostate_Mode.DevControl, True, Def_Heater_Mirror_2_Set_Temperature.PWM_Value, 0.5, Class_Thermometers.Thermometer_Id.Main_Humidity_Sensor_Temperature)

@@ -114,6 +114,19 @@ Public Class SettingsWindowTests
         End Using
     End Sub
 
+    ' Mirror 2's heater takes its mode from its own Relative to Outside box, not from mirror 1's.
+    <Fact>
+    Public Sub Mirror2HeaterFollowsItsOwnRelativeToOutsideBox()
+        Using f As New Config
+            f.LoadSettings()
+            CType(Ctl(f, "Def_Heater_Mirror_1_Relative_To_Outside"), CheckBox).Checked = False
+            CType(Ctl(f, "Def_Heater_Mirror_2_Relative_To_Outside"), CheckBox).Checked = True
+            Answering(Sub() GetType(Config).GetMethod("Button_Mirror_2_Heat_Enable_Click", Any).Invoke(f, {Nothing, EventArgs.Empty}))
+        End Using
+        Dim th As Class_Thermometers = CType(Modul("th"), Class_Thermometers)
+        Assert.Equal(Class_Thermometers.Thermostate_Mode.DevControl, th(Class_Thermometers.Thermometer_Id.Main_Temperature_Mirror_2).Thermostate_Mode)
+    End Sub
+
     ' Restore for a card type: every value back to its default, then the card's default file on
     ' top, and the dome type's default inertia table in place of the program's.
     <Fact>
