@@ -185,8 +185,9 @@ Partial Public Class Config
                 objArduino.execute(objArduino.arduinodevice, Arduino.Boards.master, tmp4)
             End If
         End If
-        ' The main form is reconnected with the card type taken from the settings, not with the
-        ' type used for this upload.
+        ' The upload's own connection is closed, then the main form is reconnected with the card
+        ' type taken from the settings, not with the type used for this upload.
+        objArduino.DisConnect(objArduino.arduinodevice, objArduino.last_command_Error_Status)
         If (MiveViaMainForm IsNot Nothing) Then Dome_Card_Connect_Top(False, Get_Card_Type_From_Settings_Top)
     End Sub
 
@@ -324,6 +325,7 @@ Partial Public Class Config
                 objArduino.execute(objArduino.arduinodevice, Arduino.Boards.master, tmp4)
             End If
         End If
+        objArduino.DisConnect(objArduino.arduinodevice, objArduino.last_command_Error_Status)
         If (MiveViaMainForm IsNot Nothing) Then Dome_Card_Connect_Top(False, Get_Card_Type_From_Settings_Top)
     End Sub
 
