@@ -274,6 +274,7 @@ Partial Public Class Config
 
             ''''''/////
 
+            .DisConnect(.arduinodevice, .last_command_Error_Status)
             If MiveViaMainForm IsNot Nothing Then Dome_Card_Connect_Top(False, Get_Card_Type_From_Settings_Top) 'Run the application if "False"
 
         End With
