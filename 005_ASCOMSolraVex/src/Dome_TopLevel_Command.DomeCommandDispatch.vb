@@ -46,6 +46,9 @@ Partial Module Dome_TopLevel_Command
         End If
 
         DomeAction = Command
+        ' A GoTo is checked against the target it carries, not the one left by an earlier command.
+        If Command = Action_Command.Dome_GoToAzPosition Then DomeGoToAz = Mod360(My_CDbl(param1, temp_DecimalSeparator, temp_GroupSeparator))
+        If Command = Action_Command.Dome_GoToEncoderValue Then DomeGoToAz = GetDomeAzPosition(CInt(My_CDbl(param1, temp_DecimalSeparator, temp_GroupSeparator)))
         ' Command is passed ByRef. If the target lies outside both the rotation range and the
         ' derotate angle, it comes back as Dome_Do_Nothing and the dome is stopped, so the
         ' Select below starts no motion. DomeAction keeps the requested command.
@@ -410,20 +413,21 @@ Partial Module Dome_TopLevel_Command
 
         'stop dome it must not go out of limits
         If Not card Is Nothing Then
-            ' The caller sets DomeAction equal to Command just before this call, so both name
-            ' the same requested action.
-            If Command = Action_Command.Dome_Rotate_CCW Or DomeAction = Action_Command.Dome_Rotate_CW Or DomeAction = Action_Command.Dome_GoToAzPosition Or DomeAction = Action_Command.Dome_GoToEncoderValue Then
+            ' Command names the action to check. The command loop also calls this for a rotation
+            ' the card reports, while DomeAction holds another action.
+            If Command = Action_Command.Dome_Rotate_CCW Or Command = Action_Command.Dome_Rotate_CW Or Command = Action_Command.Dome_GoToAzPosition Or Command = Action_Command.Dome_GoToEncoderValue Then
                 ' Azimuth is re-read from the card so the target is computed from the current
                 ' position.
                 DomeAz = card.DomeAz()
                 ' Manual rotation targets one degree past the current azimuth in the direction
                 ' of travel, with no wrap. For example, 0.5 CCW gives -0.5 and 359.5 CW gives
-                ' 360.5. For the GoTo commands DomeGoToAz keeps the value it already holds.
+                ' 360.5. For the GoTo commands DomeGoToAz holds the target the dispatch set from
+                ' the command.
                 If Command = Action_Command.Dome_Rotate_CCW Then DomeGoToAz = DomeAz - 1
                 If Command = Action_Command.Dome_Rotate_CW Then DomeGoToAz = DomeAz + 1
-                ' Direction changes only for manual rotation. For the GoTo commands it keeps
-                ' the value from the previous call.
-                Select Case DomeAction
+                ' Direction is set here only for manual rotation. For the GoTo commands the range
+                ' check below sets it to the way it takes to the target.
+                Select Case Command
                     Case Action_Command.Dome_Rotate_CCW
                         Direction = CardIo.TDomeState.DomeRotateCCW
                     Case Action_Command.Dome_Rotate_CW

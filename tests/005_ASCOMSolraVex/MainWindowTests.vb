@@ -187,6 +187,28 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' With a rotation range and derotate angle set, a command-line GoTo inside the range runs after a typed GoTo
+    ' outside it was refused: each is checked against its own target.
+    <Fact>
+    Public Sub CommandLineGoToInsideTheRangeRunsAfterARefusedOne()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim s = Settings()
+                Dim az As Double = Math.Round(CDbl(Top("DomeAz"))), target As Double = (az + 10) Mod 360
+                s("Def_Rotate_Range_From") = (az + 340) Mod 360 : s("Def_Rotate_Range_To") = (az + 40) Mod 360 : s("Def_Rotate_Range_Max_Angle") = 60.0
+                Try
+                    Ctl("CurrentDomeGoToPosition").Text = CStr((az + 180) Mod 360)
+                    Click("ButtonGoTo_Click")
+                    Pump(5)
+                    TopLevel.GetMethod("Command_Line_Procesor", Any).Invoke(Nothing, {New String() {"Dome_GoToAzPosition", CStr(target)}})
+                    Pump(90, Function() Math.Abs(CDbl(Top("DomeAz")) - target) < 1.5 And Card("DomeState").ToString() = "DomeStop")
+                    Assert.InRange(CDbl(Top("DomeAz")), target - 1.5, target + 1.5)
+                Finally
+                    s("Def_Rotate_Range_From") = 0.0 : s("Def_Rotate_Range_To") = 0.0 : s("Def_Rotate_Range_Max_Angle") = 360.0
+                End Try
+            End Sub)
+    End Sub
+
     ' A shutter GoTo past the angle the shutter reaches at its end finishes once the card reports it open.
     <Fact>
     Public Sub ShutterGoToBeyondItsEndFinishesWhenOpen()
