@@ -109,12 +109,11 @@ Public Class Switch
             End If
             If value = False Then
                 If (mSwitchConnected = False) Then Return
-                ' Disconnect is recorded only while MiveViaMainForm exists, after a 500 ms
-                ' pause. Otherwise the flag stays True.
+                ' While MiveViaMainForm exists the disconnect is recorded after a 500 ms pause.
                 If (MiveViaMainForm IsNot Nothing) Then
                     Pause_Soft(500)
-                    mSwitchConnected = False
                 End If
+                mSwitchConnected = False
             End If
         End Set
     End Property

@@ -66,6 +66,20 @@ Public Class DriverTests
             sm.Connected = False
             Assert.False(sm.Connected)
         End Sub
+
+        ' A Dome client's Dispose stops the driver and its window; a Switch client can still disconnect after it.
+        <Fact>
+        Public Sub SwitchReadsDisconnectedAfterTheClientDisconnectsOnceTheWindowIsGone()
+            Dim s As New Switch("ASCOM.SolraVex.DomeLS.Switch")
+            s.Connected = True
+            Assert.True(Soon(Function() s.Connected))
+            CreateObject("ASCOM.SolraVex.DomeLS").Dispose()
+            s.Connected = False
+            Dim connected As Boolean = s.Connected
+            ' A Dome client starts the window and the card again for the other tests.
+            CreateObject("ASCOM.SolraVex.DomeLS").Connected = True
+            Assert.False(connected)
+        End Sub
     End Class
 
 End Class
