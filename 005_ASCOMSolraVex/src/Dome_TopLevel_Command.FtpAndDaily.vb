@@ -135,8 +135,8 @@ Partial Module Dome_TopLevel_Command
         Dim Result As String = ""
         Select Case serverUri.Scheme
             Case Uri.UriSchemeFtp, Uri.UriSchemeHttp, Uri.UriSchemeHttps
+                Dim conn As FTPConnection = New FTPConnection()
                 Try
-                    Dim conn As FTPConnection = New FTPConnection()
                     conn.ServerAddress = serverUri.DnsSafeHost
                     conn.UserName = username
                     conn.Password = password
@@ -154,6 +154,7 @@ Partial Module Dome_TopLevel_Command
                     conn.Close()
                     Return str
                 Catch e As Exception
+                    conn.Close()
                     Return ""
                 End Try
 
@@ -175,8 +176,8 @@ Partial Module Dome_TopLevel_Command
     Public Sub Ftp_Delete_FileFromServer(serverUri As Uri, username As String, password As String)
         ' Only ftp is handled here; the other writers also accept http, https and file.
         If serverUri.Scheme <> Uri.UriSchemeFtp Then Exit Sub
+        Dim conn As FTPConnection = New FTPConnection()
         Try
-            Dim conn As FTPConnection = New FTPConnection()
             conn.ServerAddress = serverUri.DnsSafeHost
             conn.UserName = username
             conn.Password = password
@@ -184,6 +185,7 @@ Partial Module Dome_TopLevel_Command
             conn.DeleteFile(serverUri.LocalPath)
             conn.Close()
         Catch e As Exception
+            conn.Close()
         End Try
     End Sub
 

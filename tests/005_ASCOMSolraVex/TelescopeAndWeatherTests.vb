@@ -312,4 +312,24 @@ Public Class TelescopeAndWeatherTests
             Reload()
         End Try
     End Sub
+
+    ' Polls for the command file while none is on the server, the usual case between commands, each end their session.
+    <Fact>
+    Public Sub CommandPollsWithoutACommandFileEndTheirFtpSessions()
+        Dim root = Directory.CreateDirectory(Path.Combine(Dir, "ftpcmd")).FullName
+        Dim ftpd = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m pyftpdlib -D -i 127.0.0.1 -p 21 -w -d {root} -u observer -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Try
+            Threading.Thread.Sleep(1500)
+            S()("Def_Ftp_Server_Address") = "ftp://127.0.0.1/" : S()("Def_Ftp_Server_UserName") = "observer" : S()("Def_Ftp_Server_Password") = "pw"
+            S()("Def_Ftp_Server_Command_FileName") = Path.Combine(Dir, "Command.txt")
+            For i = 1 To 3 : C("Ftp_Server_Commands_Porcessor") : Next
+            Threading.Thread.Sleep(1000)
+        Finally
+            ftpd.Kill()
+            Reload()
+        End Try
+        Dim log = ftpd.StandardError.ReadToEnd()
+        Assert.Equal(3, Text.RegularExpressions.Regex.Matches(log, "logged in").Count)
+        Assert.Equal(3, Text.RegularExpressions.Regex.Matches(log, "<- QUIT").Count)
+    End Sub
 End Class
