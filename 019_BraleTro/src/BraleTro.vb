@@ -6,8 +6,8 @@ Imports ASCOM.SolraVex
 
 Public Class BraleTro
     Dim DomeIsConnected As Boolean = False
-    Dim DecimalSeparator = My.Application.UICulture.NumberFormat.NumberDecimalSeparator
-    Dim GroupSeparator = My.Application.UICulture.NumberFormat.NumberGroupSeparator
+    Dim DecimalSeparator = My.Application.Culture.NumberFormat.NumberDecimalSeparator
+    Dim GroupSeparator = My.Application.Culture.NumberFormat.NumberGroupSeparator
 
     Dim Dome
     Dim Switch

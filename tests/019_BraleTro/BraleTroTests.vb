@@ -95,4 +95,25 @@ Public Class BraleTroTests
         s.Reload()
         Assert.NotEqual("", CStr(s("Def_LoopTime")))
     End Sub
+
+    ' 019: with a German number format under an English window language, "2,5" typed for Slew To reaches
+    ' the dome as 2.5 degrees.
+    <Fact>
+    Public Sub BraleTroSlewsToATypedAzimuthInTheRegionalFormat()
+        Dim culture = Thread.CurrentThread.CurrentCulture, uiCulture = Thread.CurrentThread.CurrentUICulture
+        Try
+            Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("en-US")
+            Dim f As New Global.BraleTro.BraleTro()
+            f.Show()
+            CType(f.Controls.Find("Button_Connect", True)(0), Button).PerformClick()
+            f.Controls.Find("TextBox_Slev_And_Sync_Value", True)(0).Text = "2,5"
+            CType(f.Controls.Find("Button_SlewTo", True)(0), Button).PerformClick()
+            Assert.True(Soon(Function() Math.Abs(New ASCOM.SolraVex.Dome().Azimuth - 2.5) < 1))
+            f.Close()
+        Finally
+            Thread.CurrentThread.CurrentCulture = culture
+            Thread.CurrentThread.CurrentUICulture = uiCulture
+        End Try
+    End Sub
 End Class
