@@ -367,7 +367,7 @@ Public Class BraleTro
         Dim Limits_From As String
 
         If (Demo_Test_CheckBox1.Checked = True) Then
-            If ((Not (Dome Is Nothing)) AndAlso (Not Dome.Slewing) AndAlso (Dome.Connected)) Then
+            If ((Not (Dome Is Nothing)) AndAlso (Dome.Connected) AndAlso (Not Dome.Slewing)) Then
                 Cycle_Counter += 1
 
                 ' RANDOMIZE DOME COMMAND
@@ -532,7 +532,13 @@ Public Class BraleTro
         Else
             While (BackgroundWorker1 IsNot Nothing And BackgroundWorker1.CancellationPending = False)
 
-                Demo_Test_Step()
+                ' A step that fails, as when the dome is disconnected meanwhile, ends only that
+                ' step; the loop goes on.
+                Try
+                    Demo_Test_Step()
+                Catch ex As Exception
+
+                End Try
                 Thread.Sleep(CDbl(TextBox_CycleTime.Text) * 1000)
                 i += 1
                 If (i > 999) Then i = 0
