@@ -99,7 +99,7 @@ Public Class BraleTroTests
     ' 019: with a German number format under an English window language, "2,5" typed for Slew To reaches
     ' the dome as 2.5 degrees.
     <Fact>
-    Public Sub BraleTroSlewsToATypedAzimuthInTheRegionalFormat()
+    Public Sub BraleTroReadsATypedAzimuthInTheRegionalFormat()
         Dim culture = Thread.CurrentThread.CurrentCulture, uiCulture = Thread.CurrentThread.CurrentUICulture
         Try
             Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
