@@ -539,7 +539,7 @@ Public Class BraleTro
                 Catch ex As Exception
 
                 End Try
-                Thread.Sleep(CDbl(TextBox_CycleTime.Text) * 1000)
+                Thread.Sleep(My_CDbl(TextBox_CycleTime.Text) * 1000)
                 i += 1
                 If (i > 999) Then i = 0
                 BackgroundWorker1.ReportProgress(i)

@@ -116,4 +116,26 @@ Public Class BraleTroTests
             Thread.CurrentThread.CurrentUICulture = uiCulture
         End Try
     End Sub
+
+    ' 019: the demo loop reads the cycle time while it is being retyped (box empty) and still runs the
+    ' demo's GoTos once a time is typed again.
+    <Fact>
+    Public Sub BraleTroDemoGoesOnAfterItsCycleTimeIsRetyped()
+        Dim s = CType(GetType(Global.BraleTro.BraleTro).Assembly.GetType("BraleTro.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        Dim names = {"Def_Pause", "Def_GoTo_From", "Def_GoTo_To", "Def_LoopTime"}, old = names.Select(Function(n) s(n)).ToArray()
+        s("Def_LoopTime") = "1"
+        Dim f As New Global.BraleTro.BraleTro()
+        f.Show()
+        For Each b In {"Pause_TextBox=0", "GoTo_From=5", "GoTo_To=5", "TextBox_CycleTime="}
+            f.Controls.Find(b.Split("="c)(0), True)(0).Text = b.Split("="c)(1)
+        Next
+        CType(f.Controls.Find("Button_Connect", True)(0), Button).PerformClick()
+        Thread.Sleep(2000)
+        f.Controls.Find("TextBox_CycleTime", True)(0).Text = "1"
+        CType(f.Controls.Find("Demo_Test_CheckBox1", True)(0), CheckBox).Checked = True
+        Assert.True(Soon(Function() Math.Abs(New ASCOM.SolraVex.Dome().Azimuth - 5) < 1))
+        f.Close()
+        For i = 0 To 3 : s(names(i)) = old(i) : Next ' the next start gets the demo parameters it had
+        s.Save()
+    End Sub
 End Class
