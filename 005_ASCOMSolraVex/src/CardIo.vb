@@ -1386,7 +1386,11 @@ End_GoToAz_Cross_From_To_Limits_Error:
         End Get
         Set(ByVal value As Long)
             card.Shutter_Counter_MaxValue(Shutter_Selector) = value
-            My.Settings.Def_Shutter_1_Counter_MaxValue = value
+            Select Case Shutter_Selector
+                Case 1 : My.Settings.Def_Shutter_1_Counter_MaxValue = value
+                Case 2 : My.Settings.Def_Shutter_2_Counter_MaxValue = value
+                Case 3 : My.Settings.Def_Shutter_3_Counter_MaxValue = value
+            End Select
             My.Settings.Save()
         End Set
     End Property

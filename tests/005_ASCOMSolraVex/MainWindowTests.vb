@@ -83,6 +83,18 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' Resetting shutter 2's counter stores its maximum of 1 for shutter 2 and keeps shutter 1's.
+    <Fact>
+    Public Sub ShutterTwoCounterResetStoresItsOwnMaximum()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Dim first As Long = CLng(Settings()("Def_Shutter_1_Counter_MaxValue"))
+                Click("Shutter_2_Counter_Reset_Click")
+                Assert.Equal(first, CLng(Settings()("Def_Shutter_1_Counter_MaxValue")))
+                Assert.Equal(1L, CLng(Settings()("Def_Shutter_2_Counter_MaxValue")))
+            End Sub)
+    End Sub
+
     ' Under Mono only a process's first window thread receives the workers' progress reports, so this runs in a process of its own.
     <Collection("005")>
     Public Class DomeStateTests
