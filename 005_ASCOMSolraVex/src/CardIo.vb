@@ -1355,7 +1355,7 @@ End_GoToAz_Cross_From_To_Limits_Error:
     ReadOnly Property PowerSoursceStatus_Get() As PowerStatus
         Get
 
-            If (m_Pover_Status_Counter < m_Power_Status_Counter_Max) Then
+            If (m_Pover_Status_Counter < m_Power_Status_Counter_Max) Or (m_Power_Status <> PowerStatus.PowerFail) Then
                 If (m_Power_Status = PowerStatus.PowerFail) Then
                     m_Pover_Status_Counter = m_Pover_Status_Counter + 1
                 Else
