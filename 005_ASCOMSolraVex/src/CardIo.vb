@@ -1286,7 +1286,7 @@ End_GoToAz_Cross_From_To_Limits_Error:
 
     Function GoToAz_In_Range(Az As Double, GoToAz As Double, ByRef direction As TDomeState) As Boolean
 
-        If ((Rotate_Range_From = 0) And Rotate_Range_To) Then
+        If ((Rotate_Range_From = 0) And (Rotate_Range_To = 0)) Then
             GoToAz_In_Range = True
             Exit Function
         End If

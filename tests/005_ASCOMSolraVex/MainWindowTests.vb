@@ -83,6 +83,22 @@ Public Class MainWindowTests
             End Sub)
     End Sub
 
+    ' With the rotation range 0..270, a GoTo to 300 lies outside the arc: it is found out of range (the action shows
+    ' "GoTo - Out Off Limits"). The range goes back to unrestricted for the other cases.
+    <Fact>
+    Public Sub GoToOutsideTheRotationRangeIsFoundOutOfRange()
+        Run("MiveVia Arduino Dome v10 f13", "DomeSimulator", "MiveVia 3M",
+            Sub()
+                Settings()("Def_Rotate_Range_From") = 0.0 : Settings()("Def_Rotate_Range_To") = 270.0
+                Ctl("CurrentDomeGoToPosition").Text = "300"
+                Click("ButtonGoTo_Click")
+                Pump(20, Function() Not CBool(Top("Dome_GoToAz_Is_In_Range")))
+                Dim inRange As Boolean = CBool(Top("Dome_GoToAz_Is_In_Range"))
+                Settings()("Def_Rotate_Range_To") = 0.0
+                Assert.False(inRange)
+            End Sub)
+    End Sub
+
     ' Resetting shutter 2's counter stores its maximum of 1 for shutter 2 and keeps shutter 1's.
     <Fact>
     Public Sub ShutterTwoCounterResetStoresItsOwnMaximum()
