@@ -294,13 +294,20 @@ Public Class TelescopeAndWeatherTests
         S()("Def_Daily_Activate_Daily_Scripts") = False : S()("Def_Daily_Start_On_Object_Rise") = False : S().Save()
     End Sub
 
+    ' Serves the folder root on a local FTP server (its debug log on standard error) and points the settings at it.
+    Private Shared Function FtpServer(root As String) As Process
+        Directory.CreateDirectory(root)
+        Dim ftpd = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m pyftpdlib -D -i 127.0.0.1 -p 21 -w -d {root} -u observer -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Threading.Thread.Sleep(1500)
+        S()("Def_Ftp_Server_Address") = "ftp://127.0.0.1/" : S()("Def_Ftp_Server_UserName") = "observer" : S()("Def_Ftp_Server_Password") = "pw"
+        Return ftpd
+    End Function
+
     <Fact>
     Public Sub StatusAndHtmlPageAreExportedToAnFtpServer()
-        Dim root = Directory.CreateDirectory(Path.Combine(Dir, "ftp")).FullName
-        Dim ftpd = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m pyftpdlib -i 127.0.0.1 -p 21 -w -d {root} -u observer -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim root = Path.Combine(Dir, "ftp")
+        Dim ftpd = FtpServer(root)
         Try
-            Threading.Thread.Sleep(1500)
-            S()("Def_Ftp_Server_Address") = "ftp://127.0.0.1/" : S()("Def_Ftp_Server_UserName") = "observer" : S()("Def_Ftp_Server_Password") = "pw"
             S()("Def_Ftp_Server_HTML_Template_FileName") = F("Page.html", "<p>@@Date</p>")
             S()("Def_Ftp_Server_Current_Dome_Status_FileName") = Path.Combine(Dir, "Status.txt")
             C("FTP_Server_Upload_Dome_Status_File")
@@ -316,11 +323,8 @@ Public Class TelescopeAndWeatherTests
     ' Polls for the command file while none is on the server, the usual case between commands, each end their session.
     <Fact>
     Public Sub CommandPollsWithoutACommandFileEndTheirFtpSessions()
-        Dim root = Directory.CreateDirectory(Path.Combine(Dir, "ftpcmd")).FullName
-        Dim ftpd = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m pyftpdlib -D -i 127.0.0.1 -p 21 -w -d {root} -u observer -P pw") With {.UseShellExecute = False, .RedirectStandardError = True})
+        Dim ftpd = FtpServer(Path.Combine(Dir, "ftpcmd"))
         Try
-            Threading.Thread.Sleep(1500)
-            S()("Def_Ftp_Server_Address") = "ftp://127.0.0.1/" : S()("Def_Ftp_Server_UserName") = "observer" : S()("Def_Ftp_Server_Password") = "pw"
             S()("Def_Ftp_Server_Command_FileName") = Path.Combine(Dir, "Command.txt")
             For i = 1 To 3 : C("Ftp_Server_Commands_Porcessor") : Next
             Threading.Thread.Sleep(1000)
