@@ -134,6 +134,8 @@ Public Class DrataLix
                 My.Computer.FileSystem.DeleteFile(sourceFileName)
 
             Catch ex As Exception
+                allDowloadedFilesIsOK = False
+                Label4.Text = ex.Message
                 Return
             End Try
         Next
@@ -294,7 +296,7 @@ Public Class DrataLix
         If MsgBox("Instal new files?", MsgBoxStyle.OkCancel, "Install new version") = MsgBoxResult.Ok Then
             InstallFiles()
             On Error Resume Next
-            Shell(My.Application.Info.DirectoryPath & "\MiveViaDriver.exe", AppWinStyle.NormalFocus)
+            If allDowloadedFilesIsOK Then Shell(My.Application.Info.DirectoryPath & "\MiveViaDriver.exe", AppWinStyle.NormalFocus)
         End If
 
     End Sub

@@ -109,6 +109,19 @@ Public Class DrataLixTests
     End Sub
 
     <Fact>
+    Public Sub InstallWithAFileMissingFromDownloadIsNotShownAsDone()
+        CType(Ctl("btnDownload"), Button).PerformClick()
+        File.Delete(Path.Combine(appDir, "Download", "Version.txt"))
+        Later(300, Sub()
+                       For Each o As Form In Application.OpenForms
+                           If o.GetType().Name = "MessageBoxForm" Then o.DialogResult = DialogResult.OK : Exit For
+                       Next
+                   End Sub)
+        CType(Ctl("Btn_Install"), Button).PerformClick()
+        Assert.Contains("Version.txt", Ctl("Label4").Text)
+    End Sub
+
+    <Fact>
     Public Sub CancelStopsTheDownloadAndKeepsInstallOff()
         Later(300, Sub() CType(Ctl("btnCancel"), Button).PerformClick())
         CType(Ctl("btnDownload"), Button).PerformClick()
