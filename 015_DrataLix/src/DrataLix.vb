@@ -246,7 +246,7 @@ Public Class DrataLix
         Response.GetResponseStream.Close()
         st.Close()
 
-        If BackgroundWorker1.CancellationPending Then
+        If BackgroundWorker1.CancellationPending Or totalBytesRead < length Then
             File.Delete(whereToSave)
 
             Dim D0 As New DownloadCompleteSafe(AddressOf DownloadComplete)
@@ -257,6 +257,10 @@ Public Class DrataLix
             downloadState = DownloadStates.do_nothing
         End If
 
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then DownloadComplete(True)
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

@@ -130,6 +130,39 @@ Public Class DrataLixTests
         Assert.False(File.Exists(Path.Combine(appDir, "Download", "Update.bin")))
     End Sub
 
+    ' A server that closes or resets each download after 10000 of its 100000 bytes: the download ends
+    ' as failed, without hanging (the watchdog breaks a hang) and without turning Install on.
+    <Theory, InlineData(False), InlineData(True)>
+    Public Sub ADownloadCutOffMidFileEndsAsFailed(reset As Boolean)
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Try
+                                         While True
+                                             Using c As TcpClient = l.AcceptTcpClient(), s As NetworkStream = c.GetStream()
+                                                 s.Read(New Byte(4095) {}, 0, 4096)
+                                                 Dim reply = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: 100000" & vbCrLf & vbCrLf & New String("x"c, 10000))
+                                                 s.Write(reply, 0, reply.Length)
+                                                 If reset Then c.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Linger, New LingerOption(True, 0)) : c.Client.Close()
+                                             End Using
+                                         End While
+                                     Catch ex As Exception
+                                     End Try
+                                 End Sub)
+        Dim settings = CType(GetType(Global.DrataLix.DrataLix).Assembly.GetType("DrataLix.My.MySettings").GetProperty("Default").GetValue(Nothing), SettingsBase)
+        settings("UpdateHttp") = "http://127.0.0.1:" & CType(l.LocalEndpoint, IPEndPoint).Port & "/"
+        Dim hung As Boolean = False
+        Later(15000, Sub()
+                         Dim state = GetType(Global.DrataLix.DrataLix).GetField("downloadState", BindingFlags.NonPublic Or BindingFlags.Instance)
+                         hung = True
+                         state.SetValue(form, [Enum].Parse(state.FieldType, "downloading_error"))
+                     End Sub)
+        CType(Ctl("btnDownload"), Button).PerformClick()
+        l.Stop()
+        Assert.False(hung)
+        Assert.False(Ctl("Btn_Install").Enabled)
+    End Sub
+
     <Fact>
     Public Sub ExitClosesTheUpdater()
         CType(Ctl("Btn_Exit"), Button).PerformClick()
