@@ -411,10 +411,11 @@ Partial Module Dome_TopLevel_Command
         Dim Current_Year As Integer = Now.Year
         Try
             Event_Times = Astro_Utils.EventTimes(SunOrMoon.EventType, Current_Day, Current_Month, Current_Year, Site_Latitude, Site_Longitude, Site_TimeZone)
-            ' Indices 3 and 4 are read as the rise and set hours. Any failure, such as a
-            ' shorter list, leaves the earlier Rise_Time and Set_Time unchanged.
-            SunOrMoon.Rise_Time = CDbl(Event_Times(3))
-            SunOrMoon.Set_Time = CDbl(Event_Times(4))
+            ' Indices 1 and 2 hold the numbers of rises and sets; the rise hours follow from index 3,
+            ' then the set hours. The first rise and the first set are read. A day without a rise or
+            ' a set, or any failure, leaves the earlier Rise_Time or Set_Time unchanged.
+            If CInt(Event_Times(1)) > 0 Then SunOrMoon.Rise_Time = CDbl(Event_Times(3))
+            If CInt(Event_Times(2)) > 0 Then SunOrMoon.Set_Time = CDbl(Event_Times(3 + CInt(Event_Times(1))))
         Catch e As Exception
         End Try
     End Sub

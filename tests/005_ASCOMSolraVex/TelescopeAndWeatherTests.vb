@@ -294,6 +294,23 @@ Public Class TelescopeAndWeatherTests
         S()("Def_Daily_Activate_Daily_Scripts") = False : S()("Def_Daily_Start_On_Object_Rise") = False : S().Save()
     End Sub
 
+    <Fact>
+    Public Sub DailyMoonWithoutARiseTodayKeepsTheRiseAndTakesTheSet()
+        ' The site's longitude is moved east until today's moon sets but does not rise (a few degrees of longitude each day).
+        Dim ev As ArrayList = Nothing, lat = Class_Telescope.Get_Site_Latitude_From_Settings()
+        S()("Def_Site_Longitude_Direction") = "E" : S()("Def_Site_Longitude_Minutes") = 0.0 : S()("Def_Site_Longitude_Seconds") = 0.0
+        For lon = 0 To 359
+            S()("Def_Site_Longitude_Degrees") = CDbl(lon)
+            ev = New ASCOM.Astrometry.AstroUtils.AstroUtils().EventTimes(ASCOM.Astrometry.EventType.MoonRiseMoonSet, Now.Day, Now.Month, Now.Year, lat, lon, TimeZoneInfo.Local.GetUtcOffset(Now).TotalHours)
+            If ev(1) = 0 And ev(2) > 0 Then Exit For
+        Next
+        Dim a() As Object = {C("Get_Planet", "MOON"), Now}
+        C("Calculate_Current_Sun_Moon_Position", a)
+        Assert.Equal(0.0, CDbl(a(0).Rise_Time))
+        Assert.Equal(CDbl(ev(3)), CDbl(a(0).Set_Time))
+        Reload()
+    End Sub
+
     ' Serves the folder root on a local FTP server (its debug log on standard error) and points the settings at it.
     Private Shared Function FtpServer(root As String) As Process
         Directory.CreateDirectory(root)
