@@ -57,10 +57,10 @@ Public Class DrataLixTests
     Implements IClassFixture(Of UpdateServer)
     Private ReadOnly form As Global.DrataLix.DrataLix
     Private ReadOnly appDir As String = Path.GetDirectoryName(GetType(Global.DrataLix.DrataLix).Assembly.Location)
+    Private ReadOnly settings As SettingsBase = CType(GetType(Global.DrataLix.DrataLix).Assembly.GetType("DrataLix.My.MySettings").GetProperty("Default").GetValue(Nothing), SettingsBase)
 
     ' Points the updater's settings at the local server and opens the form (its Load reads the server).
     Public Sub New(server As UpdateServer)
-        Dim settings = CType(GetType(Global.DrataLix.DrataLix).Assembly.GetType("DrataLix.My.MySettings").GetProperty("Default").GetValue(Nothing), SettingsBase)
         settings("UpdateHttp") = server.HttpUrl
         settings("UpdateFtp") = server.FtpUrl
         form = New Global.DrataLix.DrataLix()
@@ -81,6 +81,18 @@ Public Class DrataLixTests
         t.Start()
     End Sub
 
+    ' Answers OK to the "Instal new files?" question that the Install click asks.
+    Private Shared Sub AnswerOkLater()
+        Later(300, Sub()
+                       For Each o As Form In Application.OpenForms
+                           If o.GetType().Name = "MessageBoxForm" Then
+                               o.DialogResult = DialogResult.OK
+                               Exit For
+                           End If
+                       Next
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub LoadShowsWhatsNewAndListsTheUpdateFiles()
         Assert.Equal("New: faster dome rotation", Ctl("TextBox_WhatsNew").Text)
@@ -94,15 +106,7 @@ Public Class DrataLixTests
         Assert.Equal("Successfully downloaded", Ctl("Label4").Text)
         Assert.Equal(60000001, New FileInfo(Path.Combine(appDir, "Download", "Update.bin")).Length)
         Assert.True(Ctl("Btn_Install").Enabled)
-        ' Answers OK to the "Instal new files?" question.
-        Later(300, Sub()
-                       For Each o As Form In Application.OpenForms
-                           If o.GetType().Name = "MessageBoxForm" Then
-                               o.DialogResult = DialogResult.OK
-                               Exit For
-                           End If
-                       Next
-                   End Sub)
+        AnswerOkLater()
         CType(Ctl("Btn_Install"), Button).PerformClick()
         Assert.Equal("driver", File.ReadAllText(Path.Combine(appDir, "MiveViaDriver.exe")))
         Assert.Empty(Directory.GetFiles(Path.Combine(appDir, "Download")))
@@ -112,11 +116,7 @@ Public Class DrataLixTests
     Public Sub InstallWithAFileMissingFromDownloadIsNotShownAsDone()
         CType(Ctl("btnDownload"), Button).PerformClick()
         File.Delete(Path.Combine(appDir, "Download", "Version.txt"))
-        Later(300, Sub()
-                       For Each o As Form In Application.OpenForms
-                           If o.GetType().Name = "MessageBoxForm" Then o.DialogResult = DialogResult.OK : Exit For
-                       Next
-                   End Sub)
+        AnswerOkLater()
         CType(Ctl("Btn_Install"), Button).PerformClick()
         Assert.Contains("Version.txt", Ctl("Label4").Text)
     End Sub
@@ -149,7 +149,6 @@ Public Class DrataLixTests
                                      Catch ex As Exception
                                      End Try
                                  End Sub)
-        Dim settings = CType(GetType(Global.DrataLix.DrataLix).Assembly.GetType("DrataLix.My.MySettings").GetProperty("Default").GetValue(Nothing), SettingsBase)
         settings("UpdateHttp") = "http://127.0.0.1:" & CType(l.LocalEndpoint, IPEndPoint).Port & "/"
         Dim hung As Boolean = False
         Later(15000, Sub()
